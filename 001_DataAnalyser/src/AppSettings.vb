@@ -117,4 +117,14 @@ Public Class AppSettings
 
     End Property
 
+    ''' <summary>The same option as OptionValue.</summary>
+    Property Item(ByVal sOptionTitle As String) As String
+        Get
+            Return OptionValue(sOptionTitle)
+        End Get
+        Set(ByVal Value As String)
+            OptionValue(sOptionTitle) = Value
+        End Set
+    End Property
+
 End Class

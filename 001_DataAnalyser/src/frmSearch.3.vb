@@ -20,6 +20,18 @@ Imports RentaRio
 Partial Public Class frmSearch
     Inherits System.Windows.Forms.Form
 
+    ' Column indexes of flexSelect, as laid out in frmSearch.vb.
+    Private Enum ColumnNames
+        ColumnName = 0
+        FieldName = 2
+        [Operator] = 3
+        ColumnValue = 4
+        DataType = 5
+        AggregateFunc = 8
+        SortType = 9
+        SortOrder = 10
+    End Enum
+
     Private Sub BuildSQL()
 
         Try

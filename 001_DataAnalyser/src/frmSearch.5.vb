@@ -138,7 +138,7 @@ Partial Public Class frmSearch
                 With flexSelect
                     ' Row 0 is the header. The columns used are 1 = selected flag, 2 = field name,
                     ' 3 = criteria, 4 = equals, 8 = summary.
-                    For iRow = 1 To .Rows.Count - 1
+                    For iRow As Integer = 1 To .Rows.Count - 1
                         blnWriteToDB = False
                         If .GetData(iRow, 1) = True Then
                             blnWriteToDB = True

@@ -450,7 +450,7 @@ Partial Public Class frmSearch
                     ' Its result replaces the cell value.
                     gMultiSelect.SelectSQL = .GetData(e.Row, 7)
                     gMultiSelect.SelectList = .GetData(e.Row, e.Col)
-                    .SetData(e.Row, e.Col, gMultiSelect.Multiselect)
+                    .SetData(e.Row, e.Col, gMultiSelect.ShowSelect)
                     .AutoSizeCol(e.Col)
             End Select
         End With

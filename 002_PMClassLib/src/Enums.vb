@@ -22,12 +22,32 @@ Public Enum eModule
     Production = 12
     Complaints = 13
     DNS = 14
+    ' Other names callers use for the modules above.
+    BlackBook = DMS
+    DataManagement = FDS
+    FieldDataSheet = DNS
 End Enum
 
 Public Enum eErrorLevel
     Low = 1
     Medium = 2
     High = 3
+    ' Other names callers use for the three levels above.
+    Lo = Low
+    Warning = Low
+    Normal = Low
+    Med = Medium
+    [Error] = Medium
+    Err = Medium
+    NormalErr = Medium
+    NormalError = Medium
+    ProjectError = Medium
+    Hi = High
+    Critical = High
+    Severe = High
+    SysErr = High
+    HighPriorityError = High
+    Termination = High
 End Enum
 
 Public Enum eAuthenticationMode

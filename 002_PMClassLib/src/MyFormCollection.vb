@@ -216,7 +216,7 @@ Again:
                     ' A missing DLL shows a message and logs at High level, and no form is
                     ' shown.
                     If System.IO.File.Exists(sDLLName) Then
-                        oAsm = Reflection.Assembly.LoadFile(AppPath & SubClass & ".dll")
+                        oAsm = Reflection.Assembly.LoadFrom(AppPath & SubClass & ".dll")
                     Else
                         MsgBox(myCaptions.ReadCaption("MSG_0010") & " " & SubClass, MsgBoxStyle.Critical, Nothing)
                         ErrLog.WriteToErrLog(Nothing, "FormsCollection.Show SubClass", eErrorLevel.High, sDLLName & " not found!")
@@ -235,7 +235,7 @@ Again:
                     AppExe = AppExe & ".exe"
                 End If
 
-                oAsm = Reflection.Assembly.LoadFile(AppPath & AppExe)
+                oAsm = Reflection.Assembly.LoadFrom(AppPath & AppExe)
 
             End If
 

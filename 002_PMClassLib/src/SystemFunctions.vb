@@ -7,6 +7,9 @@ Public Module SystemFunctions
         Amber = 2
         Red = 3
         Unknown = 4
+        ' Other names callers use for the scores above.
+        FailedContinue = Amber
+        Fail = Red
     End Enum
 
     Public Sub Hourglass(ByVal bShow As Boolean)

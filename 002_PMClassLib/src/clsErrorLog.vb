@@ -19,7 +19,7 @@ Public Class clsErrorLog
 	''' When err is Nothing, only the file line is written, using sMessage. The database row and the
 	''' user prompt are reached only when err is supplied.
 	''' </summary>
-	Public Sub WriteToErrLog(ByVal err As Exception, ByVal sSource As String, ByVal iSeverity As eErrorLevel, Optional ByVal sMessage As String = "", Optional ByVal blnSuppressMsg As Boolean = False)
+	Public Sub WriteToErrLog(ByVal err As Exception, ByVal sSource As String, Optional ByVal iSeverity As eErrorLevel = eErrorLevel.Medium, Optional ByVal sMessage As String = "", Optional ByVal blnSuppressMsg As Boolean = False)
 		
 		Dim oLogFile As StreamWriter
 		Dim blnPromptUser As Boolean

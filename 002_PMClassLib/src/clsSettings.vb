@@ -211,6 +211,16 @@ Public Class clsSettings
         End Set
     End Property
 
+    ''' <summary>The same option as OptionValue.</summary>
+    Public Property Item(ByVal pOptionTitle As String) As String
+        Get
+            Return OptionValue(pOptionTitle)
+        End Get
+        Set(ByVal Value As String)
+            OptionValue(pOptionTitle) = Value
+        End Set
+    End Property
+
     ''' <summary>
     ''' The list is sorted, which makes duplicate names adjacent so that comparing with the
     ''' previous name removes them. With no names, the result is a one-element array holding "",

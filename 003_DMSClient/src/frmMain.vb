@@ -12,6 +12,15 @@ Imports FDSClient.AppGlobals
 
 Public Class frmMain
 
+    ' Caption numbers (keys C_0093 to C_0097) of the status bar and exit texts.
+    Private Enum eCaptions
+        DatabaseConnected = 93
+        DatabaseNotConnected = 94
+        ComputerName = 95
+        Version = 96
+        [Exit] = 97
+    End Enum
+
     Dim gFarmer As FarmerMain
 
     Public Sub New()

@@ -52,7 +52,7 @@ Public Class frmProCheckAudit
             Call PMClassLib.GridFunctions.FormatGrid(flexProtocolCrops, False, False, True)
             ' FillProtocolSummary looks these styles up by name for Amber, Green and Red, so every
             ' score it uses must lie in this range.
-            For i = PMClassLib.SystemFunctions.eQAScore.Amber To PMClassLib.SystemFunctions.eQAScore.Green
+            For i = PMClassLib.SystemFunctions.eQAScore.Green To PMClassLib.SystemFunctions.eQAScore.Red
                 ' Based on the Normal style, so only the background colour differs.
                 sty = flexProtocolCrops.Styles.Add(PMClassLib.SystemFunctions.QAScoreText(i), "Normal")
                 sty.BackColor = PMClassLib.SystemFunctions.QAScoreColour(i)

@@ -7,6 +7,12 @@ Imports PMClassLib.SystemGlobals
 Imports PMClassLib.SystemFunctions
 
 Public Class frmViewRecs
+    ' Caption numbers (keys C_0087 to C_0089) of the plan types.
+    Private Enum Captions
+        Planning_Label = 87
+        Fertilization_Label = 88
+        Seeding_Label = 89
+    End Enum
     Private WithEvents gFarmer As FarmerMain
     Private blnIsLoading As Boolean
     Public Sub New()

@@ -12,12 +12,12 @@ Imports System.Windows.Forms.Cursor
 ''' columns, table 2 the after-edit triggers and table 3 the save.
 ''' </summary>
 Public Class frmFDS
-    Private HotKeys As HotKeyCollection
+    Private HotKeys As New HotKeyCollection
     ''' <summary>
     ''' Grids are keyed by the Name of the tab page that holds them, so SelectedTab.Name finds the
     ''' grid to load or save.
     ''' </summary>
-    Private GridCollection As Collection
+    Private GridCollection As New Collection
     Private gridColumnDataTables As DataSet
     ''' <summary>
     ''' Holds the formatting of the most recently selected tab. The edit handlers read it, so it

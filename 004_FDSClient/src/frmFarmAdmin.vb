@@ -613,7 +613,7 @@ Public Class frmFarmAdmin
         Dim cmd As SqlCommand
 
         If flexGrowerList.Row > 0 Then
-            nFarmerID = flexGrowerList.GetData(flexGrowerList.Row, 0)
+            nFarmerID = flexGrowerList.GetData(flexGrowerList.Row, "PMFarmerID")
 
             ' The default button is No, so Enter alone does not confirm. This deletes the
             ' CW_FarmInfo row outright, while the Delete Farm button only marks it.

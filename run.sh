@@ -1,0 +1,13 @@
+#!/usr/bin/env bash
+# Starts the program: builds if needed, starts MariaDB and the SQL Server stand-in, then runs DMSClient.exe under Mono
+# on $DISPLAY (an Xvfb display :99 is started when there is none). Arguments (/SETUP, /DEBUG) go to the program.
+set -euo pipefail
+cd "$(dirname "$0")"
+exe=003_DMSClient/src/bin/Debug/net48/DMSClient.exe
+[ -f "$exe" ] || dotnet build DMS.slnx -nologo -v q
+bash scripts/db.sh start
+if [ -z "${DISPLAY:-}" ]; then
+  export DISPLAY=:99
+  pgrep -f "Xvfb :99" >/dev/null || { Xvfb :99 -screen 0 1280x1024x24 >/dev/null 2>&1 & sleep 2; }
+fi
+MONO_IOMAP=all exec mono "$exe" "$@"

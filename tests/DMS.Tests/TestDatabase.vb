@@ -1,0 +1,41 @@
+' Shared helper for the database tests: sets up the program's globals as 003 modGlobals.Main does (settings, error log,
+' captions, encryption) and connects PMdb through the program's own clsDatabase to the SQL Server stand-in
+' (server (local), database DMSData, SQL login ProduceManager). Needs scripts/db.sh start to have run.
+Imports PMClassLib
+
+Public Module TestDatabase
+    Public Const Server As String = "(local)", Database As String = "DMSData", User As String = "ProduceManager", Password As String = "YOUR_DB_PASSWORD"
+    Private ReadOnly Gate As New Object
+
+    ''' <summary>The program's PMdb, open on the stand-in (opened again when it was closed).</summary>
+    Public Function Open() As clsDatabase
+        SyncLock Gate
+            If PMdb Is Nothing Then
+                SystemGlobals.IsService = True ' tests show no dialogs or message boxes
+                enc.HighEncryption = True
+                enc.Algorithm = TMGDevelopment.Security.CryptoText.AlgorithmEnum.TripleDES
+                mySettings = New clsSettings
+                ErrLog = New clsErrorLog
+                LocalizationFunctions.SetCurrentCulture("")
+                myCaptions = New clsCaptions("DMSClient.Captions", GetType(DMSClient.frmMain).Assembly)
+                PMdb = New clsDatabase(False)
+                PMdb.AppName = "CropWalker DMS Client"
+                PMdb.UpdateConnectionSettings(Server, Database, 30, eAuthenticationMode.SQLAuth, User, Password)
+            End If
+            If PMdb.cnn.State <> ConnectionState.Open AndAlso Not PMdb.OpenConnection(True) Then
+                Throw New InvalidOperationException("No connection to " & Database & " on " & Server & ": run scripts/db.sh start")
+            End If
+            Return PMdb
+        End SyncLock
+    End Function
+
+    ''' <summary>Runs a statement on PMdb.cnn (for setting up scratch objects); returns the row count.</summary>
+    Public Function Exec(sql As String) As Integer
+        Return New SqlClient.SqlCommand(sql, Open().cnn).ExecuteNonQuery()
+    End Function
+
+    ''' <summary>Runs a query on PMdb.cnn and returns the first column of the first row.</summary>
+    Public Function Scalar(sql As String) As Object
+        Return New SqlClient.SqlCommand(sql, Open().cnn).ExecuteScalar()
+    End Function
+End Module
