@@ -22,8 +22,9 @@ Module ClassGlobals
             MyApp = "RentaRio Data Analyser"
             AppPath = System.Reflection.Assembly.GetExecutingAssembly.Location
             ' Keeps the folder with its trailing backslash, so file names can be appended
-            ' directly. For example "...\bin\Analyser.dll" gives "...\bin\".
-            AppPath = Mid(AppPath, 1, InStrRev(AppPath, "\"))
+            ' directly. For example "...\bin\Analyser.dll" gives "...\bin\" (the system's own
+            ' separator, so a "/" path under Mono keeps its folder too).
+            AppPath = Mid(AppPath, 1, InStrRev(AppPath, IO.Path.DirectorySeparatorChar))
 
             myCaptions = New clsCaptions
             MyApp = myCaptions.ReadCaption("1")

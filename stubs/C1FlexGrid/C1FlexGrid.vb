@@ -55,7 +55,7 @@ Namespace C1.Win.C1FlexGrid
         Private _row As Integer = -1, _col As Integer = -1, _defWidth As Integer = 90
         Private _styleInfo, _columnInfo As String
         Private vis As New List(Of Integer), _sortCol As Integer = -1, _sortOrder As SortFlags
-        Private editRow, editCol As Integer, editKeys As IList, cellBtn As Label
+        Private editRow, editCol As Integer, cellBtn As Label
 
         Public Sub New()
             _Rows = New RowCollection(Me)
@@ -181,7 +181,7 @@ Namespace C1.Win.C1FlexGrid
                 End If
             End If
             r.cells(c) = value
-            Invalidate(True)
+            If _redraw Then dgv.Invalidate()
             Return ok
         End Function
 
@@ -223,7 +223,7 @@ Namespace C1.Win.C1FlexGrid
 
         Public Sub SetCellStyle(row As Integer, col As Integer, newStyle As CellStyle)
             Rows(row).styles(Cols(col)) = newStyle
-            Invalidate(True)
+            If _redraw Then dgv.Invalidate()
         End Sub
 
         ''' <summary>Current cell.</summary>
@@ -448,6 +448,7 @@ Namespace C1.Win.C1FlexGrid
                 Next
                 dgv.ColumnHeadersVisible = Rows.Fixed > 0
                 dgv.ColumnHeadersDefaultCellStyle.Font = Styles.Fixed.Font
+                dgv.ColumnHeadersDefaultCellStyle.BackColor = If(Styles.Fixed.BackColor.IsEmpty, SystemColors.Control, Styles.Fixed.BackColor)
                 dgv.RowTemplate.Height = Math.Max(Rows.DefaultSize, 16)
                 dgv.BorderStyle = If(BorderStyle = Util.BaseControls.BorderStyleEnum.None, Windows.Forms.BorderStyle.None, Windows.Forms.BorderStyle.FixedSingle)
                 dgv.SelectionMode = If(SelectionMode = SelectionModeEnum.Row, DataGridViewSelectionMode.FullRowSelect, DataGridViewSelectionMode.CellSelect)
@@ -470,7 +471,11 @@ Namespace C1.Win.C1FlexGrid
             Dim i As Integer = vis.BinarySearch(_row)
             _syncing = True
             Try
-                If i >= 0 AndAlso _col >= 0 AndAlso _col < dgv.ColumnCount AndAlso dgv.Columns(_col).Visible Then dgv.CurrentCell = dgv(_col, i)
+                If i >= 0 AndAlso _col >= 0 AndAlso _col < dgv.ColumnCount AndAlso dgv.Columns(_col).Visible Then
+                    dgv.CurrentCell = dgv(_col, i)
+                ElseIf i < 0 Then
+                    dgv.CurrentCell = Nothing : dgv.ClearSelection()
+                End If
             Catch
             Finally
                 _syncing = False
@@ -579,7 +584,7 @@ Namespace C1.Win.C1FlexGrid
             If a.Cancel OrElse Not AllowEditing Then Return
             Dim col As Column = Cols(c), list As String = If(ComboList <> "", ComboList, If(col.ComboList, ""))
             Dim map As IDictionary = If(col.DataMap, Rows(r).DataMap), ed As Control
-            editKeys = Nothing : cellBtn = Nothing
+            cellBtn = Nothing
             If col.Editor IsNot Nothing Then
                 ed = col.Editor
             ElseIf list = "..." Then
@@ -592,8 +597,7 @@ Namespace C1.Win.C1FlexGrid
             ElseIf list <> "" OrElse map IsNot Nothing Then
                 Dim cb As New ComboBox With {.DropDownStyle = If(list.StartsWith("|") OrElse (map Is Nothing AndAlso list = ""), ComboBoxStyle.DropDown, ComboBoxStyle.DropDownList)}
                 If map IsNot Nothing Then
-                    editKeys = New ArrayList
-                    For Each de As DictionaryEntry In map : editKeys.Add(de.Key) : cb.Items.Add(Convert.ToString(de.Value)) : Next
+                    For Each de As DictionaryEntry In map : cb.Items.Add(Convert.ToString(de.Value)) : Next
                 Else
                     cb.Items.AddRange(list.TrimStart("|"c).Split("|"c))
                 End If
@@ -658,8 +662,13 @@ Namespace C1.Win.C1FlexGrid
             If cellBtn IsNot Nothing Then Controls.Remove(cellBtn) : cellBtn = Nothing
             dgv.Focus()
             If save Then
-                Dim value As Object = ed.Text, cb As ComboBox = TryCast(ed, ComboBox)
-                If editKeys IsNot Nothing AndAlso cb IsNot Nothing Then value = If(cb.SelectedIndex >= 0, editKeys(cb.SelectedIndex), Nothing)
+                ' a DataMap turns the chosen text back into its key
+                Dim value As Object = ed.Text, map As IDictionary = If(Cols(editCol).DataMap, Rows(editRow).DataMap)
+                If map IsNot Nothing Then
+                    For Each de As DictionaryEntry In map
+                        If Convert.ToString(de.Value) = ed.Text Then value = de.Key : Exit For
+                    Next
+                End If
                 Commit(editRow, editCol, value)
             End If
             Return True

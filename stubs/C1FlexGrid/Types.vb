@@ -405,7 +405,11 @@ Namespace C1.Win.C1FlexGrid
         Friend Function Insert(index As Integer) As Row
             Dim r As New Row(g)
             L.Insert(index, r)
-            dirty = True
+            If dirty OrElse index < L.Count - 2 Then
+                dirty = True
+            Else
+                For i As Integer = index To L.Count - 1 : L(i).ix = i : Next
+            End If
             g.Changed()
             Return r
         End Function

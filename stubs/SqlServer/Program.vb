@@ -1,7 +1,7 @@
 ' Stand-in for Microsoft SQL Server: listens for TDS clients (System.Data.SqlClient) on 127.0.0.1:1433
 ' and serves each connection with a TdsSession that hands the requests on to MariaDB.
 ' Settings (environment): DMS_TDS_PORT (1433), DMS_DB_HOST (127.0.0.1), DMS_DB_PORT (3307),
-' DMS_DEFAULT_DB (DMSData: the login's default database), DMS_TDS_TRACE=1 logs every statement.
+' DMS_DEFAULT_DB (DMSData: the login's default database), DMS_TDS_TRACE=1 logs every statement, DMS_TDS_DUMP=1 every reply.
 Module Program
     Public DbHost As String = Env("DMS_DB_HOST", "127.0.0.1")
     Public DbPort As Integer = CInt(Env("DMS_DB_PORT", "3307"))

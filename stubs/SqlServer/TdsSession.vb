@@ -127,7 +127,7 @@ Public Class TdsSession
         If Trace Then Log("error " & num & ": " & msg)
         If msg.Length > 4000 Then msg = msg.Substring(0, 4000)
         Token(&HAA, Sub(b)
-                        b.Write(num) : b.Write(CByte(1)) : b.Write(cls) : UsVar(b, msg) : BVar(b, "DMS-SQL") : BVar(b, "") : b.Write(1)
+                        b.Write(num) : b.Write(CByte(1)) : b.Write(cls) : UsVar(b, msg) : BVar(b, "(local)") : BVar(b, "") : b.Write(1)
                     End Sub)
     End Sub
 
@@ -255,8 +255,10 @@ Public Class TdsSession
         If Trace Then Log("rpc " & proc & "(" & String.Join(", ", ps.Select(Function(p) p.Name & "=" & Convert.ToString(p.Value))) & ")")
         Try
             Select Case name.ToLowerInvariant()
-                Case "sp_executesql"
+                Case "sp_executesql" ' SET options inside it last only for its statement, as on SQL Server
+                    Dim f = fmtOnly, br = browse
                     RunText(CStr(ps(0).Value), ps.Skip(2).Select(Function(p) New KeyValuePair(Of String, Object)(p.Name, p.Value)).ToList(), True)
+                    fmtOnly = f : browse = br
                     Return Nothing
                 Case "sp_procedure_params_100_managed", "sp_procedure_params_managed", "sp_procedure_params_rowset"
                     DeriveParameters(CStr(ps.First(Function(p) p.Name.Equals("@procedure_name", StringComparison.OrdinalIgnoreCase)).Value))

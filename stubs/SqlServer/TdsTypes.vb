@@ -109,7 +109,7 @@ Public Class TdsType
                 If Len = 4 Then w.Write(Convert.ToSingle(v)) Else w.Write(Convert.ToDouble(v))
             Case DECIMALN
                 Dim bits = Decimal.GetBits(Decimal.Round(Convert.ToDecimal(v), Math.Min(CInt(Scale), 28)))
-                Dim m = ((New BigInteger(CUInt(bits(2))) << 64) Or (New BigInteger(CUInt(bits(1))) << 32) Or New BigInteger(CUInt(bits(0)))) *
+                Dim m = ((New BigInteger(bits(2) And &HFFFFFFFFL) << 64) Or (New BigInteger(bits(1) And &HFFFFFFFFL) << 32) Or New BigInteger(bits(0) And &HFFFFFFFFL)) *
                         BigInteger.Pow(10, Scale - ((bits(3) >> 16) And &HFF))
                 w.Write(CByte(17)) : w.Write(If(bits(3) < 0, CByte(0), CByte(1)))
                 Dim b = m.ToByteArray()
