@@ -5,6 +5,7 @@ set -euo pipefail
 cd "$(dirname "$0")"
 exe=003_DMSClient/src/bin/Debug/net48/DMSClient.exe
 [ -f "$exe" ] || dotnet build DMS.slnx -nologo -v q
+bash scripts/printer.sh
 bash scripts/db.sh start
 if [ -z "${DISPLAY:-}" ]; then
   export DISPLAY=:99

@@ -87,8 +87,8 @@ Public Module GridFunctions
                 mnuContext.Items.Add(mnuOption)
                 AddHandler mnuOption.Click, AddressOf FilterGrid
 
-                ' The freeze submenu is offered only when the grid already has frozen columns.
-                If CurrentGrid.Cols.Frozen > 0 And CurrentGrid.Rows.Count > 0 Then
+                ' The freeze submenu lists the visible columns; Frozen was tested here, so a grid could never be frozen.
+                If CurrentGrid.Cols.Count > 0 And CurrentGrid.Rows.Count > 0 Then
                     mnuOption = New ToolStripMenuItem(myCaptions.ReadCaption(195))
                     For intCol As Integer = 0 To CurrentGrid.Cols.Count - 1
                         If CurrentGrid.Cols(intCol).Visible Then

@@ -10,6 +10,8 @@ Public Class frmServer
     Private Sub frmServer_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If Me.DialogResult = System.Windows.Forms.DialogResult.Abort _
         Or Me.DialogResult = System.Windows.Forms.DialogResult.None Then
+            ' Mono's Application.Exit raises FormClosing on this form again; unhooked first so it runs once.
+            RemoveHandler Me.FormClosing, AddressOf frmServer_FormClosing
             Application.Exit()
         End If
     End Sub

@@ -62,6 +62,8 @@ Public Class frmMain
                 PMdb.cnn.Close()
             End If
             Application.Exit()
+            ' Load went on after Exit, and Mono's Application.Run then failed on the closed form: Cancel ends the program here.
+            End
         End If
 
         Try
@@ -111,8 +113,9 @@ Public Class frmMain
             e.Cancel = True
         Else
             Forms.CloseAll()
+            ' The session ends only when the user does exit.
+            SignOut()
         End If
-        SignOut()
     End Sub
 
     Private Sub frmMain_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed

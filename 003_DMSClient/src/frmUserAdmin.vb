@@ -637,7 +637,7 @@ Public Class frmUserAdmin
                     Select Case .Cols(intCount).UserData.ToString()
                         Case "Active", "Terminated"
                             .Cols(intCount).DataType = GetType(System.Boolean)
-                        Case "LoggedIn", "LoggedOut"
+                        Case "Logged in", "Logged out" ' the aliases selected above
                             .Cols(intCount).DataType = GetType(System.DateTime)
                             .Cols(intCount).Format = DateTimeFormat()
                     End Select

@@ -7,38 +7,13 @@ Imports System.Drawing.Drawing2D
 
 Namespace C1.Win.C1Chart
 
-    Public Enum Chart2DTypeEnum
-        XYPlot
-        Pie
-        Bar
-        Area
-        Radar
-    End Enum
-    Public Enum AnnotationMethodEnum
-        Values
-        ValueLabels
-    End Enum
-    Public Enum AttachMethodEnum
-        Coordinate
-        DataIndex
-    End Enum
-    Public Enum BorderStyleEnum
-        None
-        Solid
-    End Enum
-    Public Enum LabelCompassEnum
-        Auto
-        Radial
-    End Enum
-    Public Enum LegendOrientationEnum
-        Auto
-        Horizontal
-        Vertical
-    End Enum
-    Public Enum PrintScaleEnum
-        None
-        ScaleToFit
-    End Enum
+    Public Enum Chart2DTypeEnum : XYPlot : Pie : Bar : Area : Radar : End Enum
+    Public Enum AnnotationMethodEnum : Values : ValueLabels : End Enum
+    Public Enum AttachMethodEnum : Coordinate : DataIndex : End Enum
+    Public Enum BorderStyleEnum : None : Solid : End Enum
+    Public Enum LabelCompassEnum : Auto : Radial : End Enum
+    Public Enum LegendOrientationEnum : Auto : Horizontal : Vertical : End Enum
+    Public Enum PrintScaleEnum : None : ScaleToFit : End Enum
 
     Public Class ChartDataArray
         Private mItems As New List(Of Object)
@@ -357,22 +332,15 @@ Namespace C1.Win.C1Chart
         Private Sub DrawXAxis(ByVal g As Graphics, ByVal p As Rectangle, ByVal xmin As Double, ByVal xmax As Double, ByVal fnt As Font)
             Dim ax As Axis = ChartArea.AxisX
             g.DrawLine(Pens.Black, p.Left, p.Bottom, p.Right, p.Bottom)
-            If ax.AnnoMethod = AnnotationMethodEnum.ValueLabels Then
-                For Each kv As KeyValuePair(Of Double, String) In ax.ValueLabels
-                    Dim x As Single = XPos(p, kv.Key, xmin, xmax)
-                    g.DrawLine(Pens.Black, x, p.Bottom, x, p.Bottom + 3)
-                    If ax.AnnotationRotation = 0 Then
-                        g.DrawString(kv.Value, fnt, Brushes.Black, x - g.MeasureString(kv.Value, fnt).Width / 2, p.Bottom + 4)
-                    Else
-                        DrawTurned(g, kv.Value, fnt, x + fnt.Height / 2.0F, p.Bottom + 4, ax.AnnotationRotation)
-                    End If
-                Next
-            Else
-                For i As Integer = 0 To 5
-                    Dim v As Double = xmin + (xmax - xmin) * i / 5
-                    g.DrawString(v.ToString("G4"), fnt, Brushes.Black, XPos(p, v, xmin, xmax) - 8, p.Bottom + 4)
-                Next
-            End If
+            For Each kv As KeyValuePair(Of Double, String) In ax.ValueLabels
+                Dim x As Single = XPos(p, kv.Key, xmin, xmax)
+                g.DrawLine(Pens.Black, x, p.Bottom, x, p.Bottom + 3)
+                If ax.AnnotationRotation = 0 Then
+                    g.DrawString(kv.Value, fnt, Brushes.Black, x - g.MeasureString(kv.Value, fnt).Width / 2, p.Bottom + 4)
+                Else
+                    DrawTurned(g, kv.Value, fnt, x + fnt.Height / 2.0F, p.Bottom + 4, ax.AnnotationRotation)
+                End If
+            Next
             If ax.Text <> "" Then g.DrawString(ax.Text, fnt, Brushes.Black, p.Left + p.Width \ 2 - g.MeasureString(ax.Text, fnt).Width / 2, p.Bottom + 80)
         End Sub
 

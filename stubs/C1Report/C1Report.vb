@@ -1,5 +1,5 @@
 ' Stand-in for ComponentOne C1Report (C1.C1Report): a plain renderer, not the vendor's engine.
-' Definition read (XML): <Reports><Report Name="rptX" Title="..." GroupBy="Column">
+' Definition read (XML): <Reports><Report Name="rptX" Title="..." GroupBy="Column,Column">
 '   <Field Name="fldLogo"/> <Field Name="fldX" Column="DataColumn" Caption="Heading" Width="15"/>
 '   <Field Name="fldSub" Subreport="rptY"/> </Report></Reports>
 ' Pages show the logo (a field's Picture), the title, then one table row per record in field order (Width = share of the line).
@@ -75,13 +75,8 @@ Namespace C1.C1Report
         Implements ISupportInitialize
 
         Public Event ReportError As ReportEventHandler
-        Private mName As String = ""
-        Private mGroupBy As String = ""
-        Private mFields As New FieldCollection
+        Private mGroupBy() As String = {}
         Private mLayout As New Layout
-        Private mInfo As New ReportInfo
-        Private mData As New DataSource
-        Private mImages As New List(Of Image)
         Private mPages As New List(Of Integer) ' first row index of each page
         Private WithEvents mDoc As New PrintDocument
         Private mPrintPage As Integer
@@ -90,43 +85,20 @@ Namespace C1.C1Report
         Private mTitleFont As New Font("Arial", 14, FontStyle.Bold)
         Private mCell As New StringFormat(StringFormatFlags.NoWrap) With {.Trimming = StringTrimming.EllipsisCharacter}
 
-        Public Property ReportName() As String
-            Get
-                Return mName
-            End Get
-            Set(ByVal value As String)
-                mName = value
-            End Set
-        End Property
+        Public Property ReportName As String = ""
 
         ''' <summary>Definition text set by a designer; the report itself comes from Load.</summary>
         Public Property ReportDefinition As String = ""
 
-        Public ReadOnly Property Fields() As FieldCollection
-            Get
-                Return mFields
-            End Get
-        End Property
+        Public ReadOnly Property Fields As New FieldCollection
         Public ReadOnly Property Layout() As Layout
             Get
                 Return mLayout
             End Get
         End Property
-        Public ReadOnly Property ReportInfo() As ReportInfo
-            Get
-                Return mInfo
-            End Get
-        End Property
-        Public ReadOnly Property DataSource() As DataSource
-            Get
-                Return mData
-            End Get
-        End Property
-        Public ReadOnly Property PageImages() As List(Of Image)
-            Get
-                Return mImages
-            End Get
-        End Property
+        Public ReadOnly Property ReportInfo As New ReportInfo
+        Public ReadOnly Property DataSource As New DataSource
+        Public ReadOnly Property PageImages As New List(Of Image)
         ''' <summary>Number of the last page rendered (the page count).</summary>
         Public ReadOnly Property Page() As Integer
             Get
@@ -154,11 +126,11 @@ Namespace C1.C1Report
                 If reportName = "" OrElse String.Equals(n.GetAttribute("Name"), reportName, StringComparison.OrdinalIgnoreCase) Then node = n : Exit For
             Next
             If node Is Nothing Then Throw New ArgumentException("Report not found in definition: " & reportName)
-            mName = node.GetAttribute("Name")
-            mInfo.Title = node.GetAttribute("Title")
-            mGroupBy = node.GetAttribute("GroupBy")
+            ReportName = node.GetAttribute("Name")
+            ReportInfo.Title = node.GetAttribute("Title")
+            mGroupBy = node.GetAttribute("GroupBy").Split({","c}, StringSplitOptions.RemoveEmptyEntries)
             mLayout = New Layout
-            mFields.Clear()
+            Fields.Clear()
             For Each f As XmlElement In node.GetElementsByTagName("Field")
                 Dim fld As New Field With {.Name = f.GetAttribute("Name"), .Column = f.GetAttribute("Column"), .Caption = f.GetAttribute("Caption")}
                 If f.GetAttribute("Width") <> "" Then fld.Width = CSng(Val(f.GetAttribute("Width")))
@@ -166,27 +138,25 @@ Namespace C1.C1Report
                     fld.Subreport = New C1Report
                     fld.Subreport.Load(doc, f.GetAttribute("Subreport"))
                 End If
-                mFields.Add(fld)
+                Fields.Add(fld)
             Next
-            mImages.Clear()
+            PageImages.Clear()
             mPages.Clear()
         End Sub
 
         Private ReadOnly Property Table() As DataTable
             Get
-                If TypeOf mData.Recordset Is DataView Then Return CType(mData.Recordset, DataView).ToTable()
-                Return TryCast(mData.Recordset, DataTable)
+                Return TryCast(DataSource.Recordset, DataTable)
             End Get
         End Property
 
         Private Function Columns() As List(Of Field)
-            Return mFields.FindAll(Function(f) f.Column <> "")
+            Return Fields.FindAll(Function(f) f.Column <> "")
         End Function
 
-        ''' <summary>Page size in 1/100 inch (portrait).</summary>
+        ''' <summary>Page size in 1/100 inch: A4 portrait or the custom size.</summary>
         Private Function PageSize() As Size
             If mLayout.PaperSize = PaperKind.Custom AndAlso mLayout.CustomWidth > 0 Then Return New Size(CInt(mLayout.CustomWidth / 14.4), CInt(mLayout.CustomHeight / 14.4))
-            If mLayout.PaperSize = PaperKind.Letter Then Return New Size(850, 1100)
             Return New Size(827, 1169)
         End Function
 
@@ -203,45 +173,34 @@ Namespace C1.C1Report
                 Dim b As RectangleF = Bounds()
                 Dim rowH As Single = mFont.GetHeight(100) + 2
                 Dim perPage As Integer = Math.Max(1, CInt(Math.Floor((b.Height - HeaderHeight() - rowH) / rowH)))
-                mPages.Clear()
-                Dim n As Integer = 0
-                If dt IsNot Nothing Then n = dt.Rows.Count
-                Dim i As Integer = 0
-                Do
-                    mPages.Add(i)
-                    i += perPage
-                Loop While i < n
-                ' Groups start a new line each: count them against the page too
-                If mGroupBy <> "" AndAlso dt IsNot Nothing Then mPages = PagesWithGroups(dt, perPage)
-                Dim s As Size = PageSize()
+                ' A group's first row also takes a line for the group heading.
+                mPages = New List(Of Integer) From {0}
+                Dim used As Integer = 0
+                For r As Integer = 0 To If(dt Is Nothing, 0, dt.Rows.Count) - 1
+                    Dim lines As Integer = If(NewGroup(dt, r), 2, 1)
+                    If used + lines > perPage AndAlso used > 0 Then mPages.Add(r) : used = 0
+                    used += lines
+                Next
                 If mLayout.PaperSize = PaperKind.Custom AndAlso mLayout.CustomWidth > 0 Then
                     mDoc.DefaultPageSettings.PaperSize = New PaperSize("Custom", CInt(mLayout.CustomWidth / 14.4), CInt(mLayout.CustomHeight / 14.4))
                 End If
                 mDoc.DefaultPageSettings.Margins = New Margins(CInt(mLayout.MarginLeft / 14.4), CInt(mLayout.MarginRight / 14.4), CInt(mLayout.MarginTop / 14.4), CInt(mLayout.MarginBottom / 14.4))
-                mDoc.DocumentName = mInfo.Title
-                mImages.Clear()
+                mDoc.DocumentName = ReportInfo.Title
+                PageImages.Clear()
                 For p As Integer = 0 To mPages.Count - 1
-                    mImages.Add(PageImage(p, 1))
+                    PageImages.Add(PageImage(p, 1))
                 Next
             Catch ex As Exception
                 RaiseEvent ReportError(Me, New ReportEventArgs(ex))
             End Try
         End Sub
 
-        Private Function PagesWithGroups(ByVal dt As DataTable, ByVal perPage As Integer) As List(Of Integer)
-            Dim pages As New List(Of Integer) From {0}
-            Dim used As Integer = 0
-            For r As Integer = 0 To dt.Rows.Count - 1
-                Dim lines As Integer = If(NewGroup(dt, r), 2, 1)
-                If used + lines > perPage AndAlso used > 0 Then pages.Add(r) : used = 0 : lines = 2
-                used += lines
-            Next
-            Return pages
+        Private Function NewGroup(ByVal dt As DataTable, ByVal r As Integer) As Boolean
+            Return mGroupBy.Length > 0 AndAlso (r = 0 OrElse GroupText(dt, r) <> GroupText(dt, r - 1))
         End Function
 
-        Private Function NewGroup(ByVal dt As DataTable, ByVal r As Integer) As Boolean
-            If mGroupBy = "" OrElse Not dt.Columns.Contains(mGroupBy) Then Return False
-            Return r = 0 OrElse Not Equals(dt.Rows(r)(mGroupBy), dt.Rows(r - 1)(mGroupBy))
+        Private Function GroupText(ByVal dt As DataTable, ByVal r As Integer) As String
+            Return String.Join(" - ", Array.FindAll(Array.ConvertAll(mGroupBy, Function(c) Text(dt.Rows(r)(c))), Function(t) t <> ""))
         End Function
 
         Private Function HeaderHeight() As Single
@@ -264,13 +223,13 @@ Namespace C1.C1Report
         Private Sub DrawPage(ByVal g As Graphics, ByVal p As Integer, ByVal b As RectangleF)
             Dim dt As DataTable = Table()
             Dim cols As List(Of Field) = Columns()
-            Dim logo As Field = mFields.Find(Function(f) f.Picture IsNot Nothing)
+            Dim logo As Field = Fields.Find(Function(f) f.Picture IsNot Nothing)
             If logo IsNot Nothing AndAlso TypeOf logo.Picture Is Image Then
                 Dim img As Image = CType(logo.Picture, Image)
                 Dim h As Single = 60, w As Single = h * img.Width / Math.Max(1, img.Height)
                 g.DrawImage(img, b.Right - w, b.Top, w, h)
             End If
-            g.DrawString(mInfo.Title, mTitleFont, Brushes.Black, b.Left, b.Top)
+            g.DrawString(ReportInfo.Title, mTitleFont, Brushes.Black, b.Left, b.Top)
             g.DrawString(String.Format("{0:d}   Page {1} of {2}", Date.Today, p + 1, mPages.Count), mFont, Brushes.Gray, b.Left, b.Top + 35)
             Dim total As Single = 0
             For Each f As Field In cols : total += f.Width : Next
@@ -288,7 +247,7 @@ Namespace C1.C1Report
             Dim last As Integer = If(p + 1 < mPages.Count, mPages(p + 1), dt.Rows.Count) - 1
             For r As Integer = mPages(p) To last
                 If NewGroup(dt, r) Then
-                    g.DrawString(dt.Rows(r)(mGroupBy).ToString, mBold, Brushes.Navy, b.Left, y)
+                    g.DrawString(GroupText(dt, r), mBold, Brushes.Navy, b.Left, y)
                     y += rowH
                 End If
                 x = b.Left
@@ -376,7 +335,7 @@ Namespace C1.C1Report
                 w.WriteStartElement("", "Workbook", ns)
                 w.WriteAttributeString("xmlns", "ss", Nothing, ns)
                 w.WriteStartElement("", "Worksheet", ns)
-                w.WriteAttributeString("ss", "Name", ns, Left(If(mInfo.Title = "", mName, mInfo.Title), 31))
+                w.WriteAttributeString("ss", "Name", ns, Left(If(ReportInfo.Title = "", ReportName, ReportInfo.Title), 31))
                 w.WriteStartElement("", "Table", ns)
                 Dim cells As New List(Of String)
                 For Each f As Field In cols : cells.Add(If(f.Caption = "", f.Column, f.Caption)) : Next

@@ -3,7 +3,7 @@
 '   CONVERT(type, x[, style]) -> CAST(x AS type); ISNULL(a, b) -> IFNULL(a, b); GETDATE() -> NOW();
 '   DATEADD(unit, n, d) -> TIMESTAMPADD(unit, n, d); IDENT_CURRENT('t') -> the table's last AUTO_INCREMENT value;
 '   CAST(x AS bit) -> (x <> 0), its alias sent back as a bit column; '+' beside a string literal -> '||' (concatenation);
-'   the dbo. prefix is dropped; SELECT TOP n ... -> SELECT ... LIMIT n.
+'   the dbo. prefix is dropped; SELECT TOP n ... -> SELECT ... LIMIT n; a bare select-list alias is quoted.
 ' CONVENTION for table-valued functions (the database scripts follow it): MariaDB has none, so a table-valued function X(args)
 ' is stored in MariaDB as a VIEW named X whose rows carry the arguments as extra columns Arg1, Arg2, ... (none for a function
 ' without arguments). In FROM or JOIN, "X(a) alias" becomes "(SELECT * FROM X WHERE Arg1 = a) alias" (alias X when none).
@@ -187,6 +187,11 @@ Public Class TSql
                     sb.Append(tk).Append(If(distinct, " DISTINCT", ""))
                     i = last + 1 : Continue While
                 End If
+            End If
+            ' a bare select-list alias is quoted, since MariaDB reserves some (Terminate AS Terminated)
+            If u = "AS" AndAlso scope <> "CAST" AndAlso scope <> "CONVERT" AndAlso j < b AndAlso Char.IsLetter(t(j)(0)) AndAlso
+               (At(NextSig(j, b)) = "," OrElse At(NextSig(j, b)).Equals("FROM", StringComparison.OrdinalIgnoreCase)) Then
+                sb.Append(String.Concat(t.GetRange(i, j - i))).Append("`" & t(j) & "`") : i = j + 1 : Continue While
             End If
             If tk = ";" AndAlso limit IsNot Nothing Then sb.Append(" LIMIT " & limit) : limit = Nothing
             sb.Append(If(tk = "+" AndAlso concat, "||", tk))

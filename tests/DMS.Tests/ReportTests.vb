@@ -52,11 +52,11 @@ Public Class ReportTests
     Public Sub PreviewPagesTheRowsAndHandsTheDocumentToThePreview()
         Globals(False)
         Dim dt As New DataTable
-        For Each c In {"FieldName", "PMCrop", "PMVariety", "DrillDate", "HarvestDate", "Area", "Notes"}
+        For Each c In {"FarmerName", "FieldName", "Crop", "Variety", "EventDate", "EventType", "Description", "Rate", "Unit", "Area", "OpName"}
             dt.Columns.Add(c)
         Next
         For i = 1 To 150
-            dt.Rows.Add("Field " & (i \ 10), "Wheat", "Variety " & i, "", "", i, "")
+            dt.Rows.Add("Farm", "Field " & (i \ 10), "Wheat", "Skyfall", "", "Agchem", "Product " & i, i, "l/ha", 4, "")
         Next
         Dim def As New Xml.XmlDocument
         def.Load(Reflection.Assembly.Load("DMSClient").GetManifestResourceStream("DMSClient.DMSReports.xml"))

@@ -1,0 +1,216 @@
+' DMSClient (003) jobs on the sample database, run through the program's own code as frmMain joins it: the login
+' through 003 frmLogin, the farm list through modGlobals (FillLeftGrid, FarmerObj), the screens through
+' Forms.Show(name, True, "", "DMSClient"). Modal boxes are answered by a timer and their texts kept.
+Imports PMClassLib
+Imports C1.Win.C1FlexGrid
+
+Public Class DmsJobTests
+    Implements IDisposable
+
+    Private Shared ReadOnly Globals As Type = GetType(DMSClient.frmMain).Assembly.GetType("DMSClient.modGlobals")
+    Private Shared ReadOnly Farmer As Object = Globals.GetField("FarmerObj").GetValue(Nothing)
+    Private ReadOnly Main As DMSClient.frmMain
+
+    Public Sub New()
+        TestDatabase.Open()
+        Main = New DMSClient.frmMain ' not shown: its toolbar takes the rights and its grid the farm list
+        SystemGlobals.Forms.AppToolStrip = Find(Of ToolStrip)(Main, "tsMain")
+        Globals.GetField("LeftGrid").SetValue(Nothing, Find(Of C1FlexGrid)(Main, "flexFarms"))
+        Assert.Empty(LogIn("admin", "admin"))
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        SystemGlobals.Forms.CloseAll()
+        Main.Dispose()
+    End Sub
+
+    Private Shared Function Find(Of T)(frm As Control, name As String) As T
+        Return CType(CObj(frm.Controls.Find(name, True)(0)), T)
+    End Function
+
+    ' Under Xvfb with no window manager Mono raises no Activated, where these screens do their first fill.
+    Private Shared Sub Activate(frm As Form)
+        GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {EventArgs.Empty})
+    End Sub
+
+    Private Shared Function Answering(action As Action) As List(Of String)
+        Dim seen As New List(Of String), t As New Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
+                                   Dim msg = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                                   seen.Add(If(msg Is Nothing, f.Text, CStr(msg.GetValue(f))))
+                                   f.DialogResult = If(msg Is Nothing, DialogResult.OK, DialogResult.Yes)
+                               Next
+                           End Sub
+        t.Start()
+        Try
+            action()
+        Finally
+            t.Dispose()
+        End Try
+        Return seen
+    End Function
+
+    ''' <summary>Logs in through 003 frmLogin as a user does; returns the boxes it showed.</summary>
+    Private Shared Function LogIn(user As String, password As String) As List(Of String)
+        Using f As New DMSClient.frmLogin
+            f.Show()
+            Activate(f)
+            Dim cbo = Find(Of ComboBox)(f, "cboUser")
+            cbo.SelectedIndex = cbo.Items.Cast(Of Object).ToList().FindIndex(Function(i) i.ToString() = user)
+            Find(Of TextBox)(f, "txtPassword").Text = password
+            Return Answering(Sub() Find(Of Button)(f, "btnLogin").PerformClick())
+        End Using
+    End Function
+
+    Private Shared Function Show(name As String, Optional farm As Integer = 1) As Form
+        Farmer.ChangeFarmer(farm)
+        SystemGlobals.Forms.Show(name, True, "", "DMSClient")
+        Return Application.OpenForms(name)
+    End Function
+
+    Private Shared Function Column(flex As C1FlexGrid, col As Object) As List(Of String)
+        Return Enumerable.Range(flex.Rows.Fixed, flex.Rows.Count - flex.Rows.Fixed).Select(Function(r) CStr(flex.GetData(r, col))).ToList()
+    End Function
+
+    Private Shared Sub Tick(flex As C1FlexGrid, croppingCol As Integer, ParamArray croppings() As Integer)
+        For r = flex.Rows.Fixed To flex.Rows.Count - 1
+            flex(r, 0) = croppings.Contains(CInt(flex(r, croppingCol)))
+        Next
+    End Sub
+
+    ' D2 and its rule: a user in a group logs in with the group's rights and the group's farms.
+    <Fact>
+    Public Sub UserInAGroupLogsInWithTheGroupsRightsAndFarms()
+        Dim sessions = CInt(Scalar("SELECT COUNT(*) FROM PM_UserLog WHERE UserID = 3 AND Active = 1"))
+        Assert.Empty(LogIn("user", "user"))
+        Assert.Equal(3, UserGlobals.gUserID)
+        Assert.False(UserGlobals.blnAdmin)
+        Dim items = SystemGlobals.Forms.AppToolStrip.Items.OfType(Of ToolStripDropDownButton)().ToDictionary(Function(b) b.Text)
+        Assert.True(items("Farm Information").Enabled)
+        Assert.False(items("Administration").Enabled)
+        Assert.False(items("Data Analyser").DropDownItems.Cast(Of ToolStripItem).Single(Function(i) i.Text = "Edit Search Dictionary").Enabled)
+        Assert.Equal("1,2", String.Join(",", Column(Fill(), "PMFarmerID").OrderBy(Function(s) s)))
+        Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM PM_UserLog WHERE UserID = 3 AND Active = 1")))
+        Assert.True(sessions <= 1)
+    End Sub
+
+    <Fact>
+    Public Sub WrongPasswordIsRefusedAndStartsNoSession()
+        Dim sessions = CInt(Scalar("SELECT COUNT(*) FROM PM_UserLog"))
+        Dim boxes = LogIn("user", "admin")
+        Assert.Equal({myCaptions.ReadCaption(3)}, boxes)
+        Assert.Equal(1, UserGlobals.gUserID)
+        Assert.Equal(sessions, CInt(Scalar("SELECT COUNT(*) FROM PM_UserLog")))
+    End Sub
+
+    Private Shared Function Fill() As C1FlexGrid
+        Globals.GetMethod("FillLeftGrid").Invoke(Nothing, Nothing)
+        Return CType(Globals.GetField("LeftGrid").GetValue(Nothing), C1FlexGrid)
+    End Function
+
+    ' D4: the farm list shows the farms the login selected (hidden ones left out) and picks the first.
+    <Fact>
+    Public Sub FarmListShowsTheSelectedFarmsAndPicksTheFirst()
+        Dim flex = Fill()
+        Dim farms = Column(flex, "FarmerName")
+        Assert.Equal(farms.OrderBy(Function(s) s), farms)
+        Assert.Contains("Manor Farm", farms)
+        Assert.DoesNotContain("Old Mill Farm", farms)
+        Assert.Equal(CLng(flex(1, "PMFarmerID")), Farmer.FarmerID)
+        Assert.Equal(CLng(Scalar("SELECT FarmerID FROM CW_FarmInfo WHERE PMFarmerID = " & Farmer.FarmerID)), Farmer.CWFarmerID)
+    End Sub
+
+    ' D5
+    <Fact>
+    Public Sub FarmInformationShowsTheFarmAndItsFields()
+        Dim frm = Show("frmFarmInfo")
+        Assert.Contains("Manor Farm", Column(Find(Of C1FlexGrid)(frm, "flexFarmInfo"), 1))
+        Assert.Equal({"Long Meadow", "Top Field"}, Column(Find(Of C1FlexGrid)(frm, "flexFields"), 1))
+    End Sub
+
+    ' D6
+    <Fact>
+    Public Sub ViewPlansListsTheFarmsPlansOfTheLastMonth()
+        Dim frm = Show("frmViewRecs")
+        Activate(frm)
+        Dim flex = Find(Of C1FlexGrid)(frm, "flexPlans")
+        Assert.Equal(2, flex.Rows.Count - flex.Rows.Fixed)
+        Assert.Contains("Growth regulator", String.Join("|", Enumerable.Range(0, flex.Cols.Count).SelectMany(Function(c) Column(flex, c))))
+    End Sub
+
+    ' D7: the fertiliser tab of a cropping ends with the N/P/K total row.
+    <Fact>
+    Public Sub FieldHistoryTotalsTheFertiliserOfTheCropping()
+        Dim frm = Show("frmViewApps")
+        Dim crops = Find(Of C1FlexGrid)(frm, "flexCrops")
+        crops.Row = Column(crops, "PMFieldCroppingID").IndexOf("1") + crops.Rows.Fixed
+        Find(Of TabControl)(frm, "tbcApps").SelectedTab = Find(Of TabPage)(frm, "tabFert")
+        Dim fert = Find(Of C1FlexGrid)(frm, "flexFert")
+        Assert.Equal(3, fert.Rows.Count - fert.Rows.Fixed)
+        Assert.Equal(myCaptions.ReadCaption("63"), CStr(fert(fert.Rows.Count - 1, "Fertiliser")))
+        Assert.Equal(120.75, CDbl(fert(fert.Rows.Count - 1, "NPerHa")), 2)
+    End Sub
+
+    ' D10 and the audit levels: the rate warning on cropping 1, the earlier accepted warning under previous warnings.
+    <Fact>
+    Public Sub ApplicationAuditWarnsAndListsPreviousWarnings()
+        Dim frm = Show("frmProCheckAudit")
+        Tick(Find(Of C1FlexGrid)(frm, "flexCrops"), 1, 1)
+        Assert.Empty(Answering(Sub() Find(Of Button)(frm, "btnAudit").PerformClick()))
+        Dim results = Find(Of C1FlexGrid)(frm, "flexResults")
+        Assert.True(results.Rows.Count > 1)
+        Assert.Equal((results.Rows.Count - 1) & " ProCheck Warnings!", Find(Of Label)(frm, "lblWarnings").Text)
+        Assert.Equal(1, Find(Of C1FlexGrid)(frm, "flexPrevious").Rows.Count - 1)
+    End Sub
+
+    ' D11: each audited cropping and protocol gets its level: pass (green) or warned, in the level's colour.
+    <Fact>
+    Public Sub ProtocolAuditColoursPassAndWarnLevels()
+        Dim frm = Show("frmProCheckAudit")
+        Tick(Find(Of C1FlexGrid)(frm, "flexCrops"), 1, 1, 3)
+        Dim tabs = Find(Of TabControl)(frm, "tbcAudit")
+        tabs.SelectedTab = Find(Of TabPage)(frm, "tabProtocols")
+        Dim clb = Find(Of CheckedListBox)(frm, "clbProtocols")
+        For i = 0 To clb.Items.Count - 1 : clb.SetItemChecked(i, True) : Next
+        Assert.Empty(Answering(Sub() Find(Of Button)(frm, "btnProtocolAudit").PerformClick()))
+        Dim flex = Find(Of C1FlexGrid)(frm, "flexProtocolCrops")
+        Dim levels = Column(flex, "MinLevel")
+        Assert.Contains(myCaptions.ReadCaption(99), levels) ' pass
+        Assert.Contains(myCaptions.ReadCaption(98), levels) ' warned
+        For Each score In {eQAScore.Green, eQAScore.Amber, eQAScore.Red}
+            Assert.Equal(QAScoreColour(score), flex.Styles(QAScoreText(score)).BackColor)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub AuditWithNoCroppingTickedStops()
+        Dim frm = Show("frmProCheckAudit")
+        Assert.Equal({myCaptions.ReadCaption(30)}, Answering(Sub() Find(Of Button)(frm, "btnAudit").PerformClick()))
+        Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM TEMP_ReportSelection WHERE UserID = 1")))
+    End Sub
+
+    ' D12: a farm unticked in Filter Data leaves TEMP_Farms' selection and the farm list.
+    <Fact>
+    Public Sub FilterDataUntickedFarmLeavesTheFarmList()
+        Dim frm = Show("frmFilterData")
+        Dim tv = Find(Of TreeView)(frm, "tvData")
+        tv.Nodes.Cast(Of TreeNode).SelectMany(Function(n) n.Nodes.Cast(Of TreeNode)).Single(Function(n) n.Text = "Church Farm").Checked = False
+        Assert.Equal({myCaptions.ReadCaption(12)}, Answering(Sub() Find(Of Button)(frm, "btnSave").PerformClick()))
+        Dim farms = Column(CType(Globals.GetField("LeftGrid").GetValue(Nothing), C1FlexGrid), "FarmerName")
+        Assert.DoesNotContain("Church Farm", farms)
+        Assert.Contains("Manor Farm", farms)
+    End Sub
+
+    ' D13: the ticked summaries run for the selected farms.
+    <Fact>
+    Public Sub SummariseRunsTheTickedSummaries()
+        Dim frm = Show("frmFormatCWData")
+        Dim flex = Find(Of C1FlexGrid)(frm, "flexSelect")
+        For r = 1 To flex.Rows.Count - 1 : flex(r, 3) = True : Next
+        Exec("DELETE FROM TEMP_FieldCroppingExtra WHERE UserID = 1")
+        Assert.Equal({myCaptions.ReadCaption(68)}, Answering(Sub() Find(Of Button)(frm, "btnSave").PerformClick()))
+        Assert.True(CInt(Scalar("SELECT COUNT(*) FROM TEMP_FieldCroppingExtra WHERE UserID = 1")) > 0)
+    End Sub
+
+End Class
