@@ -5,6 +5,13 @@
 ALTER TABLE PM_Users ADD COLUMN IF NOT EXISTS FDSDeletePermission BIT NOT NULL DEFAULT 0;
 ALTER TABLE CW_FarmInfo ADD COLUMN IF NOT EXISTS FarmGroup INT NULL, ADD COLUMN IF NOT EXISTS Advisor INT NULL;
 ALTER TABLE CW_Field ADD COLUMN IF NOT EXISTS RefNo VARCHAR(30) NULL, ADD COLUMN IF NOT EXISTS FieldBlock VARCHAR(50) NULL;
+-- The field data sheet (CW_FDS.RecordID) a record was last saved from.
+ALTER TABLE CW_RecAps ADD COLUMN IF NOT EXISTS RecordID INT NULL;
+ALTER TABLE CW_FertAps ADD COLUMN IF NOT EXISTS RecordID INT NULL;
+ALTER TABLE CW_FieldWork ADD COLUMN IF NOT EXISTS RecordID INT NULL;
+ALTER TABLE CW_Irrigation ADD COLUMN IF NOT EXISTS RecordID INT NULL;
+ALTER TABLE CW_Harvests ADD COLUMN IF NOT EXISTS RecordID INT NULL;
+ALTER TABLE CW_Observations ADD COLUMN IF NOT EXISTS RecordID INT NULL;
 
 -- Captions, visibility and hotkeys per control; ControlName is a ";" path from the form down.
 CREATE TABLE FDS_ControlCaptions (
@@ -91,9 +98,9 @@ CREATE TABLE CW_FDS (
   Updated DATETIME NULL
 );
 
--- FDS master lists (frmFDSLists); ListID: 1 operators, 2 machinery, 3 work types, 4 fertilisers
--- (Value1-3 = N, P, K %), 5 water sources, 6 irrigation methods, 7 pests and diseases,
--- 8 harvest units, 9 produce grades, 10 destinations, 11 spray units.
+-- FDS master lists (frmFDSLists; fertilisers are CW_Products rows): ListID 1 operators, 2 machinery,
+-- 3 work types (Value1 = cost per ha), 5 water sources, 6 irrigation methods, 7 pests and diseases,
+-- 8 harvest units (Value1 = kg per unit), 9 produce grades, 10 destinations, 11 rate units.
 CREATE TABLE FDS_ListItems (
   ItemID INT AUTO_INCREMENT PRIMARY KEY,
   ListID INT NOT NULL,
@@ -131,34 +138,3 @@ CREATE TABLE FDS_DNSLines (
   Updated DATETIME NULL
 );
 
--- Field data sheet rows other than sprays (sprays are CW_RecAps rows); RecordID is the CW_FDS
--- header, the Item columns point at FDS_ListItems.
-CREATE TABLE FDS_FertiliserApps (
-  AppID INT AUTO_INCREMENT PRIMARY KEY, RecordID INT NULL, UserID INT NOT NULL, PMFieldCroppingID INT NOT NULL,
-  ApDate DATETIME NOT NULL, ApArea FLOAT NULL, FertiliserID INT NOT NULL, ApRate FLOAT NOT NULL,
-  OperatorID INT NULL, Notes VARCHAR(255) NULL, RecordStatus INT NOT NULL DEFAULT 0, Updated DATETIME NULL
-);
-
-CREATE TABLE FDS_FieldWork (
-  WorkID INT AUTO_INCREMENT PRIMARY KEY, RecordID INT NULL, UserID INT NOT NULL, PMFieldCroppingID INT NOT NULL,
-  ApDate DATETIME NOT NULL, ApArea FLOAT NULL, WorkTypeID INT NOT NULL, MachineID INT NULL, OperatorID INT NULL,
-  Hours FLOAT NULL, Comments VARCHAR(255) NULL, RecordStatus INT NOT NULL DEFAULT 0, Updated DATETIME NULL
-);
-
-CREATE TABLE FDS_Irrigation (
-  IrrigationID INT AUTO_INCREMENT PRIMARY KEY, RecordID INT NULL, UserID INT NOT NULL, PMFieldCroppingID INT NOT NULL,
-  ApDate DATETIME NOT NULL, StartTime DATETIME NULL, Hours FLOAT NULL, WaterSourceID INT NULL, MethodID INT NULL,
-  Quantity FLOAT NOT NULL, Notes VARCHAR(255) NULL, RecordStatus INT NOT NULL DEFAULT 0, Updated DATETIME NULL
-);
-
-CREATE TABLE FDS_Harvest (
-  HarvestID INT AUTO_INCREMENT PRIMARY KEY, RecordID INT NULL, UserID INT NOT NULL, PMFieldCroppingID INT NOT NULL,
-  ApDate DATETIME NOT NULL, ApArea FLOAT NULL, Quantity FLOAT NOT NULL, HarvestUnitID INT NOT NULL, GradeID INT NULL,
-  Notes VARCHAR(255) NULL, RecordStatus INT NOT NULL DEFAULT 0, Updated DATETIME NULL
-);
-
-CREATE TABLE FDS_Observations (
-  ObsID INT AUTO_INCREMENT PRIMARY KEY, RecordID INT NULL, UserID INT NOT NULL, PMFieldCroppingID INT NOT NULL,
-  ApDate DATETIME NOT NULL, PestID INT NOT NULL, Score INT NULL, Notes VARCHAR(255) NULL,
-  RecordStatus INT NOT NULL DEFAULT 0, Updated DATETIME NULL
-);

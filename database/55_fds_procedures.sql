@@ -51,12 +51,26 @@ BEGIN SELECT i.ItemID, i.ItemName AS WorkType, i.Value1 AS CostPerHa FROM FDS_Li
 CREATE PROCEDURE SP_FDS_ListSaveWorkType(IN UserID INT, IN ItemID INT, IN ItemName VARCHAR(100), IN Value1 FLOAT, IN [Delete] INT)
 BEGIN CALL SP_FDS_SaveListItem(3, UserID, ItemID, ItemName, NULL, Value1, NULL, NULL, [Delete]); END//
 
+-- Fertilisers are the FDS user's CW_Products rows of ProductType 2.
 CREATE PROCEDURE SP_FDS_ListFertilisers(IN UserID INT)
-BEGIN SELECT i.ItemID, i.ItemName AS Fertiliser, i.Value1 AS NPercent, i.Value2 AS PPercent, i.Value3 AS KPercent
-  FROM FDS_ListItems i WHERE i.ListID = 4 AND i.UserID = UserID AND i.RecordStatus < 201 ORDER BY i.ItemName; END//
-CREATE PROCEDURE SP_FDS_ListSaveFertiliser(IN UserID INT, IN ItemID INT, IN ItemName VARCHAR(100), IN Value1 FLOAT,
-  IN Value2 FLOAT, IN Value3 FLOAT, IN [Delete] INT)
-BEGIN CALL SP_FDS_SaveListItem(4, UserID, ItemID, ItemName, NULL, Value1, Value2, Value3, [Delete]); END//
+BEGIN SELECT p.ProductCode AS ItemID, p.Product AS Fertiliser, p.NPercent, p.PPercent, p.KPercent
+  FROM CW_Products p WHERE p.UserID = UserID AND p.ProductType = 2 AND p.RecordStatus < 201 ORDER BY p.Product; END//
+CREATE PROCEDURE SP_FDS_ListSaveFertiliser(IN UserID INT, IN ItemID INT, IN ItemName VARCHAR(100), IN Value1 DOUBLE,
+  IN Value2 DOUBLE, IN Value3 DOUBLE, IN [Delete] INT)
+BEGIN
+  DECLARE nextcode INT;
+  IF COALESCE(ItemID, 0) = 0 THEN
+    IF COALESCE([Delete], 0) = 0 THEN
+      SELECT COALESCE(MAX(p.ProductCode), 0) + 1 INTO nextcode FROM CW_Products p WHERE p.UserID = UserID;
+      INSERT INTO CW_Products (UserID, ProductCode, Product, ProductType, NPercent, PPercent, KPercent, Updated)
+        VALUES (UserID, nextcode, ItemName, 2, Value1, Value2, Value3, NOW());
+    END IF;
+  ELSE
+    UPDATE CW_Products SET Product = ItemName, NPercent = Value1, PPercent = Value2, KPercent = Value3,
+      RecordStatus = IF([Delete] = 1, 201, CW_Products.RecordStatus), Updated = NOW()
+    WHERE CW_Products.UserID = UserID AND CW_Products.ProductCode = ItemID;
+  END IF;
+END//
 
 CREATE PROCEDURE SP_FDS_ListWaterSources(IN UserID INT)
 BEGIN SELECT i.ItemID, i.ItemName AS WaterSource FROM FDS_ListItems i
@@ -94,10 +108,10 @@ BEGIN SELECT i.ItemID, i.ItemName AS Destination, i.ItemCode AS Code FROM FDS_Li
 CREATE PROCEDURE SP_FDS_ListSaveDestination(IN UserID INT, IN ItemID INT, IN ItemName VARCHAR(100), IN ItemCode VARCHAR(50), IN [Delete] INT)
 BEGIN CALL SP_FDS_SaveListItem(10, UserID, ItemID, ItemName, ItemCode, NULL, NULL, NULL, [Delete]); END//
 
-CREATE PROCEDURE SP_FDS_ListSprayUnits(IN UserID INT)
+CREATE PROCEDURE SP_FDS_ListRateUnits(IN UserID INT)
 BEGIN SELECT i.ItemID, i.ItemName AS RateUnit FROM FDS_ListItems i
   WHERE i.ListID = 11 AND i.UserID = UserID AND i.RecordStatus < 201 ORDER BY i.ItemName; END//
-CREATE PROCEDURE SP_FDS_ListSaveSprayUnit(IN UserID INT, IN ItemID INT, IN ItemName VARCHAR(100), IN [Delete] INT)
+CREATE PROCEDURE SP_FDS_ListSaveRateUnit(IN UserID INT, IN ItemID INT, IN ItemName VARCHAR(100), IN [Delete] INT)
 BEGIN CALL SP_FDS_SaveListItem(11, UserID, ItemID, ItemName, NULL, NULL, NULL, NULL, [Delete]); END//
 
 CREATE PROCEDURE SP_FDS_ListFarmGroups(IN UserID INT)
@@ -289,124 +303,139 @@ DELIMITER ;
 DELIMITER //
 
 -- ---------------------------------------------------------------- frmFDS tabs: load and save a week
--- Load: the grower's rows dated in the week, for one crop or all (CropCode 0). Save: one call per
--- grid row; ID 0/NULL inserts, Delete = 1 marks the row deleted (RecordStatus 201).
+-- The tabs are the recording tables (CW_FertAps, CW_FieldWork, ...), so FDS rows show in the DMS field history.
+-- Load: the grower's rows dated in the week, for one crop or all (CropCode 0). Save: one call per grid row;
+-- ID 0/NULL inserts, Delete = 1 marks the row deleted (RecordStatus 201). FieldName is the PMFieldCroppingID.
 
 CREATE PROCEDURE SP_FDS_LoadFertiliserApplications(IN Grower INT, IN DateFrom DATETIME, IN DateTo DATETIME, IN CropCode INT)
 BEGIN
-  SELECT a.AppID, a.PMFieldCroppingID AS FieldName, a.ApDate, a.ApArea, a.FertiliserID AS Fertiliser, a.ApRate,
-    a.OperatorID AS Operator, a.Notes
-  FROM FDS_FertiliserApps a INNER JOIN FDS_Croppings c ON c.PMFieldCroppingID = a.PMFieldCroppingID
+  SELECT a.PMFertApID, c.PMFieldCroppingID AS FieldName, a.ApDate, a.ApArea, a.ProductCode AS Fertiliser, a.ApRate, a.Unit,
+    a.OpName AS Operator
+  FROM CW_FertAps a INNER JOIN FDS_Croppings c ON c.UserID = a.UserID AND c.FieldCroppingID = a.FieldCroppingID
   WHERE c.PMFarmerID = Grower AND a.ApDate BETWEEN DateFrom AND DateTo AND (COALESCE(CropCode, 0) = 0 OR c.CropCode = CropCode)
-    AND a.RecordStatus < 201 ORDER BY a.ApDate, a.AppID;
+    AND a.RecordStatus < 201 ORDER BY a.ApDate, a.PMFertApID;
 END//
-CREATE PROCEDURE SP_FDS_SaveFertiliserApplications(IN UserID INT, IN RecordID INT, IN AppID INT, IN FieldName INT,
-  IN ApDate DATETIME, IN ApArea FLOAT, IN Fertiliser INT, IN ApRate FLOAT, IN Operator INT, IN Notes VARCHAR(255), IN [Delete] INT)
+CREATE PROCEDURE SP_FDS_SaveFertiliserApplications(IN UserID INT, IN RecordID INT, IN PMFertApID INT, IN FieldName INT,
+  IN ApDate DATETIME, IN ApArea DOUBLE, IN Fertiliser INT, IN ApRate DOUBLE, IN Unit VARCHAR(20), IN Operator VARCHAR(100), IN [Delete] INT)
 BEGIN
-  IF COALESCE(AppID, 0) = 0 THEN
+  DECLARE uid, fcid INT;
+  SELECT fc.UserID, fc.FieldCroppingID INTO uid, fcid FROM CW_FieldCropping fc WHERE fc.PMFieldCroppingID = FieldName;
+  IF COALESCE(PMFertApID, 0) = 0 THEN
     IF COALESCE([Delete], 0) = 0 THEN
-      INSERT INTO FDS_FertiliserApps (RecordID, UserID, PMFieldCroppingID, ApDate, ApArea, FertiliserID, ApRate, OperatorID, Notes, Updated)
-        VALUES (RecordID, UserID, FieldName, ApDate, ApArea, Fertiliser, ApRate, Operator, Notes, NOW());
+      INSERT INTO CW_FertAps (UserID, FieldCroppingID, ApDate, ApEndDate, ApArea, ProductCode, ApRate, Unit, OpName, RecordID, Updated)
+        VALUES (uid, fcid, ApDate, ApDate, ApArea, Fertiliser, ApRate, Unit, Operator, RecordID, NOW());
     END IF;
   ELSE
-    UPDATE FDS_FertiliserApps SET RecordID = RecordID, PMFieldCroppingID = FieldName, ApDate = ApDate, ApArea = ApArea,
-      FertiliserID = Fertiliser, ApRate = ApRate, OperatorID = Operator, Notes = Notes,
-      RecordStatus = IF([Delete] = 1, 201, FDS_FertiliserApps.RecordStatus), Updated = NOW()
-    WHERE FDS_FertiliserApps.AppID = AppID;
+    UPDATE CW_FertAps a SET a.UserID = uid, a.FieldCroppingID = fcid, a.ApDate = ApDate, a.ApEndDate = ApDate, a.ApArea = ApArea,
+      a.ProductCode = Fertiliser, a.ApRate = ApRate, a.Unit = Unit, a.OpName = Operator, a.RecordID = RecordID,
+      a.RecordStatus = IF([Delete] = 1, 201, a.RecordStatus), a.Updated = NOW()
+    WHERE a.PMFertApID = PMFertApID;
   END IF;
 END//
 
 CREATE PROCEDURE SP_FDS_LoadFieldWork(IN Grower INT, IN DateFrom DATETIME, IN DateTo DATETIME, IN CropCode INT)
 BEGIN
-  SELECT w.WorkID, w.PMFieldCroppingID AS FieldName, w.ApDate, w.ApArea, w.WorkTypeID AS WorkType, w.MachineID AS MakeModel,
-    w.OperatorID AS Operator, w.Hours, w.Comments
-  FROM FDS_FieldWork w INNER JOIN FDS_Croppings c ON c.PMFieldCroppingID = w.PMFieldCroppingID
+  SELECT w.PMFieldWorkID, c.PMFieldCroppingID AS FieldName, w.ApDate, w.ApArea, w.CostType AS WorkType, w.MakeModel,
+    w.OpName AS Operator, w.Comments
+  FROM CW_FieldWork w INNER JOIN FDS_Croppings c ON c.UserID = w.UserID AND c.FieldCroppingID = w.FieldCroppingID
   WHERE c.PMFarmerID = Grower AND w.ApDate BETWEEN DateFrom AND DateTo AND (COALESCE(CropCode, 0) = 0 OR c.CropCode = CropCode)
-    AND w.RecordStatus < 201 ORDER BY w.ApDate, w.WorkID;
+    AND w.RecordStatus < 201 ORDER BY w.ApDate, w.PMFieldWorkID;
 END//
-CREATE PROCEDURE SP_FDS_SaveFieldWork(IN UserID INT, IN RecordID INT, IN WorkID INT, IN FieldName INT, IN ApDate DATETIME,
-  IN ApArea FLOAT, IN WorkType INT, IN MakeModel INT, IN Operator INT, IN Hours FLOAT, IN Comments VARCHAR(255), IN [Delete] INT)
+CREATE PROCEDURE SP_FDS_SaveFieldWork(IN UserID INT, IN RecordID INT, IN PMFieldWorkID INT, IN FieldName INT, IN ApDate DATETIME,
+  IN ApArea DOUBLE, IN WorkType VARCHAR(100), IN MakeModel VARCHAR(100), IN Operator VARCHAR(100), IN Comments VARCHAR(1000), IN [Delete] INT)
 BEGIN
-  IF COALESCE(WorkID, 0) = 0 THEN
+  DECLARE uid, fcid INT;
+  SELECT fc.UserID, fc.FieldCroppingID INTO uid, fcid FROM CW_FieldCropping fc WHERE fc.PMFieldCroppingID = FieldName;
+  IF COALESCE(PMFieldWorkID, 0) = 0 THEN
     IF COALESCE([Delete], 0) = 0 THEN
-      INSERT INTO FDS_FieldWork (RecordID, UserID, PMFieldCroppingID, ApDate, ApArea, WorkTypeID, MachineID, OperatorID, Hours, Comments, Updated)
-        VALUES (RecordID, UserID, FieldName, ApDate, ApArea, WorkType, MakeModel, Operator, Hours, Comments, NOW());
+      INSERT INTO CW_FieldWork (UserID, FieldCroppingID, ApDate, ApArea, OpName, CostType, MakeModel, Comments, RecordID, Updated)
+        VALUES (uid, fcid, ApDate, ApArea, Operator, WorkType, MakeModel, Comments, RecordID, NOW());
     END IF;
   ELSE
-    UPDATE FDS_FieldWork SET RecordID = RecordID, PMFieldCroppingID = FieldName, ApDate = ApDate, ApArea = ApArea,
-      WorkTypeID = WorkType, MachineID = MakeModel, OperatorID = Operator, Hours = Hours, Comments = Comments,
-      RecordStatus = IF([Delete] = 1, 201, FDS_FieldWork.RecordStatus), Updated = NOW()
-    WHERE FDS_FieldWork.WorkID = WorkID;
+    UPDATE CW_FieldWork w SET w.UserID = uid, w.FieldCroppingID = fcid, w.ApDate = ApDate, w.ApArea = ApArea, w.OpName = Operator,
+      w.CostType = WorkType, w.MakeModel = MakeModel, w.Comments = Comments, w.RecordID = RecordID,
+      w.RecordStatus = IF([Delete] = 1, 201, w.RecordStatus), w.Updated = NOW()
+    WHERE w.PMFieldWorkID = PMFieldWorkID;
   END IF;
 END//
 
+-- Irrigation: the day, and start and end times on that day (ApDate and ApEndDate of the record).
 CREATE PROCEDURE SP_FDS_LoadIrrigation(IN Grower INT, IN DateFrom DATETIME, IN DateTo DATETIME, IN CropCode INT)
 BEGIN
-  SELECT r.IrrigationID, r.PMFieldCroppingID AS FieldName, r.ApDate, r.StartTime, r.Hours, r.WaterSourceID AS WaterSource,
-    r.MethodID AS Method, r.Quantity, r.Notes
-  FROM FDS_Irrigation r INNER JOIN FDS_Croppings c ON c.PMFieldCroppingID = r.PMFieldCroppingID
+  SELECT r.PMIrrigationID, c.PMFieldCroppingID AS FieldName, TIMESTAMP(DATE(r.ApDate)) AS ApDate, r.ApDate AS StartTime,
+    r.ApEndDate AS EndTime, r.ApArea, r.WaterSource, r.Method, r.Quantity, r.Notes
+  FROM CW_Irrigation r INNER JOIN FDS_Croppings c ON c.UserID = r.UserID AND c.FieldCroppingID = r.FieldCroppingID
   WHERE c.PMFarmerID = Grower AND r.ApDate BETWEEN DateFrom AND DateTo AND (COALESCE(CropCode, 0) = 0 OR c.CropCode = CropCode)
-    AND r.RecordStatus < 201 ORDER BY r.ApDate, r.IrrigationID;
+    AND r.RecordStatus < 201 ORDER BY r.ApDate, r.PMIrrigationID;
 END//
-CREATE PROCEDURE SP_FDS_SaveIrrigation(IN UserID INT, IN RecordID INT, IN IrrigationID INT, IN FieldName INT, IN ApDate DATETIME,
-  IN StartTime DATETIME, IN Hours FLOAT, IN WaterSource INT, IN Method INT, IN Quantity FLOAT, IN Notes VARCHAR(255), IN [Delete] INT)
+CREATE PROCEDURE SP_FDS_SaveIrrigation(IN UserID INT, IN RecordID INT, IN PMIrrigationID INT, IN FieldName INT, IN ApDate DATETIME,
+  IN StartTime DATETIME, IN EndTime DATETIME, IN ApArea DOUBLE, IN WaterSource VARCHAR(100), IN Method VARCHAR(100),
+  IN Quantity DOUBLE, IN Notes VARCHAR(1000), IN [Delete] INT)
 BEGIN
-  IF COALESCE(IrrigationID, 0) = 0 THEN
+  DECLARE uid, fcid INT;
+  DECLARE st, en DATETIME;
+  SELECT fc.UserID, fc.FieldCroppingID INTO uid, fcid FROM CW_FieldCropping fc WHERE fc.PMFieldCroppingID = FieldName;
+  SET st = TIMESTAMP(DATE(ApDate), COALESCE(TIME(StartTime), '00:00')), en = TIMESTAMP(DATE(ApDate), TIME(EndTime));
+  IF COALESCE(PMIrrigationID, 0) = 0 THEN
     IF COALESCE([Delete], 0) = 0 THEN
-      INSERT INTO FDS_Irrigation (RecordID, UserID, PMFieldCroppingID, ApDate, StartTime, Hours, WaterSourceID, MethodID, Quantity, Notes, Updated)
-        VALUES (RecordID, UserID, FieldName, ApDate, StartTime, Hours, WaterSource, Method, Quantity, Notes, NOW());
+      INSERT INTO CW_Irrigation (UserID, FieldCroppingID, ApDate, ApEndDate, WaterSource, ApArea, Method, Quantity, Unit, Notes, RecordID, Updated)
+        VALUES (uid, fcid, st, en, WaterSource, ApArea, Method, Quantity, 'mm', Notes, RecordID, NOW());
     END IF;
   ELSE
-    UPDATE FDS_Irrigation SET RecordID = RecordID, PMFieldCroppingID = FieldName, ApDate = ApDate, StartTime = StartTime,
-      Hours = Hours, WaterSourceID = WaterSource, MethodID = Method, Quantity = Quantity, Notes = Notes,
-      RecordStatus = IF([Delete] = 1, 201, FDS_Irrigation.RecordStatus), Updated = NOW()
-    WHERE FDS_Irrigation.IrrigationID = IrrigationID;
+    UPDATE CW_Irrigation r SET r.UserID = uid, r.FieldCroppingID = fcid, r.ApDate = st, r.ApEndDate = en, r.WaterSource = WaterSource,
+      r.ApArea = ApArea, r.Method = Method, r.Quantity = Quantity, r.Notes = Notes, r.RecordID = RecordID,
+      r.RecordStatus = IF([Delete] = 1, 201, r.RecordStatus), r.Updated = NOW()
+    WHERE r.PMIrrigationID = PMIrrigationID;
   END IF;
 END//
 
 CREATE PROCEDURE SP_FDS_LoadHarvest(IN Grower INT, IN DateFrom DATETIME, IN DateTo DATETIME, IN CropCode INT)
 BEGIN
-  SELECT h.HarvestID, h.PMFieldCroppingID AS FieldName, h.ApDate, h.ApArea, h.Quantity, h.HarvestUnitID AS HarvestUnit,
-    h.GradeID AS Grade, h.Notes
-  FROM FDS_Harvest h INNER JOIN FDS_Croppings c ON c.PMFieldCroppingID = h.PMFieldCroppingID
-  WHERE c.PMFarmerID = Grower AND h.ApDate BETWEEN DateFrom AND DateTo AND (COALESCE(CropCode, 0) = 0 OR c.CropCode = CropCode)
-    AND h.RecordStatus < 201 ORDER BY h.ApDate, h.HarvestID;
+  SELECT h.PMHarvestID, c.PMFieldCroppingID AS FieldName, h.HarvestStart AS ApDate, h.AreaHarvested AS ApArea,
+    h.HarvestTotal AS Quantity, h.HarvestUnit, h.HarvestName AS Grade
+  FROM CW_Harvests h INNER JOIN FDS_Croppings c ON c.UserID = h.UserID AND c.FieldCroppingID = h.FieldCroppingID
+  WHERE c.PMFarmerID = Grower AND h.HarvestStart BETWEEN DateFrom AND DateTo AND (COALESCE(CropCode, 0) = 0 OR c.CropCode = CropCode)
+    AND h.RecordStatus < 201 ORDER BY h.HarvestStart, h.PMHarvestID;
 END//
-CREATE PROCEDURE SP_FDS_SaveHarvest(IN UserID INT, IN RecordID INT, IN HarvestID INT, IN FieldName INT, IN ApDate DATETIME,
-  IN ApArea FLOAT, IN Quantity FLOAT, IN HarvestUnit INT, IN Grade INT, IN Notes VARCHAR(255), IN [Delete] INT)
+CREATE PROCEDURE SP_FDS_SaveHarvest(IN UserID INT, IN RecordID INT, IN PMHarvestID INT, IN FieldName INT, IN ApDate DATETIME,
+  IN ApArea DOUBLE, IN Quantity DOUBLE, IN HarvestUnit VARCHAR(20), IN Grade VARCHAR(100), IN [Delete] INT)
 BEGIN
-  IF COALESCE(HarvestID, 0) = 0 THEN
+  DECLARE uid, fcid INT;
+  SELECT fc.UserID, fc.FieldCroppingID INTO uid, fcid FROM CW_FieldCropping fc WHERE fc.PMFieldCroppingID = FieldName;
+  IF COALESCE(PMHarvestID, 0) = 0 THEN
     IF COALESCE([Delete], 0) = 0 THEN
-      INSERT INTO FDS_Harvest (RecordID, UserID, PMFieldCroppingID, ApDate, ApArea, Quantity, HarvestUnitID, GradeID, Notes, Updated)
-        VALUES (RecordID, UserID, FieldName, ApDate, ApArea, Quantity, HarvestUnit, Grade, Notes, NOW());
+      INSERT INTO CW_Harvests (UserID, FieldCroppingID, HarvestStart, HarvestEnd, AreaHarvested, HarvestName, HarvestTotal, HarvestUnit, RecordID, Updated)
+        VALUES (uid, fcid, ApDate, ApDate, ApArea, Grade, Quantity, HarvestUnit, RecordID, NOW());
     END IF;
   ELSE
-    UPDATE FDS_Harvest SET RecordID = RecordID, PMFieldCroppingID = FieldName, ApDate = ApDate, ApArea = ApArea,
-      Quantity = Quantity, HarvestUnitID = HarvestUnit, GradeID = Grade, Notes = Notes,
-      RecordStatus = IF([Delete] = 1, 201, FDS_Harvest.RecordStatus), Updated = NOW()
-    WHERE FDS_Harvest.HarvestID = HarvestID;
+    UPDATE CW_Harvests h SET h.UserID = uid, h.FieldCroppingID = fcid, h.HarvestStart = ApDate, h.HarvestEnd = ApDate,
+      h.AreaHarvested = ApArea, h.HarvestName = Grade, h.HarvestTotal = Quantity, h.HarvestUnit = HarvestUnit, h.RecordID = RecordID,
+      h.RecordStatus = IF([Delete] = 1, 201, h.RecordStatus), h.Updated = NOW()
+    WHERE h.PMHarvestID = PMHarvestID;
   END IF;
 END//
 
 CREATE PROCEDURE SP_FDS_LoadObservations(IN Grower INT, IN DateFrom DATETIME, IN DateTo DATETIME, IN CropCode INT)
 BEGIN
-  SELECT o.ObsID, o.PMFieldCroppingID AS FieldName, o.ApDate, o.PestID AS PestProblem, o.Score, o.Notes
-  FROM FDS_Observations o INNER JOIN FDS_Croppings c ON c.PMFieldCroppingID = o.PMFieldCroppingID
-  WHERE c.PMFarmerID = Grower AND o.ApDate BETWEEN DateFrom AND DateTo AND (COALESCE(CropCode, 0) = 0 OR c.CropCode = CropCode)
-    AND o.RecordStatus < 201 ORDER BY o.ApDate, o.ObsID;
+  SELECT o.PMObservationID, c.PMFieldCroppingID AS FieldName, o.ObsDate AS ApDate, o.PestProblem, o.Score, o.Inspection AS Notes
+  FROM CW_Observations o INNER JOIN FDS_Croppings c ON c.UserID = o.UserID AND c.FieldCroppingID = o.FieldCroppingID
+  WHERE c.PMFarmerID = Grower AND o.ObsDate BETWEEN DateFrom AND DateTo AND (COALESCE(CropCode, 0) = 0 OR c.CropCode = CropCode)
+    AND o.RecordStatus < 201 ORDER BY o.ObsDate, o.PMObservationID;
 END//
-CREATE PROCEDURE SP_FDS_SaveObservations(IN UserID INT, IN RecordID INT, IN ObsID INT, IN FieldName INT, IN ApDate DATETIME,
-  IN PestProblem INT, IN Score INT, IN Notes VARCHAR(255), IN [Delete] INT)
+CREATE PROCEDURE SP_FDS_SaveObservations(IN UserID INT, IN RecordID INT, IN PMObservationID INT, IN FieldName INT, IN ApDate DATETIME,
+  IN PestProblem VARCHAR(100), IN Score INT, IN Notes VARCHAR(1000), IN [Delete] INT)
 BEGIN
-  IF COALESCE(ObsID, 0) = 0 THEN
+  DECLARE uid, fcid INT;
+  SELECT fc.UserID, fc.FieldCroppingID INTO uid, fcid FROM CW_FieldCropping fc WHERE fc.PMFieldCroppingID = FieldName;
+  IF COALESCE(PMObservationID, 0) = 0 THEN
     IF COALESCE([Delete], 0) = 0 THEN
-      INSERT INTO FDS_Observations (RecordID, UserID, PMFieldCroppingID, ApDate, PestID, Score, Notes, Updated)
-        VALUES (RecordID, UserID, FieldName, ApDate, PestProblem, Score, Notes, NOW());
+      INSERT INTO CW_Observations (UserID, FieldCroppingID, ObsDate, PestProblem, Score, Inspection, RecordID, Updated)
+        VALUES (uid, fcid, ApDate, PestProblem, Score, Notes, RecordID, NOW());
     END IF;
   ELSE
-    UPDATE FDS_Observations SET RecordID = RecordID, PMFieldCroppingID = FieldName, ApDate = ApDate, PestID = PestProblem,
-      Score = Score, Notes = Notes, RecordStatus = IF([Delete] = 1, 201, FDS_Observations.RecordStatus), Updated = NOW()
-    WHERE FDS_Observations.ObsID = ObsID;
+    UPDATE CW_Observations o SET o.UserID = uid, o.FieldCroppingID = fcid, o.ObsDate = ApDate, o.PestProblem = PestProblem,
+      o.Score = Score, o.Inspection = Notes, o.RecordID = RecordID, o.RecordStatus = IF([Delete] = 1, 201, o.RecordStatus), o.Updated = NOW()
+    WHERE o.PMObservationID = PMObservationID;
   END IF;
 END//
 
@@ -456,7 +485,7 @@ END//
 -- Saves a field of the farm (PMFieldID 0 = new) and returns its PMFieldID. A crop that differs from
 -- the field's latest cropping starts a new cropping.
 CREATE PROCEDURE SP_FDS_ADMIN_SaveField(IN PMFarmerID INT, IN UserID INT, IN PMFieldID INT, IN FieldName VARCHAR(100),
-  IN RefNo VARCHAR(30), IN FieldBlock VARCHAR(50), IN Area FLOAT, IN Crop INT)
+  IN RefNo VARCHAR(30), IN FieldBlock VARCHAR(50), IN Area DOUBLE, IN Crop INT)
 BEGIN
   DECLARE id INT DEFAULT PMFieldID;
   DECLARE uid, fid, fieldid, lastcrop, nextid INT;
@@ -498,20 +527,20 @@ END//
 
 -- New sprays start at RecordStatus 1; the audit then sets 2 (ready) or 201 (warning not accepted).
 CREATE PROCEDURE SP_FDS_SaveChemicalApplications(IN UserID INT, IN RecordID INT, IN PMApplicationID INT, IN FieldName INT,
-  IN ApDate DATETIME, IN ApArea FLOAT, IN Product INT, IN ApRate FLOAT, IN RateUnit VARCHAR(20), IN WaterVolume FLOAT,
-  IN Operator VARCHAR(100), IN Notes VARCHAR(255), IN [Delete] INT)
+  IN ApDate DATETIME, IN ApArea DOUBLE, IN Product INT, IN ApRate DOUBLE, IN RateUnit VARCHAR(20), IN WaterVolume DOUBLE,
+  IN Operator VARCHAR(100), IN Notes VARCHAR(1000), IN [Delete] INT)
 BEGIN
   DECLARE uid, fcid INT;
   SELECT fc.UserID, fc.FieldCroppingID INTO uid, fcid FROM CW_FieldCropping fc WHERE fc.PMFieldCroppingID = FieldName;
   IF COALESCE(PMApplicationID, 0) = 0 THEN
     IF COALESCE([Delete], 0) = 0 THEN
-      INSERT INTO CW_RecAps (UserID, FieldCroppingID, ApDate, ApEndDate, ApArea, ProductCode, ApRate, RateUnit, WaterVolume, OpName, Notes, RecordStatus, Updated)
-        VALUES (uid, fcid, ApDate, ApDate, ApArea, Product, ApRate, RateUnit, WaterVolume, Operator, Notes, 1, NOW());
+      INSERT INTO CW_RecAps (UserID, FieldCroppingID, ApDate, ApEndDate, ApArea, ProductCode, ApRate, RateUnit, WaterVolume, OpName, Notes, RecordID, RecordStatus, Updated)
+        VALUES (uid, fcid, ApDate, ApDate, ApArea, Product, ApRate, RateUnit, WaterVolume, Operator, Notes, RecordID, 1, NOW());
     END IF;
   ELSE
     UPDATE CW_RecAps r SET r.UserID = uid, r.FieldCroppingID = fcid, r.ApDate = ApDate, r.ApEndDate = ApDate, r.ApArea = ApArea,
       r.ProductCode = Product, r.ApRate = ApRate, r.RateUnit = RateUnit, r.WaterVolume = WaterVolume, r.OpName = Operator,
-      r.Notes = Notes, r.RecordStatus = IF([Delete] = 1, 201, r.RecordStatus), r.Updated = NOW()
+      r.Notes = Notes, r.RecordID = RecordID, r.RecordStatus = IF([Delete] = 1, 201, r.RecordStatus), r.Updated = NOW()
     WHERE r.PMApplicationID = PMApplicationID;
   END IF;
 END//

@@ -498,7 +498,8 @@ Public Class frmUserAdmin
             If UserID = 0 Then dsUsers.Tables("PM_Users").Rows.Add(dRow)
             ' Finally update the changes and refresh combo and current recordset
             daUsers.Update(dsUsers, "PM_Users")
-            MessageBox.Show(PMClassLib.SystemGlobals.myCaptions.ReadCaption(8), MyApp, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            dsUsers.Clear() : daUsers.Fill(dsUsers, "PM_Users") ' the recordset again, with the UserID the database gave a new user
+            MessageBox.Show(PMClassLib.SystemGlobals.myCaptions.ReadCaption("MSG_0019"), MyApp, MessageBoxButtons.OK, MessageBoxIcon.Information) ' the saved message, not caption 8 (user name missing)
             ' Reloading the combo selects index 0 again, which clears the form for a new entry.
             FillUserCombo()
         Catch exSQL As SqlClient.SqlException

@@ -78,6 +78,7 @@ Namespace C1.Win.C1FlexGrid
             AddHandler dgv.CellClick, AddressOf Dgv_CellClick
             AddHandler dgv.ColumnHeaderMouseClick, AddressOf Dgv_HeaderClick
             AddHandler dgv.ColumnDisplayIndexChanged, AddressOf Dgv_ColumnDragged
+            AddHandler dgv.ColumnWidthChanged, Sub(s, e) If Not _syncing AndAlso e.Column.Index < Cols.Count Then Cols(e.Column.Index).Width = e.Column.Width
             AddHandler dgv.KeyDown, AddressOf Dgv_KeyDown
             AddHandler dgv.KeyPress, Sub(s, e) If Not Char.IsControl(e.KeyChar) Then StartEdit(e.KeyChar.ToString()) : e.Handled = True
             AddHandler dgv.KeyUp, Sub(s, e) OnKeyUp(e)
@@ -85,6 +86,7 @@ Namespace C1.Win.C1FlexGrid
             AddHandler dgv.DoubleClick, Sub(s, e) OnDoubleClick(e)
             AddHandler dgv.MouseClick, Sub(s, e) OnMouseClick(e)
             Controls.Add(dgv)
+            TabStop = False
             Cols.Count = 10 : Cols.Fixed = 1
             Rows.Count = 1 : Rows.Fixed = 1
         End Sub
@@ -282,10 +284,18 @@ Namespace C1.Win.C1FlexGrid
         End Sub
         ''' <summary>Width of the widest text of the column.</summary>
         Public Sub AutoSizeCol(col As Integer, Optional extraSpace As Integer = 0)
-            Dim w As Integer = 20
+            ' measures the header texts and the longest texts of the other rows
+            Dim w As Integer = 20, texts As New List(Of String), maxLen As Integer
             For r As Integer = 0 To Rows.Count - 1
-                Dim f As Font = If(r < Rows.Fixed AndAlso Styles.Fixed.Font IsNot Nothing, Styles.Fixed.Font, Font)
-                w = Math.Max(w, TextRenderer.MeasureText(GetDataDisplay(r, col), f).Width + 8)
+                Dim s As String = GetDataDisplay(r, col)
+                If r < Rows.Fixed Then
+                    w = Math.Max(w, TextRenderer.MeasureText(s, If(Styles.Fixed.Font, Font)).Width + 8)
+                ElseIf s.Length >= maxLen - 2 Then
+                    texts.Add(s) : maxLen = Math.Max(maxLen, s.Length)
+                End If
+            Next
+            For Each s As String In texts
+                If s.Length >= maxLen - 2 Then w = Math.Max(w, TextRenderer.MeasureText(s, Font).Width + 8)
             Next
             Cols(col).Width = w + extraSpace
             Changed()
@@ -419,7 +429,11 @@ Namespace C1.Win.C1FlexGrid
                 Rows.Renum() : Cols.Renum()
                 If _row >= Rows.Count OrElse (_row < Rows.Fixed AndAlso Rows.Count > Rows.Fixed AndAlso _row < 0) Then _row = If(Rows.Count > Rows.Fixed, Rows.Fixed, -1)
                 If _col >= Cols.Count OrElse (_col < 0 AndAlso Cols.Count > Cols.Fixed) Then _col = If(Cols.Count > Cols.Fixed, Cols.Fixed, -1)
-                dgv.RowCount = 0
+                Dim top As Integer = dgv.FirstDisplayedScrollingRowIndex, same As Boolean = dgv.ColumnCount = Cols.Count
+                For i As Integer = 0 To Math.Min(Cols.Count, dgv.ColumnCount) - 1
+                    same = same AndAlso (TypeOf dgv.Columns(i) Is DataGridViewCheckBoxColumn) = (Cols(i).DataType Is GetType(Boolean))
+                Next
+                If Not same Then dgv.RowCount = 0
                 Do While dgv.ColumnCount > Cols.Count
                     dgv.Columns.RemoveAt(dgv.ColumnCount - 1)
                 Loop
@@ -458,7 +472,8 @@ Namespace C1.Win.C1FlexGrid
                 If Not Styles.EmptyArea.BackColor.IsEmpty Then dgv.BackgroundColor = Styles.EmptyArea.BackColor
                 If Not Styles.Highlight.BackColor.IsEmpty Then dgv.DefaultCellStyle.SelectionBackColor = Styles.Highlight.BackColor
                 If Not Styles.Focus.BackColor.IsEmpty AndAlso SelectionMode = SelectionModeEnum.Row Then dgv.DefaultCellStyle.SelectionBackColor = Styles.Focus.BackColor
-                dgv.RowCount = vis.Count
+                If dgv.ColumnCount > 0 Then dgv.RowCount = vis.Count
+                If top > 0 AndAlso top < vis.Count Then dgv.FirstDisplayedScrollingRowIndex = top
                 ShowCurrent()
             Finally
                 _syncing = False
@@ -503,6 +518,7 @@ Namespace C1.Win.C1FlexGrid
             Dim r As Integer = ModelRow(e.RowIndex)
             If r < 0 OrElse e.ColumnIndex >= Cols.Count Then Return
             Dim rw As Row = Rows(r), st As CellStyle = Nothing
+            Apply(e.CellStyle, Styles.Normal)
             If e.RowIndex Mod 2 = 1 Then Apply(e.CellStyle, Styles.Alternate)
             If r < Rows.Fixed OrElse e.ColumnIndex < Cols.Fixed Then
                 Apply(e.CellStyle, Styles.Fixed)
@@ -549,15 +565,20 @@ Namespace C1.Win.C1FlexGrid
         Private Sub Dgv_ColumnDragged(sender As Object, e As DataGridViewColumnEventArgs)
             If _syncing OrElse _posted Then Return
             _posted = True
-            BeginInvoke(New MethodInvoker(Sub()
-                                              Dim moved As Column = Cols(e.Column.Index), order As New List(Of Column)(Cols.L)
-                                              order.Sort(Function(a, b) dgv.Columns(a.Index).DisplayIndex - dgv.Columns(b.Index).DisplayIndex)
-                                              Cols.L.Clear() : Cols.L.AddRange(order)
-                                              Cols.Frozen = Cols.Frozen
-                                              _posted = False
-                                              RefreshView()
-                                              RaiseEvent AfterDragColumn(Me, New DragRowColEventArgs(moved.Index, moved.Index))
-                                          End Sub))
+            BeginInvoke(New MethodInvoker(AddressOf ApplyColumnOrder))
+        End Sub
+        ''' <summary>After the user dragged a column: the model takes the order shown.</summary>
+        Private Sub ApplyColumnOrder()
+            Dim order As New List(Of Column)(Cols.L), moved As Column = Nothing
+            order.Sort(Function(a, b) dgv.Columns(a.Index).DisplayIndex - dgv.Columns(b.Index).DisplayIndex)
+            For i As Integer = 0 To order.Count - 1
+                If moved Is Nothing AndAlso order(i) IsNot Cols.L(i) Then moved = order(i)
+            Next
+            Cols.L.Clear() : Cols.L.AddRange(order)
+            Cols.Frozen = Cols.Frozen
+            _posted = False
+            RefreshView()
+            If moved IsNot Nothing Then RaiseEvent AfterDragColumn(Me, New DragRowColEventArgs(moved.Index, moved.Index))
         End Sub
 #End Region
 
@@ -727,30 +748,13 @@ Namespace C1.Win.C1FlexGrid
 
         ''' <summary>Prints the visible cells (headers included) through WinForms printing.</summary>
         Public Function PrintGrid(docName As String, flags As PrintGridFlags) As Boolean
-            Dim t As List(Of String()) = Table(FileFlags.IncludeFixedCells Or FileFlags.AsDisplayed), nextLine As Integer = 0
-            Dim widths As New List(Of Integer)
+            prTable = Table(FileFlags.IncludeFixedCells Or FileFlags.AsDisplayed) : prFlags = flags : prWidths.Clear()
             For c As Integer = 0 To Cols.Count - 1
-                If Cols(c).Visible Then widths.Add(If(Cols(c).Width > 0, Cols(c).Width, _defWidth))
+                If Cols(c).Visible Then prWidths.Add(If(Cols(c).Width > 0, Cols(c).Width, _defWidth))
             Next
             Dim doc As New PrintDocument With {.DocumentName = docName}
-            AddHandler doc.BeginPrint, Sub() nextLine = 0
-            AddHandler doc.PrintPage, Sub(s, e)
-                                          Dim m As Rectangle = e.MarginBounds, total As Integer = 0, h As Integer = Font.Height + 4
-                                          For Each w As Integer In widths : total += w : Next
-                                          Dim sc As Single = If((flags And (PrintGridFlags.FitToPageWidth Or PrintGridFlags.FitToPage)) <> 0 AndAlso total > m.Width, CSng(m.Width / total), 1.0F)
-                                          e.Graphics.TranslateTransform(m.Left, m.Top) : e.Graphics.ScaleTransform(sc, sc)
-                                          Dim y As Integer = 0
-                                          Do While nextLine < t.Count AndAlso (y + h) * sc <= m.Height
-                                              Dim x As Integer = 0, line As String() = t(nextLine)
-                                              For c As Integer = 0 To Math.Min(line.Length, widths.Count) - 1
-                                                  e.Graphics.DrawRectangle(Pens.Gray, x, y, widths(c), h)
-                                                  e.Graphics.DrawString(line(c), If(nextLine < Rows.Fixed AndAlso Styles.Fixed.Font IsNot Nothing, Styles.Fixed.Font, Font), Brushes.Black, New RectangleF(x + 2, y + 2, widths(c) - 4, h - 2))
-                                                  x += widths(c)
-                                              Next
-                                              y += h : nextLine += 1
-                                          Loop
-                                          e.HasMorePages = nextLine < t.Count
-                                      End Sub
+            AddHandler doc.BeginPrint, Sub() prLine = 0
+            AddHandler doc.PrintPage, AddressOf PrintPage
             If (flags And PrintGridFlags.ShowPageSetupDialog) <> 0 Then
                 Dim ps As New PageSetupDialog With {.Document = doc}
                 If ps.ShowDialog() <> DialogResult.OK Then Return False
@@ -767,6 +771,23 @@ Namespace C1.Win.C1FlexGrid
             doc.Print()
             Return True
         End Function
+        Private prTable As List(Of String()), prWidths As New List(Of Integer), prLine As Integer, prFlags As PrintGridFlags
+        Private Sub PrintPage(sender As Object, e As PrintPageEventArgs)
+            Dim m As Rectangle = e.MarginBounds, total As Integer = 0, h As Integer = Font.Height + 4, y As Integer = 0
+            For Each w As Integer In prWidths : total += w : Next
+            Dim sc As Single = If((prFlags And (PrintGridFlags.FitToPageWidth Or PrintGridFlags.FitToPage)) <> 0 AndAlso total > m.Width, CSng(m.Width / total), 1.0F)
+            e.Graphics.TranslateTransform(m.Left, m.Top) : e.Graphics.ScaleTransform(sc, sc)
+            Do While prLine < prTable.Count AndAlso (y + h) * sc <= m.Height
+                Dim x As Integer = 0, line As String() = prTable(prLine)
+                For c As Integer = 0 To Math.Min(line.Length, prWidths.Count) - 1
+                    e.Graphics.DrawRectangle(Pens.Gray, x, y, prWidths(c), h)
+                    e.Graphics.DrawString(line(c), If(prLine < Rows.Fixed, If(Styles.Fixed.Font, Font), Font), Brushes.Black, New RectangleF(x + 2, y + 2, prWidths(c) - 4, h - 2))
+                    x += prWidths(c)
+                Next
+                y += h : prLine += 1
+            Loop
+            e.HasMorePages = prLine < prTable.Count
+        End Sub
 #End Region
     End Class
 End Namespace

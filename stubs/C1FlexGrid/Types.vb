@@ -168,6 +168,7 @@ Namespace C1.Win.C1FlexGrid
             For Each n As String In [Enum].GetNames(GetType(CellStyleEnum))
                 d(n) = New CellStyle(n)
             Next
+            Normal = d("Normal") : Alternate = d("Alternate") : Fixed = d("Fixed") : Highlight = d("Highlight") : Focus = d("Focus") : EmptyArea = d("EmptyArea")
         End Sub
         Public Function Add(name As String, Optional basedOn As String = Nothing) As CellStyle
             Dim s As New CellStyle(name), b As CellStyle = Item(basedOn)
@@ -187,36 +188,7 @@ Namespace C1.Win.C1FlexGrid
                 Return d(style.ToString())
             End Get
         End Property
-        Public ReadOnly Property Normal As CellStyle
-            Get
-                Return Item(CellStyleEnum.Normal)
-            End Get
-        End Property
-        Public ReadOnly Property Alternate As CellStyle
-            Get
-                Return Item(CellStyleEnum.Alternate)
-            End Get
-        End Property
-        Public ReadOnly Property Fixed As CellStyle
-            Get
-                Return Item(CellStyleEnum.Fixed)
-            End Get
-        End Property
-        Public ReadOnly Property Highlight As CellStyle
-            Get
-                Return Item(CellStyleEnum.Highlight)
-            End Get
-        End Property
-        Public ReadOnly Property Focus As CellStyle
-            Get
-                Return Item(CellStyleEnum.Focus)
-            End Get
-        End Property
-        Public ReadOnly Property EmptyArea As CellStyle
-            Get
-                Return Item(CellStyleEnum.EmptyArea)
-            End Get
-        End Property
+        Public ReadOnly Normal, Alternate, Fixed, Highlight, Focus, EmptyArea As CellStyle
     End Class
 
     ''' <summary>Key -> display text from a table (drop-down lists of a column).</summary>
@@ -381,6 +353,7 @@ Namespace C1.Win.C1FlexGrid
             Set(value As Integer)
                 If L.Count > 0 AndAlso L(L.Count - 1).isNewRow Then L.RemoveAt(L.Count - 1)
                 If value < L.Count Then L.RemoveRange(value, L.Count - value)
+                _fixed = Math.Min(_fixed, value)
                 Do While L.Count < value
                     L.Add(New Row(g))
                 Loop

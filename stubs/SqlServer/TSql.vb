@@ -12,12 +12,18 @@ Public Class TSql
     Private Shared ReadOnly TokRx As New Regex("\s+|--[^\n]*|/\*.*?\*/|N?'(?:[^']|'')*'|\[[^\]]*\]|""[^""]*""|`[^`]*`|[@#]*[A-Za-z_][\w@#$]*|\d+(?:\.\d*)?(?:[eE][-+]?\d+)?|\.\d+|.", RegexOptions.Singleline)
     Private Shared ReadOnly Reserved As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase) From
         {"ON", "WHERE", "INNER", "LEFT", "RIGHT", "FULL", "OUTER", "CROSS", "JOIN", "ORDER", "GROUP", "HAVING", "UNION", "LIMIT", "AS", "FROM", "SET", "AND", "OR", "WITH"}
+    ' "IF EXISTS (SELECT * FROM dbo.sysobjects WHERE id = object_id(N'x') AND OBJECTPROPERTY(id, N'IsUserTable') = 1) DROP TABLE x"
+    ' -> "DROP TABLE IF EXISTS x;"; in CREATE TABLE the types MariaDB lacks: (small)money, uniqueidentifier, image, n/varchar(1000+).
+    Private Shared ReadOnly DropRx As New Regex("\bIF\s+EXISTS\s*\(\s*SELECT\s+\*\s+FROM\s+(?:\[?dbo\]?\.)?\[?sysobjects\]?\s+WHERE\s+id\s*=\s*object_id\s*\(\s*N?'[^']*'\s*\)\s+AND\s+OBJECTPROPERTY\s*\(\s*id\s*,\s*N?'IsUserTable'\s*\)\s*=\s*1\s*\)\s*DROP\s+TABLE\s+((?:\[[^\]]*\]|\w+)(?:\.(?:\[[^\]]*\]|\w+))?)", RegexOptions.IgnoreCase)
+    Private Shared ReadOnly TypeRx As New Regex("(?<=\bCREATE\s+TABLE\b[^;]*[\s\]])(?:(?:small)?money|uniqueidentifier|image|n?varchar\s*\(\s*(?:\d{4,}|max)\s*\))(?=[\s,)])", RegexOptions.IgnoreCase)
     Private ReadOnly t As New List(Of String)
     Private ReadOnly concat As Boolean
     Private ReadOnly bits As HashSet(Of String)
 
     ''' <summary>Rewrites one batch; names of columns that must go back as bit are added to bitCols.</summary>
     Public Shared Function Rewrite(sql As String, bitCols As HashSet(Of String)) As String
+        sql = DropRx.Replace(sql, "DROP TABLE IF EXISTS $1;")
+        sql = TypeRx.Replace(sql, Function(m) If(m.Value.ToLowerInvariant().Contains("money"), "DECIMAL(19,4)", If(m.Value.ToLowerInvariant() = "uniqueidentifier", "CHAR(36)", If(m.Value.ToLowerInvariant() = "image", "LONGBLOB", "TEXT"))))
         Dim rw As New TSql(sql, bitCols)
         Return rw.R(0, rw.t.Count)
     End Function

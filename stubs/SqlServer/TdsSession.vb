@@ -175,9 +175,11 @@ Public Class TdsSession
         Try
             Dim cs As New MySqlConnectionStringBuilder With {.Server = DbHost, .Port = CUInt(DbPort), .UserID = user, .Password = LStr(d, 44, True),
                 .Database = dbName, .AllowUserVariables = True, .ConvertZeroDateTime = True, .DefaultCommandTimeout = 0,
-                .SslMode = MySqlSslMode.None, .CharacterSet = "utf8mb4"}
+                .SslMode = MySqlSslMode.None, .CharacterSet = "utf8mb4", .NoBackslashEscapes = True}
             db = New MySqlConnection(cs.ConnectionString)
             db.Open()
+            ' SQL Server takes a backslash in a string literally (DOMAIN\user, file paths)
+            Using c As New MySqlCommand("SET SESSION sql_mode = CONCAT(@@sql_mode, ',NO_BACKSLASH_ESCAPES')", db) : c.ExecuteNonQuery() : End Using
         Catch ex As MySqlException
             If ex.Number = 1049 Then
                 SqlError(4060, "Cannot open database """ & dbName & """ requested by the login. The login failed. " & ex.Message, 11)

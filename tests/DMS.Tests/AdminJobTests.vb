@@ -107,46 +107,52 @@ Public Class AdminJobTests
 
     <Fact>
     Public Sub UserAdministrationAddsAUserThatLogsInEditsItAndListsItsSession()
-        Dim name = "u" & (Now.Ticks Mod 10000000)
-        Dim frm = Show("frmUserAdmin")
-        AddUser(frm, name, "Pass-" & name, "Farm Information")
-        Dim id = CInt(Scalar("SELECT UserID FROM PM_Users WHERE UserName = '" & name & "'"))
-        Assert.Equal("Farm Information;", Scalar("SELECT ButtonPermissions FROM PM_Users WHERE UserID = " & id))
+        Keeping({"PM_Users", "PM_UserLog"},
+            Sub()
+                Dim name = "u" & (Now.Ticks Mod 10000000)
+                Dim frm = Show("frmUserAdmin")
+                AddUser(frm, name, "Pass-" & name, "Farm Information")
+                Dim id = CInt(Scalar("SELECT UserID FROM PM_Users WHERE UserName = '" & name & "'"))
+                Assert.Equal("Farm Information;", Scalar("SELECT ButtonPermissions FROM PM_Users WHERE UserID = " & id))
 
-        Pick(Find(Of FlatComboBox)(frm, "cboUser"), id) ' bound again: password decrypted, button and its menus ticked
-        Assert.Equal("Pass-" & name, Find(Of TextBox)(frm, "txtPassword").Text)
-        Dim node = Find(Of TreeView)(frm, "tvPermissions").Nodes.Cast(Of TreeNode)().Single(Function(n) n.Text = "Farm Information")
-        Assert.True(node.Checked AndAlso node.Nodes.Cast(Of TreeNode)().All(Function(n) n.Checked))
-        Find(Of TextBox)(frm, "txtPosition").Text = "Agronomist"
-        Pick(Find(Of FlatComboBox)(frm, "cboDataGroup"), CInt(Scalar("SELECT MIN(DataGroupID) FROM PM_DataGroup")))
-        Click(frm, "btnSave")
-        Assert.Equal("Agronomist", Scalar("SELECT Position FROM PM_Users WHERE UserID = " & id))
-        Assert.Equal(Scalar("SELECT MIN(DataGroupID) FROM PM_DataGroup"), Scalar("SELECT DataGroupID FROM PM_Users WHERE UserID = " & id))
+                Pick(Find(Of FlatComboBox)(frm, "cboUser"), id) ' bound again: password decrypted, button and its menus ticked
+                Assert.Equal("Pass-" & name, Find(Of TextBox)(frm, "txtPassword").Text)
+                Dim node = Find(Of TreeView)(frm, "tvPermissions").Nodes.Cast(Of TreeNode)().Single(Function(n) n.Text = "Farm Information")
+                Assert.True(node.Checked AndAlso node.Nodes.Cast(Of TreeNode)().All(Function(n) n.Checked))
+                Find(Of TextBox)(frm, "txtPosition").Text = "Agronomist"
+                Pick(Find(Of FlatComboBox)(frm, "cboDataGroup"), CInt(Scalar("SELECT MIN(DataGroupID) FROM PM_DataGroup")))
+                Click(frm, "btnSave")
+                Assert.Equal("Agronomist", Scalar("SELECT Position FROM PM_Users WHERE UserID = " & id))
+                Assert.Equal(Scalar("SELECT MIN(DataGroupID) FROM PM_DataGroup"), Scalar("SELECT DataGroupID FROM PM_Users WHERE UserID = " & id))
 
-        Assert.True(LogIn(name, "Pass-" & name))
-        Assert.Equal(id, UserGlobals.gUserID)
-        Find(Of TabControl)(frm, "tbcUser").SelectedIndex = 1
-        Find(Of RadioButton)(frm, "radLogRecent").Checked = True
-        Dim log = Find(Of C1FlexGrid)(frm, "flexLog")
-        Assert.Contains("Test " & name, Enumerable.Range(1, log.Rows.Count - 1).Select(Function(r) CStr(log(r, 0))))
+                Assert.True(LogIn(name, "Pass-" & name))
+                Assert.Equal(id, UserGlobals.gUserID)
+                Find(Of TabControl)(frm, "tbcUser").SelectedIndex = 1
+                Find(Of RadioButton)(frm, "radLogRecent").Checked = True
+                Dim log = Find(Of C1FlexGrid)(frm, "flexLog")
+                Assert.Contains("Test " & name, Enumerable.Range(1, log.Rows.Count - 1).Select(Function(r) CStr(log(r, 0))))
+            End Sub)
     End Sub
 
     <Fact>
     Public Sub OrdinaryUserGetsOnlyItsButtonsAndNoSecondUserOfTheSameNameOrWrongPassword()
-        Dim name = "o" & (Now.Ticks Mod 10000000)
-        Dim frm = Show("frmUserAdmin")
-        AddUser(frm, name, "pw", "ProCheck")
-        AddUser(frm, name, "other", "ProCheck") ' the same user name again is refused
-        Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM PM_Users WHERE UserName = '" & name & "'")))
-        SystemGlobals.Forms.CloseAll()
+        Keeping({"PM_Users", "PM_UserLog"},
+            Sub()
+                Dim name = "o" & (Now.Ticks Mod 10000000)
+                Dim frm = Show("frmUserAdmin")
+                AddUser(frm, name, "pw", "ProCheck")
+                AddUser(frm, name, "other", "ProCheck") ' the same user name again is refused
+                Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM PM_Users WHERE UserName = '" & name & "'")))
+                SystemGlobals.Forms.CloseAll()
 
-        Assert.False(LogIn(name, "wrong"))
-        Assert.True(LogIn(name, "pw"))
-        Dim bar = SystemGlobals.Forms.AppToolStrip.Items
-        Assert.False(bar("tsbOptions").Enabled) ' Administration stays closed to an ordinary user
-        Assert.True(bar("tsbProCheck").Enabled)
-        Assert.False(bar("tsbFarmInfo").Enabled)
-        For Each b As ToolStripItem In bar : b.Enabled = True : Next
+                Assert.False(LogIn(name, "wrong"))
+                Assert.True(LogIn(name, "pw"))
+                Dim bar = SystemGlobals.Forms.AppToolStrip.Items
+                Assert.False(bar("tsbOptions").Enabled) ' Administration stays closed to an ordinary user
+                Assert.True(bar("tsbProCheck").Enabled)
+                Assert.False(bar("tsbFarmInfo").Enabled)
+                For Each b As ToolStripItem In bar : b.Enabled = True : Next
+            End Sub)
     End Sub
 
     <Fact>
@@ -232,6 +238,7 @@ Public Class AdminJobTests
         Keeping({"PM_SyncProducts", "CW_Products", "PROCHECK_ProductData"},
             Sub()
                 Exec("APP_NewProducts") ' as frmMain_Load runs it
+                Exec("UPDATE PM_SyncProducts SET ProCheckID = NULL, UnitID = NULL")
                 Dim frm = Show("frmProductSync"), tabs = Find(Of TabControl)(frm, "tabProducts")
                 Dim link = Function(col As String, where As String) CStr(Scalar("SELECT GROUP_CONCAT(DISTINCT COALESCE(" & col & ", 0)) FROM VW_UpdateSync" & where))
                 Click(frm, "btnAutoMatch")

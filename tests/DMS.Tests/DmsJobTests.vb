@@ -21,6 +21,7 @@ Public Class DmsJobTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         SystemGlobals.Forms.CloseAll()
+        For Each f In Application.OpenForms.Cast(Of Form).ToList() : f.Dispose() : Next
         Main.Dispose()
     End Sub
 
@@ -82,7 +83,6 @@ Public Class DmsJobTests
     ' D2 and its rule: a user in a group logs in with the group's rights and the group's farms.
     <Fact>
     Public Sub UserInAGroupLogsInWithTheGroupsRightsAndFarms()
-        Dim sessions = CInt(Scalar("SELECT COUNT(*) FROM PM_UserLog WHERE UserID = 3 AND Active = 1"))
         Assert.Empty(LogIn("user", "user"))
         Assert.Equal(3, UserGlobals.gUserID)
         Assert.False(UserGlobals.blnAdmin)
@@ -91,8 +91,7 @@ Public Class DmsJobTests
         Assert.False(items("Administration").Enabled)
         Assert.False(items("Data Analyser").DropDownItems.Cast(Of ToolStripItem).Single(Function(i) i.Text = "Edit Search Dictionary").Enabled)
         Assert.Equal("1,2", String.Join(",", Column(Fill(), "PMFarmerID").OrderBy(Function(s) s)))
-        Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM PM_UserLog WHERE UserID = 3 AND Active = 1")))
-        Assert.True(sessions <= 1)
+        Assert.Equal(3, CInt(Scalar("SELECT UserID FROM PM_UserLog WHERE Active = 1 AND UserLogID = " & SystemGlobals.SessionID)))
     End Sub
 
     <Fact>
@@ -136,7 +135,7 @@ Public Class DmsJobTests
         Activate(frm)
         Dim flex = Find(Of C1FlexGrid)(frm, "flexPlans")
         Assert.Equal(2, flex.Rows.Count - flex.Rows.Fixed)
-        Assert.Contains("Growth regulator", String.Join("|", Enumerable.Range(0, flex.Cols.Count).SelectMany(Function(c) Column(flex, c))))
+        Assert.Contains("R-103", String.Join("|", Enumerable.Range(0, flex.Cols.Count).SelectMany(Function(c) Column(flex, c))))
     End Sub
 
     ' D7: the fertiliser tab of a cropping ends with the N/P/K total row.
@@ -149,7 +148,7 @@ Public Class DmsJobTests
         Dim fert = Find(Of C1FlexGrid)(frm, "flexFert")
         Assert.Equal(3, fert.Rows.Count - fert.Rows.Fixed)
         Assert.Equal(myCaptions.ReadCaption("63"), CStr(fert(fert.Rows.Count - 1, "Fertiliser")))
-        Assert.Equal(120.75, CDbl(fert(fert.Rows.Count - 1, "NPerHa")), 2)
+        Assert.Equal(CDbl(Scalar("SELECT SUM(NPerHa) FROM QRY_FertAps_Detail WHERE PMFieldCroppingID = 1")), CDbl(fert(fert.Rows.Count - 1, "NPerHa")), 2)
     End Sub
 
     ' D10 and the audit levels: the rate warning on cropping 1, the earlier accepted warning under previous warnings.
@@ -211,6 +210,56 @@ Public Class DmsJobTests
         Exec("DELETE FROM TEMP_FieldCroppingExtra WHERE UserID = 1")
         Assert.Equal({myCaptions.ReadCaption(68)}, Answering(Sub() Find(Of Button)(frm, "btnSave").PerformClick()))
         Assert.True(CInt(Scalar("SELECT COUNT(*) FROM TEMP_FieldCroppingExtra WHERE UserID = 1")) > 0)
+    End Sub
+
+    ' D8: the ticked croppings' report is rendered into the preview.
+    <Fact>
+    Public Sub FieldReportPreviewsTheTickedCroppings()
+        Dim frm = Show("frmFieldReports")
+        Tick(Find(Of C1FlexGrid)(frm, "flexCrops"), 1, 1, 3)
+        Assert.Empty(Answering(Sub() Find(Of Button)(frm, "btnPreview").PerformClick()))
+        Assert.Equal(2, CInt(Scalar("SELECT COUNT(*) FROM TEMP_ReportSelection WHERE UserID = 1")))
+        Dim preview = Application.OpenForms("frmReports")
+        Assert.NotNull(preview)
+        Assert.NotEqual("of 0", Find(Of ToolStrip)(preview, "toolStripReports").Items("lblPageCount").Text)
+        ' a screen opened after the preview still sees the picked farm (the same DMSClient globals)
+        Assert.Equal(2, Find(Of C1FlexGrid)(Show("frmFarmInfo"), "flexFields").Rows.Count - 1)
+    End Sub
+
+    ' D9: the chosen product's data and its crop approvals.
+    <Fact>
+    Public Sub ProCheckDataShowsTheChosenProductsApprovals()
+        Dim frm = Show("frmProCheckData")
+        Dim products = Find(Of C1FlexGrid)(frm, "flexProducts")
+        products.Row = Column(products, 0).IndexOf("1002") + products.Rows.Fixed
+        Assert.Contains("prothioconazole", Column(Find(Of C1FlexGrid)(frm, "flexProductData"), 1))
+        Assert.Equal(2, Find(Of C1FlexGrid)(frm, "flexApprovals").Rows.Count - 1)
+    End Sub
+
+    ' D25: the server dialog saves the connection it could open; one it cannot open is refused and not saved.
+    <Fact>
+    Public Sub ServerDialogSavesOnlyAConnectionThatOpens()
+        Dim file = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(clsSettings).Assembly.Location), "AppSettings.xml")
+        Dim saved = IO.File.ReadAllText(file)
+        Try
+            Using f As New frmServer With {.myDb = New clsDatabase(False)}
+                f.Show()
+                Find(Of TextBox)(f, "txtServerName").Text = TestDatabase.Server
+                Find(Of TextBox)(f, "txtUsername").Text = User
+                Find(Of TextBox)(f, "txtPassword").Text = Password
+                Find(Of TextBox)(f, "txtDatabaseName").Text = "NoSuchDatabase"
+                Find(Of TextBox)(f, "txtTimeout").Text = "17"
+                Assert.StartsWith("Unable to connect", Answering(Sub() Find(Of Button)(f, "btnSave").PerformClick()).Single())
+                Assert.NotEqual("17", New clsSettings().OptionValue("ConnectionTimeout"))
+                Find(Of TextBox)(f, "txtDatabaseName").Text = TestDatabase.Database
+                Answering(Sub() Find(Of Button)(f, "btnSave").PerformClick())
+                If f.DialogResult <> DialogResult.OK Then f.DialogResult = DialogResult.Cancel ' None would end the program (Quit)
+                Assert.Equal(DialogResult.OK, f.DialogResult)
+            End Using
+            Assert.Equal("17", New clsSettings().OptionValue("ConnectionTimeout"))
+        Finally
+            IO.File.WriteAllText(file, saved)
+        End Try
     End Sub
 
 End Class

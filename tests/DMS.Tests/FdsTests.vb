@@ -59,7 +59,7 @@ Public Class FdsTests
     <Fact>
     Public Sub FdsSheetSavesAWeeksRowUnderItsHeaderAndReloadsIt()
         Dim frm = Show("frmFDS")
-        Choose(Find(Of ComboBox)(frm, "cboGrower"), "Brook Farm")
+        Answering(Sub() Choose(Find(Of ComboBox)(frm, "cboGrower"), "Brook Farm"))
         Dim tabs = Find(Of TabControl)(frm, "Tabsheet")
         Assert.True(tabs.Visible)
         Assert.Equal(6, tabs.TabPages.Count) ' tabs 7 and 8 are hidden by FDS_ControlCaptions

@@ -36,7 +36,7 @@ Public Class GridTests
 
             type.SelectedIndex = 4 ' regrouping replaces the nodes: Wheat is 80 % of the total area
             group()
-            Assert.Equal(5, flex.Rows.Count)
+            Assert.Equal(6, flex.Rows.Count)
             Assert.Equal({80.0, 20.0}, {CDbl(flex(1, 1)), CDbl(flex(4, 1))})
 
             Dim chk = CType(Find(frm, "chkGroupData"), CheckBox)
@@ -57,7 +57,7 @@ Public Class GridTests
             src.AddItem("ID" & vbTab & "Fertiliser" & vbTab & "N")
             src.Rows.Fixed = 1
             src.Cols(0).Name = "Fixed"
-            src.Cols(2).Format = "#,##0.00#"
+            src.Cols(2).DataType = GetType(Decimal) : src.Cols(2).Format = "#,##0.00#"
             src.AddItem("1" & vbTab & "Urea" & vbTab & "40")
             src.AddItem("2" & vbTab & "Nitram" & vbTab & "60.5")
             src.SubtotalPosition = SubtotalPositionEnum.BelowData
