@@ -27,7 +27,8 @@ CREATE TABLE PM_Users (
   PMPassword VARCHAR(255) NULL,          -- Encoder text (Rijndael) for the PMClassLib login (view PM_User)
   PMLocaleID INT NULL,
   LastImport DATETIME NULL,
-  LastUpdate DATETIME NULL
+  LastUpdate DATETIME NULL,
+  UNIQUE KEY (UserName)                  -- a login name is taken once (groups have none)
 );
 
 CREATE TABLE PM_UserLog (

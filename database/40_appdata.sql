@@ -23,8 +23,8 @@ INSERT INTO APP_Units (UnitID, UnitText, UnitType) VALUES
 
 -- Summaries (caption numbers of the DMS caption set): agchem use, fertiliser N/P/K, harvest and yield, irrigation.
 INSERT INTO APP_FieldSummary (SummaryID, CaptionID, StoredProcedure, Selected, ListIndex) VALUES
-(1, 135, 'SP_Summary_Agchem', 1, 1), (2, 136, 'SP_Summary_Fertiliser', 1, 2),
-(3, 137, 'SP_Summary_Harvest', 1, 3), (4, 155, 'SP_Summary_Irrigation', 0, 4);
+(1, 74, 'SP_Summary_Agchem', 1, 1), (2, 75, 'SP_Summary_Fertiliser', 1, 2),
+(3, 76, 'SP_Summary_Harvest', 1, 3), (4, 77, 'SP_Summary_Irrigation', 0, 4);
 
 -- DataAnalyser search sources (CaptionName is a key of the database caption set) and their fields.
 INSERT INTO APP_DictionarySource (DictionarySourceID, CaptionName, FunctionName, PositionInList) VALUES

@@ -22,7 +22,8 @@ INSERT INTO PM_Users (UserID, FullName, UserName, Password, PMPassword, PMLocale
 (6, 'Pat Former', 'former', 'EOw0+gn1ch180le+3Ak0CUobFLGRM3tQlk7Wuk3OCKo=', 'yUcVWoS4WyrU9OMimG6TtBRUGBWxXEpj5PO3TgDl0SZY2dRBQkY3wQ==', 1,
   'Trainee', NULL, 1, 0, NULL, NULL, NULL, 0, 0, NULL, NULL, NULL, NULL, NULL, NULL, NULL);
 
-INSERT INTO PM_UserPermissions (UserID, PermissionTitle, PermissionType, PermissionAllow) VALUES (3, 1, 11, 1), (3, 2, 11, 1), (3, 1, 21, 1);
+-- Screen rights of the group (a member's rights are its group's): add on menus 1 and 2, add on kiosk screen 1.
+INSERT INTO PM_UserPermissions (UserID, PermissionTitle, PermissionType, PermissionAllow) VALUES (2, 1, 11, 1), (2, 2, 11, 1), (2, 1, 21, 1);
 INSERT INTO PM_UserLog (UserID, Workstation, WindowsUser, AppName, AppVersion, LoggedIn, LoggedOut, Active, Terminate) VALUES
 (3, 'OFFICE-PC2', 'sam', 'CropWalker DMS Client', '1.0.0', NOW() - INTERVAL 2 DAY, NOW() - INTERVAL 2 DAY + INTERVAL 3 HOUR, 0, 0);
 

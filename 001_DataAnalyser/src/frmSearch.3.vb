@@ -273,8 +273,9 @@ Partial Public Class frmSearch
                         If bAggregate = True Then
                             ' sChartCaption is complete only after the first loop, which is
                             ' why GROUP BY is built in this second pass. Every ticked column
-                            ' not found in it is grouped on.
-                            If InStr(sChartCaption, CStr(.GetData(i, CInt(ColumnNames.FieldName)))) = 0 Then
+                            ' not found in it (as a whole name, so Crop is not taken for PrevCrop) is
+                            ' grouped on.
+                            If InStr(";" & sChartCaption, ";" & CStr(.GetData(i, CInt(ColumnNames.FieldName))) & ";") = 0 Then
                                 If sGroupBy = "" Then
                                     sGroupBy = "GROUP BY " & .GetData(i, CInt(ColumnNames.FieldName))
                                 Else

@@ -424,6 +424,7 @@ Namespace C1.Win.C1FlexGrid
             End Get
             Set(value As Integer)
                 If value < L.Count Then L.RemoveRange(value, L.Count - value)
+                _fixed = Math.Min(_fixed, value)
                 Do While L.Count < value
                     L.Add(New Column(g))
                 Loop

@@ -3,7 +3,7 @@
 '   CONVERT(type, x[, style]) -> CAST(x AS type); ISNULL(a, b) -> IFNULL(a, b); GETDATE() -> NOW();
 '   DATEADD(unit, n, d) -> TIMESTAMPADD(unit, n, d); IDENT_CURRENT('t') -> the table's last AUTO_INCREMENT value;
 '   CAST(x AS bit) -> (x <> 0), its alias sent back as a bit column; '+' beside a string literal -> '||' (concatenation);
-'   the dbo. prefix is dropped; SELECT TOP n ... -> SELECT ... LIMIT n; a bare select-list alias is quoted.
+'   the dbo. prefix is dropped; SELECT TOP n ... -> SELECT ... LIMIT n; a bare select-list alias and the name Show are quoted.
 ' CONVENTION for table-valued functions (the database scripts follow it): MariaDB has none, so a table-valued function X(args)
 ' is stored in MariaDB as a VIEW named X whose rows carry the arguments as extra columns Arg1, Arg2, ... (none for a function
 ' without arguments). In FROM or JOIN, "X(a) alias" becomes "(SELECT * FROM X WHERE Arg1 = a) alias" (alias X when none).
@@ -199,6 +199,8 @@ Public Class TSql
                (At(NextSig(j, b)) = "," OrElse At(NextSig(j, b)).Equals("FROM", StringComparison.OrdinalIgnoreCase)) Then
                 sb.Append(String.Concat(t.GetRange(i, j - i))).Append("`" & t(j) & "`") : i = j + 1 : Continue While
             End If
+            ' a column named Show (APP_DictionaryItems) is quoted, since MariaDB reserves the word
+            If u = "SHOW" Then sb.Append("`" & tk & "`") : i += 1 : Continue While
             If tk = ";" AndAlso limit IsNot Nothing Then sb.Append(" LIMIT " & limit) : limit = Nothing
             sb.Append(If(tk = "+" AndAlso concat, "||", tk))
             i += 1

@@ -1,26 +1,22 @@
-' The database (database/*.sql) on its sample data, through the program's own calls: login and the farm list, plans,
-' the ProCheck application and protocol audits, the data summaries, product auto-match, ISO weeks and the table version.
-' Sample users: admin/admin, user/user (group "Field staff", data group "North region": Manor Farm and Church Farm).
+' Rules the database (database/*.sql) carries, on its sample data and through the program's own calls: which applications
+' the ProCheck audits pass or warn about, the figures the summaries work out, product and unit auto-match, ISO weeks and
+' the data-sync table version. (The screens' paths themselves are tested in DmsJobTests.) Sample login: admin/admin.
 Imports System.Data.SqlClient
 Imports C1.Win.C1FlexGrid
 Imports PMClassLib
 
 Public Class DatabaseTests
     Implements IDisposable
-    Private Shared Main As DMSClient.frmMain
     Private Shared ReadOnly Globals As Type = GetType(DMSClient.frmMain).Assembly.GetType("DMSClient.modGlobals")
     Private Const Hidden = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
 
     Public Sub New()
         TestDatabase.Open()
-        If Main Is Nothing Then Main = New DMSClient.frmMain
-        SystemGlobals.Forms.AppToolStrip = CType(Main.Controls.Find("tsMain", True)(0), ToolStrip)
         UserGlobals.gUserID = 1 : UserGlobals.gUserGroupID = 0 : UserGlobals.blnAdmin = True
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         SystemGlobals.Forms.CloseAll()
-        For Each b As ToolStripItem In SystemGlobals.Forms.AppToolStrip.Items : b.Enabled = True : Next
     End Sub
 
     Private Shared Function Find(Of T)(parent As Control, name As String) As T
@@ -48,33 +44,6 @@ Public Class DatabaseTests
             Find(Of Button)(f, "btnLogin").PerformClick()
             Assert.Equal(DialogResult.OK, f.DialogResult)
         End Using
-    End Sub
-
-    Private Shared Function FarmList() As String()
-        Dim grid As New C1FlexGrid
-        Globals.GetField("LeftGrid").SetValue(Nothing, grid)
-        Globals.GetMethod("FillLeftGrid").Invoke(Nothing, Nothing)
-        Return Enumerable.Range(1, grid.Rows.Count - 1).Select(Function(r) CStr(grid(r, "FarmerName"))).ToArray()
-    End Function
-
-    <Fact>
-    Public Sub FarmListShowsTheFarmsTheLoggedInUserMaySee()
-        LogIn("user", "user")
-        Assert.Equal({"Church Farm", "Manor Farm"}, FarmList())
-        LogIn("admin", "admin")
-        Dim all = FarmList()
-        Assert.Contains("Riverside Farm", all)
-        Assert.DoesNotContain("Old Mill Farm", all) ' hidden
-    End Sub
-
-    <Fact>
-    Public Sub PlansListTheFarmsRecommendationsOfTheLastMonthByPlanType()
-        Dim frm = Show("frmViewRecs", 1)
-        Dim flex = Find(Of C1FlexGrid)(frm, "flexPlans"), plan = Find(Of RentaRio.FlatComboBox)(frm, "cboPlanType")
-        plan.SelectedIndex = 0
-        Assert.Equal({"R-102", "R-103"}, Cells(flex, 1))
-        plan.SelectedIndex = 1
-        Assert.Equal({"F-202"}, Cells(flex, 1))
     End Sub
 
     ' Ticks this season's croppings of Manor Farm (Long Meadow wheat, Top Field barley) in the audit screen.

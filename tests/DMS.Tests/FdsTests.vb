@@ -27,6 +27,11 @@ Public Class FdsTests
         Return CType(CObj(frm.Controls.Find(name, True)(0)), T)
     End Function
 
+    ' A button's Click handler, as a click on it runs it.
+    Private Shared Sub Click(frm As Form, button As String)
+        frm.GetType().GetMethod(button & "_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {frm, EventArgs.Empty})
+    End Sub
+
     Private Shared Sub Choose(cbo As ComboBox, text As String)
         cbo.SelectedIndex = cbo.Items.Cast(Of Object).ToList().FindIndex(Function(i) i.ToString() = text)
     End Sub
@@ -70,15 +75,115 @@ Public Class FdsTests
         Dim week = CDate(Scalar("SELECT RecordDate FROM CW_FDS WHERE FDSNo = '1004'"))
         Dim cropping = CInt(Scalar("SELECT PMFieldCroppingID FROM FDS_Croppings WHERE FieldName = 'Top Piece'"))
         Dim rate = 100 + New Random().Next(800)
-        NewRow(flex, "FieldName", cropping, "ApDate", week.AddDays(2), "Fertiliser", 11, "ApRate", rate)
+        NewRow(flex, "FieldName", cropping, "ApDate", week.AddDays(2), "Fertiliser", 5, "ApRate", rate)
 
-        Dim boxes = Answering(Sub() Find(Of Button)(frm, "btnSave").PerformClick())
+        Dim boxes = Answering(Sub() Click(frm, "btnSave"))
 
         Assert.Contains("Fertiliser (F2) Saved!", boxes)
-        Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM FDS_FertiliserApps a INNER JOIN CW_FDS s ON s.RecordID = a.RecordID " &
-                                    "WHERE s.FDSNo = '1004' AND a.PMFieldCroppingID = " & cropping & " AND a.ApRate = " & rate)))
-        Dim reloaded = Enumerable.Range(flex.Rows.Fixed, flex.Rows.Count - flex.Rows.Fixed).Where(Function(i) Equals(flex.GetData(i, "ApRate"), CSng(rate)))
-        Assert.True(IsNumeric(flex.GetData(reloaded.Single(), "AppID")))
+        ' The row is a fertiliser application of the cropping (shown in the DMS field history), under this week's sheet.
+        Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM CW_FertAps a INNER JOIN CW_FDS s ON s.RecordID = a.RecordID " &
+            "INNER JOIN FDS_Croppings c ON c.UserID = a.UserID AND c.FieldCroppingID = a.FieldCroppingID " &
+            "WHERE s.FDSNo = '1004' AND c.PMFieldCroppingID = " & cropping & " AND a.ApRate = " & rate)))
+        Dim reloaded = Enumerable.Range(flex.Rows.Fixed, flex.Rows.Count - flex.Rows.Fixed).Where(Function(i) Equals(flex.GetData(i, "ApRate"), CDbl(rate)))
+        Assert.True(IsNumeric(flex.GetData(reloaded.Single(), "PMFertApID")))
+    End Sub
+
+    <Fact>
+    Public Sub FdsSaveRefusesRowsWithoutTheRequiredColumns()
+        Dim frm = Show("frmFDS")
+        Answering(Sub() Choose(Find(Of ComboBox)(frm, "cboGrower"), "Hill Top Farm"))
+        Dim flex = Find(Of C1FlexGrid)(frm, "flexFDS1")
+        Dim before = CInt(Scalar("SELECT COUNT(*) FROM CW_RecAps"))
+        NewRow(flex, "FieldName", CInt(Scalar("SELECT PMFieldCroppingID FROM FDS_Croppings WHERE FieldName = 'Barn Field'")), "ApDate", Date.Today)
+        Dim boxes = Answering(Sub() Click(frm, "btnSave"))
+        Assert.Contains(boxes, Function(b) b.Contains("Product {row") AndAlso b.Contains("ApRate {row"))
+        Assert.Equal(before, CInt(Scalar("SELECT COUNT(*) FROM CW_RecAps")))
+    End Sub
+
+    <Fact>
+    Public Sub FdsSpraySaveRunsTheAuditAndSetsTheStatus()
+        Dim frm = Show("frmFDS")
+        Answering(Sub() Choose(Find(Of ComboBox)(frm, "cboGrower"), "Brook Farm"))
+        Dim flex = Find(Of C1FlexGrid)(frm, "flexFDS1")
+        Dim lettuce = CInt(Scalar("SELECT PMFieldCroppingID FROM FDS_Croppings WHERE FieldName = 'River Meadow'"))
+        NewRow(flex, "FieldName", lettuce, "ApDate", Date.Today, "Product", 2, "ApRate", 0.5, "RateUnit", "l/ha", "Operator", "J. Smith")
+        Dim boxes = Answering(Sub() Click(frm, "btnSave")) ' Continue in the audit
+        Assert.Contains(boxes, Function(b) b.StartsWith("ProCheck Audit (1 Warnings!)"))
+        Assert.Contains("Sprays (F1) Saved!", boxes)
+        Dim id = CInt(Scalar("SELECT MAX(PMApplicationID) FROM CW_RecAps"))
+        Assert.Equal(2, CInt(Scalar("SELECT RecordStatus FROM CW_RecAps WHERE PMApplicationID = " & id)))
+        Assert.Equal("Off-label use (SOLA)", Scalar("SELECT Warning FROM PM_AuditWarnings WHERE AppName = 'FDS Client' AND PMApplicationID = " & id))
+    End Sub
+
+    <Fact>
+    Public Sub FdsListsSaveANewItemAndDeleteIt()
+        Dim frm = Show("frmFDSLists")
+        Dim flex = Find(Of C1FlexGrid)(frm, "flexFDSList1")
+        Dim name = "Operator " & Guid.NewGuid().ToString("N").Substring(0, 8)
+        NewRow(flex, "Operator", name, "Code", "OP")
+        Assert.Contains("Operators Saved!", Answering(Sub() Click(frm, "btnSave")))
+        Dim row = Enumerable.Range(1, flex.Rows.Count - 1).Single(Function(i) Equals(flex.GetData(i, "Operator"), name))
+        Assert.Equal(0, CInt(Scalar("SELECT RecordStatus FROM FDS_ListItems WHERE ListID = 1 AND ItemName = '" & name & "'")))
+        flex.Rows(row).Visible = False ' as Delete leaves a saved row until the save
+        Answering(Sub() Click(frm, "btnSave"))
+        Assert.Equal(201, CInt(Scalar("SELECT RecordStatus FROM FDS_ListItems WHERE ListID = 1 AND ItemName = '" & name & "'")))
+    End Sub
+
+    <Fact>
+    Public Sub DnsSavesADeliveryNoteAndReportsItsTotals()
+        Dim frm = Show("frmDNS")
+        Dim dns = "T" & Date.Now.Ticks Mod 100000000
+        Find(Of TextBox)(frm, "txtDispatchNo").Text = dns
+        Click(frm, "btnSelectDispatchNo")
+        Assert.Equal("New delivery note", CStr(Find(Of C1FlexGrid)(frm, "flexSummary").GetData(1, 1)))
+        Answering(Sub() Choose(Find(Of ComboBox)(frm, "cboGrower"), "Brook Farm"))
+        Dim flex = Find(Of C1FlexGrid)(frm, "flexDNS")
+        NewRow(flex, "FieldName", CInt(Scalar("SELECT PMFieldCroppingID FROM FDS_Croppings WHERE FieldName = 'River Meadow'")), "Quantity", 120, "Pallets", 2)
+        Dim boxes = Answering(Sub() Click(frm, "btnSave"))
+        Assert.Contains(boxes, Function(b) b.StartsWith("DNS " & dns & " Saved!") AndAlso b.Contains("1 line(s), 120 unit(s) on 2 pallet(s) from 1 grower(s)."))
+        Assert.Equal(120, CInt(Scalar("SELECT SUM(l.Quantity) FROM FDS_DNSLines l INNER JOIN FDS_DNS d ON d.RecordID = l.RecordID WHERE d.DNSNo = '" & dns & "'")))
+        Assert.True(IsNumeric(flex.GetData(flex.Rows.Fixed, "LineID"))) ' reloaded from the database
+    End Sub
+
+    <Fact>
+    Public Sub DnsViewShowsTheChosenNote()
+        Dim frm = Show("frmDNSView")
+        Choose(Find(Of ComboBox)(frm, "cboSelect"), "D1001")
+        Assert.Equal("D1001", CStr(Find(Of C1FlexGrid)(frm, "flexSummary").GetData(0, 1)))
+        Dim flex = Find(Of C1FlexGrid)(frm, "flexViewDNS")
+        Assert.Equal(2, flex.Rows.Count - 1)
+        Assert.Equal("River Meadow", flex.GetData(1, "FieldName"))
+    End Sub
+
+    <Fact>
+    Public Sub FarmAdminSavesANewFarmWithItsFieldAndCropping()
+        Dim frm = Show("frmFarmAdmin")
+        Dim growers = Find(Of C1FlexGrid)(frm, "flexGrowerList"), farm = Find(Of C1FlexGrid)(frm, "flexFarmDetails")
+        Click(frm, "btnAddFarm")
+        Dim code = "T" & Date.Now.Ticks Mod 100000
+        For i = 0 To farm.Rows.Count - 1
+            If CStr(farm.Rows(i).UserData) = "FarmerCode" Then farm.SetData(i, 1, code)
+            If CStr(farm.Rows(i).UserData) = "FarmerName" Then farm.SetData(i, 1, "Test Farm " & code)
+        Next
+        Click(frm, "btnSave")
+        Dim id = CInt(Scalar("SELECT PMFarmerID FROM CW_FarmInfo WHERE FarmerCode = '" & code & "'"))
+        growers.Row = Enumerable.Range(1, growers.Rows.Count - 1).Single(Function(i) Equals(growers.GetData(i, "PMFarmerID"), id))
+        Dim fields = Find(Of C1FlexGrid)(frm, "flexBlocks")
+        NewRow(fields, "FieldName", "New Ground", "Area", 4.5, "Crop", 4)
+        Click(frm, "btnSave")
+        Assert.Equal(4, CInt(Scalar("SELECT CropCode FROM FDS_Croppings WHERE PMFarmerID = " & id & " AND FieldName = 'New Ground'")))
+    End Sub
+
+    <Fact>
+    Public Sub FarmAdminRefusesTwoFieldsOfTheSameName()
+        Dim frm = Show("frmFarmAdmin")
+        Dim growers = Find(Of C1FlexGrid)(frm, "flexGrowerList")
+        Dim id = CInt(Scalar("SELECT PMFarmerID FROM CW_FarmInfo WHERE FarmerCode = 'FDS03'"))
+        growers.Row = Enumerable.Range(1, growers.Rows.Count - 1).Single(Function(i) Equals(growers.GetData(i, "PMFarmerID"), id))
+        NewRow(Find(Of C1FlexGrid)(frm, "flexBlocks"), "FieldName", "Orchard Plot", "Area", 1)
+        Dim boxes = Answering(Sub() Click(frm, "btnSave"))
+        Assert.Contains(boxes, Function(b) b.EndsWith("Orchard Plot"))
+        Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM CW_Field WHERE FieldName = 'Orchard Plot' AND RecordStatus < 201")))
     End Sub
 
 End Class

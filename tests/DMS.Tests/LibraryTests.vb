@@ -24,35 +24,43 @@ Public Class LibraryTests
 
     ' --- L1 login and sessions ---------------------------------------------------------------------------------------
 
+    ' Runs a call while a timer deals with the modal windows it opens: the first time each is handed to handle, later
+    ' ticks close whatever is still open, so no dialog is left open when a step fails.
+    Private Shared Function WithDialogs(Of T)(handle As Action(Of Form), [call] As Func(Of T)) As T
+        Dim ticks = 0, tm As New Timer With {.Interval = 300}
+        AddHandler tm.Tick, Sub()
+                                Dim open = Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToArray()
+                                If open.Length > 0 Then ticks += 1
+                                For Each f In open
+                                    If ticks = 1 Then f.BeginInvoke(handle, f) Else f.Close()
+                                Next
+                            End Sub
+        tm.Start()
+        Try
+            Return [call]()
+        Finally
+            tm.Dispose()
+        End Try
+    End Function
+
     <Fact>
     Public Sub PMLoginSignsTheChosenUserInWithGroupLevelCultureAndASession()
-        Dim users As String() = Nothing, ticks = 0
-        Dim t As New Timer With {.Interval = 300}
-        AddHandler t.Tick, Sub()
-                               Dim f = Application.OpenForms("frmLogin")
-                               If f Is Nothing Then Return
-                               ticks += 1
-                               If ticks > 1 Then ' still open (or a message box over it): close them, the asserts then fail
-                                   For Each o In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToArray() : o.Close() : Next
-                                   Return
-                               End If
-                               Dim cbo = Find(Of RentaRio.FlatComboBox)(f, "cboUser")
-                               users = cbo.Items.Cast(Of RentaRio.FlatComboBoxItem)().Select(Function(i) i.Text).ToArray()
-                               cbo.SelectedItem = cbo.Items.Cast(Of RentaRio.FlatComboBoxItem)().Single(Function(i) i.Text = "user")
-                               Find(Of TextBox)(f, "txtPassword").Text = "user"
-                               Find(Of Button)(f, "btnLogin").PerformClick()
-                           End Sub
+        Dim users As String() = Nothing
         Exec("UPDATE PM_Users SET PMLocaleID = 3 WHERE UserID = 2") ' de-DE for the group: level and culture come from it
         Try
-            t.Start()
-            Assert.True(LoginFunctions.PMLogin())
+            Assert.True(WithDialogs(Sub(f)
+                                        Dim cbo = Find(Of RentaRio.FlatComboBox)(f, "cboUser")
+                                        users = cbo.Items.Cast(Of RentaRio.FlatComboBoxItem)().Select(Function(i) i.Text).ToArray()
+                                        cbo.SelectedItem = cbo.Items.Cast(Of RentaRio.FlatComboBoxItem)().Single(Function(i) i.Text = "user")
+                                        Find(Of TextBox)(f, "txtPassword").Text = "user"
+                                        Find(Of Button)(f, "btnLogin").PerformClick()
+                                    End Sub, AddressOf LoginFunctions.PMLogin))
             Assert.DoesNotContain("former", users) ' left the company
             Assert.Equal({3, 2, 2}, {UserGlobals.gUserID, UserGlobals.gUserGroupID, UserGlobals.gUserLevel})
             Assert.False(UserGlobals.blnAdmin)
             Assert.Equal("de-DE", SystemGlobals.gCurrentCulture.Name)
             Assert.True(LoginFunctions.SessionActive())
         Finally
-            t.Dispose()
             LoginFunctions.SignOut()
             Exec("UPDATE PM_Users SET PMLocaleID = NULL WHERE UserID = 2")
             LocalizationFunctions.SetCurrentCulture("")
@@ -75,6 +83,24 @@ Public Class LibraryTests
         Assert.False(LoginFunctions.SessionActive())
         Assert.Equal(count - 1, LoginFunctions.GetActiveUserCount())
     End Sub
+
+    <Fact>
+    Public Sub SigningInWhileAnotherWorkstationHasASessionAsksBeforeEndingIt()
+        Exec("INSERT INTO PM_UserLog (UserID, Workstation, WindowsUser, AppName, LoggedIn, Active) VALUES (3, 'OTHER-PC', 'sam', '" & PMdb.AppName & "', NOW(), 1)")
+        Dim other = CInt(Scalar("SELECT MAX(UserLogID) FROM PM_UserLog"))
+        Assert.False(SignInAnswering("No"))
+        Assert.Equal(other, CInt(Scalar("SELECT MAX(UserLogID) FROM PM_UserLog WHERE Active = 1"))) ' declined: left as it was
+        Assert.True(SignInAnswering("Yes"))
+        Assert.Equal("0 1", Scalar("SELECT CONCAT(Active + 0, ' ', Terminate + 0) FROM PM_UserLog WHERE UserLogID = " & other))
+        Assert.True(LoginFunctions.SessionActive())
+        LoginFunctions.SignOut()
+    End Sub
+
+    ' Signs user 3 in, answering the question about the other workstation's session with the given button.
+    Private Shared Function SignInAnswering(answer As String) As Boolean
+        Return WithDialogs(Sub(box) box.Controls.OfType(Of Button)().First(Function(x) x.Text.Replace("&", "") = answer).PerformClick(),
+                           Function() LoginFunctions.SignIn(3))
+    End Function
 
     ' --- L2 permissions ----------------------------------------------------------------------------------------------
 
