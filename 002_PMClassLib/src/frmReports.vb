@@ -231,7 +231,8 @@ Public Class frmReports
 
     Private Sub btnReportClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnReportClose.Click
         ' The form is closed through the Forms collection it was added to in ViewReport, not
-        ' through Me.Close.
+        ' through Me.Close. The calling form hidden for the preview is shown again, as the early exits do.
+        If Not frmHide Is Nothing Then frmHide.Visible = True
         Forms.Remove(Me)
     End Sub
 

@@ -155,7 +155,9 @@ Module modGlobals
                 .Cols.Fixed = 1
 
                 Do While dr.Read
-                    If Customer.FarmerID = 1 Then Customer.FarmerID = dr("PMFarmerID")
+                    ' The first data row's farm is taken (was "If Customer.FarmerID = 1"), so .Row = 1 below finds no change
+                    ' to load while this reader is still open; ChangeFarmer runs after it is closed.
+                    If .Rows.Count = 1 Then Customer.FarmerID = dr("PMFarmerID")
                     r = .Rows.Add
                     For X = 1 To .Cols.Count - 1
                         r(X) = dr(X - 1)

@@ -1,14 +1,10 @@
 ' Stand-in for ComponentOne C1FlexGrid (C1.Win.C1FlexGrid.C1FlexGrid): own row/column model, shown and edited through a WinForms DataGridView.
 ' StyleInfo format: entries "Name{BackColor:Color;ForeColor:Color;Font:Family, Size;}" one after another; whatever else is in the string is ignored.
-Imports System.Collections
-Imports System.Collections.Generic
 Imports System.ComponentModel
-Imports System.Drawing
 Imports System.Drawing.Printing
 Imports System.IO
 Imports System.Text
 Imports System.Text.RegularExpressions
-Imports System.Windows.Forms
 
 Namespace C1.Win.C1FlexGrid
     Public Class C1FlexGrid
@@ -20,10 +16,10 @@ Namespace C1.Win.C1FlexGrid
         Public ReadOnly Property Styles As New CellStyleCollection
         Public ReadOnly Property Tree As New GridTree
         Public Property AllowDelete As Boolean
-        Public Property AllowDragging As AllowDraggingEnum
-        Public Property AllowSorting As AllowSortingEnum
+        Public Property AllowDragging As AllowDraggingEnum = AllowDraggingEnum.Columns
+        Public Property AllowSorting As AllowSortingEnum = AllowSortingEnum.Free
         Public Property AllowMerging As AllowMergingEnum
-        Public Property AllowResizing As AllowResizingEnum
+        Public Property AllowResizing As AllowResizingEnum = AllowResizingEnum.Columns
         Public Property AllowEditing As Boolean = True
         Public Property BorderStyle As Util.BaseControls.BorderStyleEnum
         Public Property KeyActionEnter As KeyActionEnum
@@ -301,11 +297,12 @@ Namespace C1.Win.C1FlexGrid
             Changed()
         End Sub
 
-        ''' <summary>Sorts the rows below the fixed rows on one column (stable).</summary>
+        ''' <summary>Sorts the data rows below the fixed rows on one column (stable); node rows keep their places.</summary>
         Public Sub Sort(order As SortFlags, col As Integer)
-            Dim L As List(Of Row) = Rows.L, n As Integer = L.Count - If(L.Count > 0 AndAlso L(L.Count - 1).isNewRow, 1, 0)
-            If n - Rows.Fixed < 2 Then Return
-            Dim c As Column = Cols(col), part As List(Of Row) = L.GetRange(Rows.Fixed, n - Rows.Fixed)
+            Dim L As List(Of Row) = Rows.L, c As Column = Cols(col), slots As New List(Of Integer), part As New List(Of Row)
+            For i As Integer = Rows.Fixed To L.Count - 1
+                If Not L(i).isNodeRow AndAlso Not L(i).isNewRow Then slots.Add(i) : part.Add(L(i))
+            Next
             Dim pos As New Dictionary(Of Row, Integer)
             For i As Integer = 0 To part.Count - 1 : pos(part(i)) = i : Next
             part.Sort(Function(a, b)
@@ -314,8 +311,7 @@ Namespace C1.Win.C1FlexGrid
                           Dim k As Integer = Compare(va, vb) * If(order = SortFlags.Descending, -1, 1)
                           Return If(k <> 0, k, pos(a) - pos(b))
                       End Function)
-            L.RemoveRange(Rows.Fixed, part.Count)
-            L.InsertRange(Rows.Fixed, part)
+            For i As Integer = 0 To slots.Count - 1 : L(slots(i)) = part(i) : Next
             Rows.Sync()
         End Sub
         Private Shared Function Compare(a As Object, b As Object) As Integer
@@ -472,6 +468,7 @@ Namespace C1.Win.C1FlexGrid
                 If Not Styles.EmptyArea.BackColor.IsEmpty Then dgv.BackgroundColor = Styles.EmptyArea.BackColor
                 If Not Styles.Highlight.BackColor.IsEmpty Then dgv.DefaultCellStyle.SelectionBackColor = Styles.Highlight.BackColor
                 If Not Styles.Focus.BackColor.IsEmpty AndAlso SelectionMode = SelectionModeEnum.Row Then dgv.DefaultCellStyle.SelectionBackColor = Styles.Focus.BackColor
+                If Not Styles.Focus.ForeColor.IsEmpty Then dgv.DefaultCellStyle.SelectionForeColor = Styles.Focus.ForeColor
                 If dgv.ColumnCount > 0 Then dgv.RowCount = vis.Count
                 If top > 0 AndAlso top < vis.Count Then dgv.FirstDisplayedScrollingRowIndex = top
                 ShowCurrent()
@@ -590,7 +587,7 @@ Namespace C1.Win.C1FlexGrid
         Private Sub Dgv_KeyDown(sender As Object, e As KeyEventArgs)
             If e.KeyCode = Keys.F2 Then
                 StartEdit(Nothing) : e.Handled = True
-            ElseIf e.KeyCode = Keys.Delete AndAlso AllowDelete AndAlso SelectionMode = SelectionModeEnum.Row AndAlso _row >= Rows.Fixed AndAlso _row < Rows.Count AndAlso Not Rows(_row).isNewRow Then
+            ElseIf e.KeyCode = Keys.Delete AndAlso AllowDelete AndAlso AllowEditing AndAlso SelectionMode = SelectionModeEnum.Row AndAlso _row >= Rows.Fixed AndAlso _row < Rows.Count AndAlso Not Rows(_row).isNewRow Then
                 RemoveItem(_row)
             End If
         End Sub

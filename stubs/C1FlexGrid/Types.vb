@@ -1,8 +1,4 @@
 ' Stand-in for ComponentOne C1FlexGrid (C1.Win.C1FlexGrid): enums, event arguments, styles, rows and columns of the grid model.
-Imports System.Collections
-Imports System.Collections.Generic
-Imports System.Drawing
-Imports System.Windows.Forms
 
 Namespace C1.Win.C1FlexGrid.Util.BaseControls
     Public Enum BorderStyleEnum
@@ -26,7 +22,6 @@ Namespace C1.Win.C1FlexGrid
     End Enum
     Public Enum AllowSortingEnum
         None
-        SingleColumn
         MultiColumn
         Free
     End Enum
@@ -44,9 +39,7 @@ Namespace C1.Win.C1FlexGrid
         Descending = 2
     End Enum
     Public Enum TextAlignEnum
-        GeneralCenter
         LeftCenter
-        CenterCenter
         RightCenter
     End Enum
     <Flags> Public Enum PrintGridFlags
@@ -166,7 +159,7 @@ Namespace C1.Win.C1FlexGrid
         Private ReadOnly d As New Dictionary(Of String, CellStyle)(StringComparer.OrdinalIgnoreCase)
         Friend Sub New()
             For Each n As String In [Enum].GetNames(GetType(CellStyleEnum))
-                d(n) = New CellStyle(n)
+                d(n) = New CellStyle(n) With {.BackColor = If(n.StartsWith("Subtotal"), SystemColors.ControlLight, Color.Empty)}
             Next
             Normal = d("Normal") : Alternate = d("Alternate") : Fixed = d("Fixed") : Highlight = d("Highlight") : Focus = d("Focus") : EmptyArea = d("EmptyArea")
         End Sub

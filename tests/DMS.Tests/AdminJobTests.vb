@@ -20,6 +20,7 @@ Public Class AdminJobTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         SystemGlobals.Forms.CloseAll()
+        UserGlobals.gUserID = 1 : UserGlobals.gUserGroupID = 0 : UserGlobals.blnAdmin = True ' after a test's own log-in
     End Sub
 
     Private Shared Function Show(name As String, Optional dll As String = "") As Form
@@ -210,27 +211,26 @@ Public Class AdminJobTests
 
     <Fact>
     Public Sub CropAdministrationMapsACropGroupsCropsAndHidesACrop()
-        Dim frm = Show("frmCropSync")
-        Dim crops = Find(Of C1FlexGrid)(frm, "flexCrops")
-        Dim code = CInt(crops(1, 0)), variety = CStr(crops(1, 2)), other = CInt(Scalar("SELECT MAX(CropCode) FROM APP_Crop WHERE CropCode <> " & code))
-        Dim where = " FROM PM_SyncCrops WHERE CropCode = " & code & " AND Variety = '" & variety & "'"
-        Dim was = Scalar("SELECT ReplaceCrop" & where)
-        Edit(frm, crops, 1, 3, other)
-        Assert.Equal(other, CInt(Scalar("SELECT ReplaceCrop" & where)))
-        Edit(frm, crops, 1, 3, was)
+        Keeping({"PM_SyncCrops", "PM_CropGroup", "PM_CropGroupDetail", "APP_Crop"},
+            Sub()
+                Dim frm = Show("frmCropSync")
+                Dim crops = Find(Of C1FlexGrid)(frm, "flexCrops")
+                Dim code = CInt(crops(1, 0)), other = CInt(Scalar("SELECT MAX(CropCode) FROM APP_Crop WHERE CropCode <> " & code))
+                Edit(frm, crops, 1, 3, other)
+                Assert.Equal(other, CInt(Scalar("SELECT ReplaceCrop FROM PM_SyncCrops WHERE CropCode = " & code & " AND Variety = '" & CStr(crops(1, 2)) & "'")))
 
-        Find(Of TabControl)(frm, "tabCrops").SelectedIndex = 2
-        Dim groups = Find(Of C1FlexGrid)(frm, "flexCropGroup"), name = "Crops " & (Now.Ticks Mod 10000000)
-        Find(Of TextBox)(frm, "txtGroupName").Text = name
-        groups(1, "Select") = True : groups(2, "Select") = True
-        Click(frm, "btnSave")
-        Assert.Equal(CStr(groups(1, "CropCode")) & "," & CStr(groups(2, "CropCode")),
-                     CStr(Scalar("SELECT GROUP_CONCAT(d.CropCode ORDER BY d.CropCode) FROM PM_CropGroupDetail d INNER JOIN PM_CropGroup g ON g.CropGroupID = d.CropGroupID WHERE g.CropGroupName = '" & name & "'")))
+                Find(Of TabControl)(frm, "tabCrops").SelectedIndex = 2
+                Dim groups = Find(Of C1FlexGrid)(frm, "flexCropGroup")
+                Find(Of TextBox)(frm, "txtGroupName").Text = "New crops"
+                groups(1, "Select") = True : groups(2, "Select") = True
+                Click(frm, "btnSave")
+                Assert.Equal(CStr(groups(1, "CropCode")) & "," & CStr(groups(2, "CropCode")),
+                             CStr(Scalar("SELECT GROUP_CONCAT(d.CropCode ORDER BY d.CropCode) FROM PM_CropGroupDetail d INNER JOIN PM_CropGroup g ON g.CropGroupID = d.CropGroupID WHERE g.CropGroupName = 'New crops'")))
 
-        Dim aliases = Find(Of C1FlexGrid)(frm, "flexCropAlias"), crop = CInt(aliases(1, 0))
-        Edit(frm, aliases, 1, "Hide", True)
-        Assert.True(CBool(Scalar("SELECT Hide FROM APP_Crop WHERE CropCode = " & crop)))
-        Edit(frm, aliases, 1, "Hide", False)
+                Dim aliases = Find(Of C1FlexGrid)(frm, "flexCropAlias"), crop = CInt(aliases(1, 0))
+                Edit(frm, aliases, 1, "Hide", True)
+                Assert.True(CBool(Scalar("SELECT Hide FROM APP_Crop WHERE CropCode = " & crop)))
+            End Sub)
     End Sub
 
     <Fact>
@@ -297,6 +297,14 @@ Public Class AdminJobTests
     Public Sub ApplicationSettingsAreStoredTheLogClearedAndATestMailSent()
         Dim s = SystemGlobals.mySettings, saved = {s("ShowStatusBar"), s("ErrorLevel"), s("SmtpServer"), s("SmtpDefaultCred")}
         Dim sink = Process.Start(New ProcessStartInfo("/usr/bin/python3", "-u -m smtpd -n -c DebuggingServer 127.0.0.1:25") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        For i = 1 To 50 ' until the sink listens
+            Try
+                Using c As New Net.Sockets.TcpClient("127.0.0.1", 25) : End Using
+                Exit For
+            Catch ex As Net.Sockets.SocketException
+                Threading.Thread.Sleep(100)
+            End Try
+        Next
         For Each k In {"ClearErrorLogOnStartup", "BackgroundImage"} : If s(k) = Nothing Then s(k) = True ' as Main and frmMain store them
         Next
         Try
@@ -319,6 +327,7 @@ Public Class AdminJobTests
             Assert.Contains("Subject: Produce Manager test e-mail", sink.StandardOutput.ReadToEnd())
         Finally
             If Not sink.HasExited Then sink.Kill()
+            sink.WaitForExit() ' the port is free again for the next test
             s("ShowStatusBar") = saved(0) : s("ErrorLevel") = saved(1) : s("SmtpServer") = saved(2) : s("SmtpDefaultCred") = saved(3)
             s.SaveNow()
         End Try

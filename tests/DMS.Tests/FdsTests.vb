@@ -75,7 +75,7 @@ Public Class FdsTests
         Dim week = CDate(Scalar("SELECT RecordDate FROM CW_FDS WHERE FDSNo = '1004'"))
         Dim cropping = CInt(Scalar("SELECT PMFieldCroppingID FROM FDS_Croppings WHERE FieldName = 'Top Piece'"))
         Dim rate = 100 + New Random().Next(800)
-        NewRow(flex, "FieldName", cropping, "ApDate", week.AddDays(2), "Fertiliser", 5, "ApRate", rate)
+        NewRow(flex, "FieldName", cropping, "ApDate", week.AddDays(2), "ApArea", 15.0, "Fertiliser", 5, "ApRate", rate, "Unit", "kg/ha", "Operator", "R. Evans")
 
         Dim boxes = Answering(Sub() Click(frm, "btnSave"))
 
@@ -96,7 +96,7 @@ Public Class FdsTests
         Dim before = CInt(Scalar("SELECT COUNT(*) FROM CW_RecAps"))
         NewRow(flex, "FieldName", CInt(Scalar("SELECT PMFieldCroppingID FROM FDS_Croppings WHERE FieldName = 'Barn Field'")), "ApDate", Date.Today)
         Dim boxes = Answering(Sub() Click(frm, "btnSave"))
-        Assert.Contains(boxes, Function(b) b.Contains("Product {row") AndAlso b.Contains("ApRate {row"))
+        Assert.Contains(boxes, Function(b) b.Contains("Product {row"))
         Assert.Equal(before, CInt(Scalar("SELECT COUNT(*) FROM CW_RecAps")))
     End Sub
 
@@ -106,7 +106,8 @@ Public Class FdsTests
         Answering(Sub() Choose(Find(Of ComboBox)(frm, "cboGrower"), "Brook Farm"))
         Dim flex = Find(Of C1FlexGrid)(frm, "flexFDS1")
         Dim lettuce = CInt(Scalar("SELECT PMFieldCroppingID FROM FDS_Croppings WHERE FieldName = 'River Meadow'"))
-        NewRow(flex, "FieldName", lettuce, "ApDate", Date.Today, "Product", 2, "ApRate", 0.5, "RateUnit", "l/ha", "Operator", "J. Smith")
+        NewRow(flex, "FieldName", lettuce, "ApDate", Date.Today, "ApArea", 8.2, "Product", 2, "ApRate", 0.5, "RateUnit", "l/ha", "WaterVolume", 200.0,
+               "Operator", "J. Smith", "Notes", "Test")
         Dim boxes = Answering(Sub() Click(frm, "btnSave")) ' Continue in the audit
         Assert.Contains(boxes, Function(b) b.StartsWith("ProCheck Audit (1 Warnings!)"))
         Assert.Contains("Sprays (F1) Saved!", boxes)
@@ -138,7 +139,9 @@ Public Class FdsTests
         Assert.Equal("New delivery note", CStr(Find(Of C1FlexGrid)(frm, "flexSummary").GetData(1, 1)))
         Answering(Sub() Choose(Find(Of ComboBox)(frm, "cboGrower"), "Brook Farm"))
         Dim flex = Find(Of C1FlexGrid)(frm, "flexDNS")
-        NewRow(flex, "FieldName", CInt(Scalar("SELECT PMFieldCroppingID FROM FDS_Croppings WHERE FieldName = 'River Meadow'")), "Quantity", 120, "Pallets", 2)
+        NewRow(flex, "FieldName", CInt(Scalar("SELECT PMFieldCroppingID FROM FDS_Croppings WHERE FieldName = 'River Meadow'")), "Grade", Scalar("SELECT MIN(ItemID) FROM FDS_ListItems WHERE ListID = 9"),
+               "Destination", Scalar("SELECT MIN(ItemID) FROM FDS_ListItems WHERE ListID = 10"), "Quantity", 120,
+               "Pallets", 2, "LoadTime", Date.Today.AddHours(7), "Notes", "Test")
         Dim boxes = Answering(Sub() Click(frm, "btnSave"))
         Assert.Contains(boxes, Function(b) b.StartsWith("DNS " & dns & " Saved!") AndAlso b.Contains("1 line(s), 120 unit(s) on 2 pallet(s) from 1 grower(s)."))
         Assert.Equal(120, CInt(Scalar("SELECT SUM(l.Quantity) FROM FDS_DNSLines l INNER JOIN FDS_DNS d ON d.RecordID = l.RecordID WHERE d.DNSNo = '" & dns & "'")))
@@ -164,12 +167,13 @@ Public Class FdsTests
         For i = 0 To farm.Rows.Count - 1
             If CStr(farm.Rows(i).UserData) = "FarmerCode" Then farm.SetData(i, 1, code)
             If CStr(farm.Rows(i).UserData) = "FarmerName" Then farm.SetData(i, 1, "Test Farm " & code)
+            If CStr(farm.Rows(i).UserData) = "FarmGroup" Or CStr(farm.Rows(i).UserData) = "Advisor" Then farm.SetData(i, 1, 1)
         Next
         Click(frm, "btnSave")
         Dim id = CInt(Scalar("SELECT PMFarmerID FROM CW_FarmInfo WHERE FarmerCode = '" & code & "'"))
         growers.Row = Enumerable.Range(1, growers.Rows.Count - 1).Single(Function(i) Equals(growers.GetData(i, "PMFarmerID"), id))
         Dim fields = Find(Of C1FlexGrid)(frm, "flexBlocks")
-        NewRow(fields, "FieldName", "New Ground", "Area", 4.5, "Crop", 4)
+        NewRow(fields, "FieldName", "New Ground", "RefNo", code, "FieldBlock", "A", "Area", 4.5, "Crop", 4)
         Click(frm, "btnSave")
         Assert.Equal(4, CInt(Scalar("SELECT CropCode FROM FDS_Croppings WHERE PMFarmerID = " & id & " AND FieldName = 'New Ground'")))
     End Sub

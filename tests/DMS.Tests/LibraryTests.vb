@@ -88,12 +88,16 @@ Public Class LibraryTests
     Public Sub SigningInWhileAnotherWorkstationHasASessionAsksBeforeEndingIt()
         Exec("INSERT INTO PM_UserLog (UserID, Workstation, WindowsUser, AppName, LoggedIn, Active) VALUES (3, 'OTHER-PC', 'sam', '" & PMdb.AppName & "', NOW(), 1)")
         Dim other = CInt(Scalar("SELECT MAX(UserLogID) FROM PM_UserLog"))
-        Assert.False(SignInAnswering("No"))
-        Assert.Equal(other, CInt(Scalar("SELECT MAX(UserLogID) FROM PM_UserLog WHERE Active = 1"))) ' declined: left as it was
-        Assert.True(SignInAnswering("Yes"))
-        Assert.Equal("0 1", Scalar("SELECT CONCAT(Active + 0, ' ', Terminate + 0) FROM PM_UserLog WHERE UserLogID = " & other))
-        Assert.True(LoginFunctions.SessionActive())
-        LoginFunctions.SignOut()
+        Try
+            Assert.False(SignInAnswering("No"))
+            Assert.Equal(other, CInt(Scalar("SELECT MAX(UserLogID) FROM PM_UserLog WHERE Active = 1"))) ' declined: left as it was
+            Assert.True(SignInAnswering("Yes"))
+            Assert.Equal("0 1", Scalar("SELECT CONCAT(Active + 0, ' ', Terminate + 0) FROM PM_UserLog WHERE UserLogID = " & other))
+            Assert.True(LoginFunctions.SessionActive())
+        Finally
+            LoginFunctions.SignOut()
+            Exec("UPDATE PM_UserLog SET Active = 0 WHERE UserLogID = " & other)
+        End Try
     End Sub
 
     ' Signs user 3 in, answering the question about the other workstation's session with the given button.
