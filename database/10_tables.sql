@@ -1,5 +1,5 @@
 -- DMS database (MariaDB, sql_mode MSSQL): tables that DMSClient (003), PMClassLib (002) and DataAnalyser (001) use.
--- CW_* tables hold the records imported from the field-recording app (CropWalker); each CW row is keyed by the
+-- CW_* tables hold the records imported from the field-recording app; each CW row is keyed by the
 -- recording user (UserID) and that user's own id (FarmerID, FieldID, FieldCroppingID, ProductCode), and carries a
 -- DMS identity (PM...ID). RecordStatus: < 180 live, < 201 not deleted, 201 deleted; PROCHECK_* rows: < 3 live.
 

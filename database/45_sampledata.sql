@@ -25,7 +25,7 @@ INSERT INTO PM_Users (UserID, FullName, UserName, Password, PMPassword, PMLocale
 -- Screen rights of the group (a member's rights are its group's): add on menus 1 and 2, add on kiosk screen 1.
 INSERT INTO PM_UserPermissions (UserID, PermissionTitle, PermissionType, PermissionAllow) VALUES (2, 1, 11, 1), (2, 2, 11, 1), (2, 1, 21, 1);
 INSERT INTO PM_UserLog (UserID, Workstation, WindowsUser, AppName, AppVersion, LoggedIn, LoggedOut, Active, Terminate) VALUES
-(3, 'OFFICE-PC2', 'sam', 'CropWalker DMS Client', '1.0.0', NOW() - INTERVAL 2 DAY, NOW() - INTERVAL 2 DAY + INTERVAL 3 HOUR, 0, 0);
+(3, 'OFFICE-PC2', 'sam', 'DMS Client', '1.0.0', NOW() - INTERVAL 2 DAY, NOW() - INTERVAL 2 DAY + INTERVAL 3 HOUR, 0, 0);
 
 -- Data groups: "North region" = all farms of recording user 4 (the ordinary user's group sees only these); one farm group.
 INSERT INTO PM_DataGroup (DataGroupID, DataGroupName) VALUES (1, 'North region'), (2, 'Potato growers');
@@ -107,7 +107,7 @@ INSERT INTO CW_RecAps (UserID, FieldCroppingID, ApDate, ApEndDate, ApArea, Produ
 
 -- A warning accepted earlier (shown under previous warnings when cropping 1 is audited).
 INSERT INTO PM_AuditWarnings (PMApplicationID, WarningID, Warning, UserID, AppName, Accepted) VALUES
-(3, 3, 'Approval revoked before the application', 1, 'CropWalker DMS Client', @d - INTERVAL 19 DAY);
+(3, 3, 'Approval revoked before the application', 1, 'DMS Client', @d - INTERVAL 19 DAY);
 
 INSERT INTO CW_FertAps (UserID, FieldCroppingID, ApDate, ApEndDate, ApArea, ProductCode, ApRate, Unit, OpName) VALUES
 (4, 1, @d - INTERVAL 40 DAY, @d - INTERVAL 40 DAY, 12.5, 7, 200, 'kg/ha', 'R. Evans'),

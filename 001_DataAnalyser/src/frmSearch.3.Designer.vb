@@ -401,13 +401,14 @@ Partial Class frmSearch
         Me.tabMain.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
                     Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        ' Sized before its pages are added, so the pages keep the size their anchored controls were laid out for.
+        Me.tabMain.Size = New System.Drawing.Size(716, 480)
         Me.tabMain.Controls.Add(Me.tpgSelect)
         Me.tabMain.Controls.Add(Me.tpgChart)
         Me.tabMain.Font = New System.Drawing.Font("Verdana", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.tabMain.Location = New System.Drawing.Point(1, 3)
         Me.tabMain.Name = "tabMain"
         Me.tabMain.SelectedIndex = 0
-        Me.tabMain.Size = New System.Drawing.Size(716, 480)
         Me.tabMain.TabIndex = 2
         '
         'tpgSelect

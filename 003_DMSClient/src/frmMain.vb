@@ -123,6 +123,8 @@ Public Class frmMain
             PMdb.cnn.Close()
         End If
         mySettings.Close()
+        ' Mono's Application.Exit raises Closing on this closed form again (a second exit question); unhooked first.
+        RemoveHandler MyBase.Closing, AddressOf frmMain_Closing
         Application.Exit()
     End Sub
 

@@ -503,7 +503,7 @@ Namespace C1.Win.C1FlexGrid
             If r < 0 OrElse e.ColumnIndex >= Cols.Count Then Return
             If TypeOf dgv.Columns(e.ColumnIndex) Is DataGridViewCheckBoxColumn Then
                 Dim v As Object = GetData(r, e.ColumnIndex)
-                e.Value = TypeOf v Is Boolean AndAlso CBool(v)
+                e.Value = IsChecked(v)
             Else
                 Dim s As String = GetDataDisplay(r, e.ColumnIndex)
                 If Rows(r).isNodeRow AndAlso e.ColumnIndex = Tree.Column Then s = If(Rows(r).collapsed, "+ ", "- ") & s
@@ -537,6 +537,12 @@ Namespace C1.Win.C1FlexGrid
             If r >= 0 Then MoveTo(r, dgv.CurrentCell.ColumnIndex)
         End Sub
 
+        ''' <summary>A check-box cell's state: a Boolean, or the text of one ("True") stored before the column became Boolean.</summary>
+        Private Shared Function IsChecked(v As Object) As Boolean
+            Dim b As Boolean
+            Return If(TypeOf v Is Boolean, CBool(v), Boolean.TryParse(Convert.ToString(v), b) AndAlso b)
+        End Function
+
         Private Sub Dgv_CellClick(sender As Object, e As DataGridViewCellEventArgs)
             Dim r As Integer = ModelRow(e.RowIndex)
             If r < 0 OrElse e.ColumnIndex < 0 Then Return
@@ -547,7 +553,7 @@ Namespace C1.Win.C1FlexGrid
                 RaiseEvent BeforeEdit(Me, a)
                 If a.Cancel Then Return
                 Dim v As Object = GetData(r, e.ColumnIndex)
-                Commit(r, e.ColumnIndex, Not (TypeOf v Is Boolean AndAlso CBool(v)))
+                Commit(r, e.ColumnIndex, Not IsChecked(v))
             End If
         End Sub
 

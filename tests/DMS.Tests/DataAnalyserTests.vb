@@ -15,7 +15,7 @@ Public Class DataAnalyserTests
         DataAnalyser.SystemGlobals.blnAdmin = True
         DataAnalyser.SystemGlobals.SetDBCaptions(myCaptions.rmdb)
         TestDatabase.Exec("DELETE FROM TEMP_Farms WHERE UserID = 1")
-        TestDatabase.Exec("INSERT INTO TEMP_Farms (PMFarmerID, UserID, Selected) SELECT PMFarmerID, 1, 1 FROM CW_FarmInfo WHERE Hide = 0")
+        TestDatabase.Exec("INSERT INTO TEMP_Farms (PMFarmerID, UserID, Selected) SELECT PMFarmerID, 1, 1 FROM CW_FarmInfo WHERE RecordStatus < 180 AND Hide = 0") ' as the login does
     End Sub
 
     Private Shared Function Ctl(Of T As Control)(frm As Form, name As String) As T
@@ -82,6 +82,10 @@ Public Class DataAnalyserTests
             Assert.Equal({"FarmerName", "Farm Name", "10"}, {flex(1, 2), flex(1, 0), flex(1, 5)})
             Assert.Equal("FROM FNC_DA_FieldSummary(1) Search", Field(frm, "sFrom"))
             Assert.Equal("100", Ctl(Of TextBox)(frm, "txtTimeout").Text)
+            ' its settings file and error log are the ones beside the DLL, wherever the program was started from
+            Dim dll = GetType(DataAnalyser.frmSearch).Assembly
+            Assert.Equal(IO.Path.GetDirectoryName(dll.Location) & IO.Path.DirectorySeparatorChar,
+                         dll.GetType("DataAnalyser.ClassGlobals").GetField("AppPath", BindingFlags.Public Or BindingFlags.Static).GetValue(Nothing))
         End Using
     End Sub
 
@@ -120,7 +124,7 @@ Public Class DataAnalyserTests
     Public Sub ClearSelectionEmptiesTheCriteriaAndDeleteRemovesAResultRow()
         Using frm = OpenSearch()
             Dim sel = Ctl(Of C1FlexGrid)(frm, "flexSelect"), res = Ctl(Of C1FlexGrid)(frm, "flexResults")
-            Criteria(frm, "Crop", "=", "Wheat")
+            Criteria(frm, "FarmerName") : Criteria(frm, "Crop", "=", "Wheat")
             Run(frm, "RunFillGrid")
             Dim rows = res.Rows.Count, second = res(2, 0)
             res.Row = 1
@@ -204,6 +208,97 @@ Public Class DataAnalyserTests
             Next
         End Using
         IO.Directory.Delete(dir, True)
+    End Sub
+
+    <Fact>
+    Public Sub PrintPreviewShowsTheResultsInEachModeAndTheChartPrintsUnderTheTitleGiven()
+        Using frm = OpenSearch()
+            Criteria(frm, "Crop") : Criteria(frm, "ApRate", summary:="Sum")
+            Run(frm, "RunFillGrid")
+            Dim mode = Ctl(Of ComboBox)(frm, "cboPrintMode")
+            For i = 0 To 2
+                mode.SelectedIndex = i
+                Dim shown = Answering(Sub() Run(frm, "btnPreviewGrid_Click", Nothing, EventArgs.Empty), Sub(f) f.Close())
+                Assert.IsType(Of PrintPreviewDialog)(shown.Single())
+            Next
+            Ctl(Of TextBox)(frm, "txtSaveName").Text = "Rates"
+            Dim dialogs = Answering(Sub() Run(frm, "btnPrintChart_Click", Nothing, EventArgs.Empty),
+                                    Sub(f)
+                                        Dim box = AllControls(f).OfType(Of TextBox).FirstOrDefault()
+                                        If box IsNot Nothing AndAlso box.Text = "Rates" Then box.Text = "Rates by crop" : f.DialogResult = DialogResult.OK Else f.DialogResult = DialogResult.Cancel
+                                    End Sub)
+            Assert.Equal(2, dialogs.Count) ' the title asked for, then the printer dialog
+            Assert.Equal("Rates by crop", Ctl(Of C1.Win.C1Chart.C1Chart)(frm, "chartResults").Header.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub OptionsFreezeAppendsMergeSetsTheGridAndTheTimeoutIsKept()
+        Using frm = OpenSearch()
+            Dim res = Ctl(Of C1FlexGrid)(frm, "flexResults")
+            Criteria(frm, "FarmerName") : Criteria(frm, "Crop", "=", "Wheat")
+            Ctl(Of TextBox)(frm, "txtTimeout").Text = "7"
+            Dim settings = GetType(DataAnalyser.frmSearch).Assembly.GetType("DataAnalyser.ClassGlobals").GetField("mySettings", BindingFlags.Public Or BindingFlags.Static).GetValue(Nothing)
+            Assert.Equal("7", CallByName(settings, "OptionValue", CallType.Get, "CommandTimeout"))
+            Run(frm, "RunFillGrid")
+            Dim rows = res.Rows.Count - 1
+            Ctl(Of CheckBox)(frm, "chkFreeze").Checked = True
+            Assert.False(Ctl(Of ComboBox)(frm, "cboSource").Enabled)
+            Run(frm, "RunFillGrid")
+            Assert.Equal(2 * rows, res.Rows.Count - 1)
+            Ctl(Of CheckBox)(frm, "chkMerge").Checked = True
+            Assert.Equal(AllowMergingEnum.RestrictAll, res.AllowMerging)
+            Assert.True(res.Cols(0).AllowMerging)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DictionaryEditorSavesShowPositionAndMajorOfEditedRows()
+        Dim id = CInt(TestDatabase.Scalar("SELECT DictionaryItemID FROM APP_DictionaryItems WHERE SourceID = 1 AND FieldName = 'Variety'"))
+        Try
+            Using frm As New DataAnalyser.frmDictionary
+                Run(frm, "frmDictionary_Load", frm, EventArgs.Empty)
+                Dim flex = Ctl(Of C1FlexGrid)(frm, "flexSelect")
+                Dim r = Enumerable.Range(1, flex.Rows.Count - 1).First(Function(i) CInt(flex(i, 2)) = id)
+                Assert.Equal("Variety", flex(r, 0))
+                flex.SetData(r, 3, 44) : Run(frm, "flexSelect_AfterEdit", flex, New RowColEventArgs(r, 3))
+                flex.SetData(r, 4, True) : Run(frm, "flexSelect_AfterEdit", flex, New RowColEventArgs(r, 4))
+                Assert.Single(Answering(Sub() Run(frm, "btnSave_Click", Nothing, EventArgs.Empty)))
+            End Using
+            Assert.Equal(44, CInt(TestDatabase.Scalar("SELECT PositionInList FROM APP_DictionaryItems WHERE DictionaryItemID = " & id)))
+            Assert.Equal(1, CInt(TestDatabase.Scalar("SELECT Major + 0 FROM APP_DictionaryItems WHERE DictionaryItemID = " & id)))
+        Finally
+            TestDatabase.Exec("UPDATE APP_DictionaryItems SET PositionInList = 4, Major = 0 WHERE DictionaryItemID = " & id)
+        End Try
+    End Sub
+
+    ' BuildSQL: each data type's operators, BETWEEN, several values, NULL tests, aggregates with GROUP BY, descending sort.
+    ' Source 0 is Field Summary, 1 Agchem Applications; Crop is always ticked.
+    <Theory>
+    <InlineData(1, "OffLabel", "=", "Yes", "", "", "WHERE ((OffLabel = 1))")>
+    <InlineData(1, "OffLabel", "=", "No", "", "", "(OffLabel = 0)")>
+    <InlineData(1, "CropYear", ">", "2025", "", "", "(CropYear > 2025)")>
+    <InlineData(1, "ApRate", "<=", " 1.50 ", "", "", "(ApRate <= 1.50)")>
+    <InlineData(1, "ApRate", "Between", "0.5 and 2", "", "", "(ApRate Between 0.5 AND 2)")>
+    <InlineData(1, "ApDate", ">=", "2026-03-01", "", "", "(ApDate >= CONVERT(DATETIME, '2026-03-01 00:00:00', 102))")>
+    <InlineData(1, "ApDate", "Between", "2026-02-01 AND 2026-02-28", "", "", "(ApDate Between CONVERT(DATETIME, '2026-02-01 00:00:00', 102) AND CONVERT(DATETIME, '2026-02-28 00:00:00', 102))")>
+    <InlineData(1, "Crop", "=", "O'Brien", "", "", "SELECT DISTINCT Crop AS [Crop] FROM FNC_DA_Applications(1) Search WHERE ((Crop = 'O''Brien'))")>
+    <InlineData(1, "Crop", "Like", "W%", "", "", "(Crop Like 'W%')")>
+    <InlineData(1, "Crop", "= {..OR..}", "Wheat;Barley", "", "", "WHERE (((Crop)='Wheat' OR (Crop)='Barley'))")>
+    <InlineData(1, "Crop", "Is Null", "", "", "", "(Crop IS NULL)")>
+    <InlineData(1, "Crop", "Is Not Null", "", "", "", "(Crop IS NOT NULL)")>
+    <InlineData(1, "ApRate", "", "", "Sum", "", "SELECT Crop AS [Crop], ROUND(SUM(ApRate),2) AS [Rate] FROM FNC_DA_Applications(1) Search GROUP BY Crop")>
+    <InlineData(0, "PrevCrop", "", "", "Count", "Descending", "SELECT Crop AS [Crop], COUNT(DISTINCT PrevCrop) AS [PrevCrop] FROM FNC_DA_FieldSummary(1) Search GROUP BY Crop ORDER BY COUNT(PrevCrop) DESC")>
+    <InlineData(1, "ApDate", "", "", "", "Descending", "ORDER BY ApDate DESC")>
+    <InlineData(1, "ApRate", ">", "", "", "", "")>
+    Public Sub BuildSqlRules(src As Integer, fieldName As String, op As String, value As String, summary As String, sort As String, expected As String)
+        Using frm = OpenSearch(src)
+            If fieldName <> "Crop" Then Criteria(frm, "Crop")
+            Criteria(frm, fieldName, If(op = "", Nothing, op), If(value = "", Nothing, value), If(summary = "", Nothing, summary), If(sort = "", Nothing, sort))
+            Dim shown = Answering(Sub() Run(frm, "BuildSQL"))
+            Dim sql = CStr(Field(frm, "GridSQL"))
+            If expected = "" Then Assert.Equal({"", "1"}, {sql, CStr(shown.Count)}) Else Assert.Contains(expected, sql) : Assert.Empty(shown)
+        End Using
     End Sub
 
     Private Shared Function AllControls(c As Control) As IEnumerable(Of Control)

@@ -241,23 +241,23 @@ Public Class DmsJobTests
     Public Sub ServerDialogSavesOnlyAConnectionThatOpens()
         Dim file = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(clsSettings).Assembly.Location), "AppSettings.xml")
         Dim saved = IO.File.ReadAllText(file)
+        Dim f As New frmServer With {.myDb = New clsDatabase(False)}
         Try
-            Using f As New frmServer With {.myDb = New clsDatabase(False)}
-                f.Show()
-                Find(Of TextBox)(f, "txtServerName").Text = TestDatabase.Server
-                Find(Of TextBox)(f, "txtUsername").Text = User
-                Find(Of TextBox)(f, "txtPassword").Text = Password
-                Find(Of TextBox)(f, "txtDatabaseName").Text = "NoSuchDatabase"
-                Find(Of TextBox)(f, "txtTimeout").Text = "17"
-                Assert.StartsWith("Unable to connect", Answering(Sub() Find(Of Button)(f, "btnSave").PerformClick()).Single())
-                Assert.NotEqual("17", New clsSettings().OptionValue("ConnectionTimeout"))
-                Find(Of TextBox)(f, "txtDatabaseName").Text = TestDatabase.Database
-                Answering(Sub() Find(Of Button)(f, "btnSave").PerformClick())
-                If f.DialogResult <> DialogResult.OK Then f.DialogResult = DialogResult.Cancel ' None would end the program (Quit)
-                Assert.Equal(DialogResult.OK, f.DialogResult)
-            End Using
+            f.Show()
+            Find(Of TextBox)(f, "txtServerName").Text = TestDatabase.Server
+            Find(Of TextBox)(f, "txtUsername").Text = User
+            Find(Of TextBox)(f, "txtPassword").Text = Password
+            Find(Of TextBox)(f, "txtDatabaseName").Text = "NoSuchDatabase"
+            Find(Of TextBox)(f, "txtTimeout").Text = "17"
+            Assert.StartsWith("Unable to connect", Answering(Sub() Find(Of Button)(f, "btnSave").PerformClick()).Single())
+            Assert.NotEqual("17", New clsSettings().OptionValue("ConnectionTimeout"))
+            Find(Of TextBox)(f, "txtDatabaseName").Text = TestDatabase.Database
+            Answering(Sub() Find(Of Button)(f, "btnSave").PerformClick())
+            Assert.Equal(DialogResult.OK, f.DialogResult)
             Assert.Equal("17", New clsSettings().OptionValue("ConnectionTimeout"))
         Finally
+            If f.DialogResult <> DialogResult.OK Then f.DialogResult = DialogResult.Cancel ' closing with None is Quit: the end of the program
+            f.Dispose()
             IO.File.WriteAllText(file, saved)
         End Try
     End Sub

@@ -135,7 +135,7 @@ Public Class FdsTests
         Dim frm = Show("frmDNS")
         Dim dns = "T" & Date.Now.Ticks Mod 100000000
         Find(Of TextBox)(frm, "txtDispatchNo").Text = dns
-        Click(frm, "btnSelectDispatchNo")
+        Answering(Sub() Click(frm, "btnSelectDispatchNo"))
         Assert.Equal("New delivery note", CStr(Find(Of C1FlexGrid)(frm, "flexSummary").GetData(1, 1)))
         Answering(Sub() Choose(Find(Of ComboBox)(frm, "cboGrower"), "Brook Farm"))
         Dim flex = Find(Of C1FlexGrid)(frm, "flexDNS")

@@ -6,21 +6,11 @@ Imports PMClassLib
 
 Public Class ReportTests
 
-    Private Shared Sub Globals(ByVal withDb As Boolean)
-        If mySettings Is Nothing Then mySettings = New clsSettings ' sets AppPath
-        If ErrLog Is Nothing Then ErrLog = New clsErrorLog
-        If withDb AndAlso (PMdb Is Nothing OrElse PMdb.cnn.State <> ConnectionState.Open) Then
-            PMdb = New clsDatabase
-            PMdb.UpdateConnectionSettings("(local)", "DMSData", 30, eAuthenticationMode.SQLAuth, "ProduceManager", "YOUR_DB_PASSWORD", False)
-            Assert.True(PMdb.OpenConnection(False))
-        End If
-    End Sub
-
     <Theory>
     <InlineData("RPT_ApplicationAnalysis", "rptApplicationAnalysis")>
     <InlineData("RPT_FieldHistory", "rptFieldHistory")>
     Public Sub EachFieldReportRendersFromSampleDataToAPdfWithPages(proc As String, report As String)
-        Globals(True)
+        TestDatabase.Open()
         gUserID = 1
         Dim sel As New SqlCommand("DELETE FROM TEMP_ReportSelection WHERE UserID = @UserID; " &
             "INSERT INTO TEMP_ReportSelection (SelectedID, UserID) SELECT PMFieldCroppingID, @UserID FROM CW_FieldCropping", PMdb.cnn)
@@ -50,7 +40,7 @@ Public Class ReportTests
 
     <Fact>
     Public Sub PreviewPagesTheRowsAndHandsTheDocumentToThePreview()
-        Globals(False)
+        TestDatabase.Open()
         Dim dt As New DataTable
         For Each c In {"FarmerName", "FieldName", "Crop", "Variety", "EventDate", "EventType", "Description", "Rate", "Unit", "Area", "OpName"}
             dt.Columns.Add(c)

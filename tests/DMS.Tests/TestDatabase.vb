@@ -19,7 +19,6 @@ Public Module TestDatabase
                 LocalizationFunctions.SetCurrentCulture("")
                 myCaptions = New clsCaptions("DMSClient.Captions", GetType(DMSClient.frmMain).Assembly)
                 PMdb = New clsDatabase(False)
-                PMdb.AppName = "CropWalker DMS Client"
                 PMdb.UpdateConnectionSettings(Server, Database, 30, eAuthenticationMode.SQLAuth, User, Password)
             End If
             If PMdb.cnn.State <> ConnectionState.Open AndAlso Not PMdb.OpenConnection(True) Then
