@@ -7,7 +7,7 @@ command -v mono >/dev/null || need+=(mono-complete)
 command -v xvfb-run >/dev/null || need+=(xvfb xauth)
 command -v openbox >/dev/null || need+=(openbox)
 command -v mariadbd >/dev/null || need+=(mariadb-server mariadb-client)
-command -v python3 >/dev/null || need+=(python3)
+[ -x /usr/bin/python3 ] || need+=(python3)
 command -v import >/dev/null || need+=(imagemagick)
 command -v cupsd >/dev/null || need+=(cups printer-driver-cups-pdf)
 if [ ${#need[@]} -gt 0 ]; then

@@ -19,6 +19,7 @@ Public Module TestDatabase
                 LocalizationFunctions.SetCurrentCulture("")
                 myCaptions = New clsCaptions("DMSClient.Captions", GetType(DMSClient.frmMain).Assembly)
                 PMdb = New clsDatabase(False)
+                PMdb.AppName = "DMS Client" ' Main sets the program's name; sessions in PM_UserLog are kept per application name
                 PMdb.UpdateConnectionSettings(Server, Database, 30, eAuthenticationMode.SQLAuth, User, Password)
             End If
             If PMdb.cnn.State <> ConnectionState.Open AndAlso Not PMdb.OpenConnection(True) Then
