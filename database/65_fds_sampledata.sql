@@ -71,7 +71,7 @@ INSERT INTO CW_FertAps (UserID, FieldCroppingID, ApDate, ApEndDate, ApArea, Prod
 INSERT INTO CW_FieldWork (UserID, FieldCroppingID, ApDate, ApArea, OpName, CostType, MakeModel, Comments, RecordID, Updated) VALUES
 (1, 9001, @mon - INTERVAL 14 DAY, 12.5, 'P. Novak', 'Rotavating', 'Tractor 90hp + rotavator', NULL, @s1, NOW()),
 (1, 9002, @mon - INTERVAL 4 DAY, 8.2, 'R. Evans', 'Hoeing', 'Tractor 90hp + rotavator', 'Between rows', @s2, NOW()),
-(1, 9003, @mon, 15, 'P. Novak', 'Rolling', 'Tractor 90hp + rotavator', NULL, @s4, NOW());
+(1, 9003, @mon, 15, 'P. Novak', 'Rolling', 'Tractor 90hp + rotavator', 'Light roll', @s4, NOW());
 INSERT INTO CW_Irrigation (UserID, FieldCroppingID, ApDate, ApEndDate, WaterSource, ApArea, Method, Quantity, Unit, Notes, RecordID, Updated) VALUES
 (1, 9001, @mon - INTERVAL 5 DAY + INTERVAL 6 HOUR, @mon - INTERVAL 5 DAY + INTERVAL 14 HOUR, 'Reservoir', 12.5, 'Rain gun', 25, 'mm', NULL, @s2, NOW()),
 (1, 9002, @mon - INTERVAL 3 DAY + INTERVAL 20 HOUR, @mon - INTERVAL 3 DAY + INTERVAL 23 HOUR, 'Borehole', 8.2, 'Drip', 12, 'mm', 'Night run', @s2, NOW());

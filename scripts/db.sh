@@ -2,7 +2,7 @@
 # Start/stop/reload the database for the SQL Server stand-in:
 #   MariaDB (own data folder, 127.0.0.1:3307 and its own socket, sql_mode MSSQL, case-insensitive names and collation)
 #   with database DMSData loaded from database/*.sql, and the TDS server (stubs/SqlServer) on 127.0.0.1:1433.
-# Usage: scripts/db.sh start|stop|reload
+# Usage: scripts/db.sh start|stop|reload   (reload: a fresh DMSData from database/*.sql, and the stand-in restarted)
 set -e
 ROOT="$(cd "$(dirname "$0")/.." && pwd)"
 DATA="${DMS_DATA:-/tmp/dms-mariadb}"
@@ -61,6 +61,7 @@ stop_all() {
 case "$1" in
   start) start_db; start_tds; echo "MariaDB on 127.0.0.1:$PORT, TDS stand-in on 127.0.0.1:$TDSPORT" ;;
   stop) stop_all ;;
-  reload) start_db; load ;;
+  reload) [ -f "$DATA/tds.pid" ] && { kill "$(cat "$DATA/tds.pid")" 2>/dev/null || true; }; rm -f "$DATA/tds.pid"; sleep 1
+          start_db; load; start_tds ;;
   *) echo "usage: $0 start|stop|reload"; exit 1 ;;
 esac

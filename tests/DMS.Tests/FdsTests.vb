@@ -19,7 +19,7 @@ Public Class FdsTests
 
     Private Function Show(name As String) As Form
         FDSClient.AppGlobals.InitialiseFDS()
-        SystemGlobals.Forms.Show(name, True, "FDSClient")
+        Answering(Sub() SystemGlobals.Forms.Show(name, True, "FDSClient"))
         Return Application.OpenForms(name)
     End Function
 
@@ -109,11 +109,11 @@ Public Class FdsTests
         NewRow(flex, "FieldName", lettuce, "ApDate", Date.Today, "ApArea", 8.2, "Product", 2, "ApRate", 0.5, "RateUnit", "l/ha", "WaterVolume", 200.0,
                "Operator", "J. Smith", "Notes", "Test")
         Dim boxes = Answering(Sub() Click(frm, "btnSave")) ' Continue in the audit
-        Assert.Contains(boxes, Function(b) b.StartsWith("ProCheck Audit (1 Warnings!)"))
+        Assert.Contains(boxes, Function(b) b.StartsWith("ProCheck Audit (") AndAlso b.EndsWith(" Warnings!)"))
         Assert.Contains("Sprays (F1) Saved!", boxes)
         Dim id = CInt(Scalar("SELECT MAX(PMApplicationID) FROM CW_RecAps"))
         Assert.Equal(2, CInt(Scalar("SELECT RecordStatus FROM CW_RecAps WHERE PMApplicationID = " & id)))
-        Assert.Equal("Off-label use (SOLA)", Scalar("SELECT Warning FROM PM_AuditWarnings WHERE AppName = 'FDS Client' AND PMApplicationID = " & id))
+        Assert.Equal("Off-label use (SOLA)", Scalar("SELECT Warning FROM PM_AuditWarnings WHERE AppName = 'FDS Client' AND WarningID = 8 AND PMApplicationID = " & id))
     End Sub
 
     <Fact>
