@@ -178,7 +178,7 @@ Namespace C1.Win.C1FlexGrid
                     End Try
                 End If
             End If
-            r.cells(c) = value
+            r.cells(c) = If(IsDBNull(value), Nothing, value) ' a database NULL is kept as an empty cell
             If _redraw Then dgv.Invalidate()
             Return ok
         End Function
@@ -423,7 +423,8 @@ Namespace C1.Win.C1FlexGrid
             _syncing = True
             Try
                 Rows.Renum() : Cols.Renum()
-                If _row >= Rows.Count OrElse (_row < Rows.Fixed AndAlso Rows.Count > Rows.Fixed AndAlso _row < 0) Then _row = If(Rows.Count > Rows.Fixed, Rows.Fixed, -1)
+                ' Row -1 (no row selected, as frmFarmAdmin sets it before reselecting) is kept when rows are added.
+                If _row >= Rows.Count Then _row = If(Rows.Count > Rows.Fixed, Rows.Fixed, -1)
                 If _col >= Cols.Count OrElse (_col < 0 AndAlso Cols.Count > Cols.Fixed) Then _col = If(Cols.Count > Cols.Fixed, Cols.Fixed, -1)
                 Dim top As Integer = dgv.FirstDisplayedScrollingRowIndex, same As Boolean = dgv.ColumnCount = Cols.Count
                 For i As Integer = 0 To Math.Min(Cols.Count, dgv.ColumnCount) - 1
@@ -458,8 +459,11 @@ Namespace C1.Win.C1FlexGrid
                 Next
                 dgv.ColumnHeadersVisible = Rows.Fixed > 0
                 dgv.ColumnHeadersDefaultCellStyle.Font = Styles.Fixed.Font
+                ' Mono draws no header text that does not fit, so the header row is as high as its font needs.
+                dgv.ColumnHeadersHeight = Math.Max(23, TextRenderer.MeasureText("Ag", If(Styles.Fixed.Font, dgv.Font)).Height + 8)
                 dgv.ColumnHeadersDefaultCellStyle.BackColor = If(Styles.Fixed.BackColor.IsEmpty, SystemColors.Control, Styles.Fixed.BackColor)
-                dgv.RowTemplate.Height = Math.Max(Rows.DefaultSize, 16)
+                ' Mono draws no text in a cell too low for it
+                dgv.RowTemplate.Height = Math.Max(Rows.DefaultSize, Math.Max(If(Styles.Normal.Font, Font).Height, If(Styles.Fixed.Font, Font).Height) + 6)
                 dgv.BorderStyle = If(BorderStyle = Util.BaseControls.BorderStyleEnum.None, Windows.Forms.BorderStyle.None, Windows.Forms.BorderStyle.FixedSingle)
                 dgv.SelectionMode = If(SelectionMode = SelectionModeEnum.Row, DataGridViewSelectionMode.FullRowSelect, DataGridViewSelectionMode.CellSelect)
                 dgv.MultiSelect = False
@@ -520,6 +524,7 @@ Namespace C1.Win.C1FlexGrid
             If r < Rows.Fixed OrElse e.ColumnIndex < Cols.Fixed Then
                 Apply(e.CellStyle, Styles.Fixed)
                 If Styles.Fixed.BackColor.IsEmpty Then e.CellStyle.BackColor = SystemColors.Control
+                e.CellStyle.SelectionBackColor = e.CellStyle.BackColor : e.CellStyle.SelectionForeColor = e.CellStyle.ForeColor
             End If
             Apply(e.CellStyle, rw.Style)
             If rw.styles.TryGetValue(Cols(e.ColumnIndex), st) Then Apply(e.CellStyle, st)

@@ -179,15 +179,67 @@ Public Class FdsTests
     End Sub
 
     <Fact>
-    Public Sub FarmAdminRefusesTwoFieldsOfTheSameName()
+    Public Sub FarmAdminRefusesTwoFieldsOfTheSameNameOrReference()
         Dim frm = Show("frmFarmAdmin")
         Dim growers = Find(Of C1FlexGrid)(frm, "flexGrowerList")
         Dim id = CInt(Scalar("SELECT PMFarmerID FROM CW_FarmInfo WHERE FarmerCode = 'FDS03'"))
         growers.Row = Enumerable.Range(1, growers.Rows.Count - 1).Single(Function(i) Equals(growers.GetData(i, "PMFarmerID"), id))
-        NewRow(Find(Of C1FlexGrid)(frm, "flexBlocks"), "FieldName", "Orchard Plot", "Area", 1)
+        Dim row = NewRow(Find(Of C1FlexGrid)(frm, "flexBlocks"), "FieldName", "Orchard Plot", "Area", 1)
         Dim boxes = Answering(Sub() Click(frm, "btnSave"))
         Assert.Contains(boxes, Function(b) b.EndsWith("Orchard Plot"))
         Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM CW_Field WHERE FieldName = 'Orchard Plot' AND RecordStatus < 201")))
+        row("FieldName") = "Orchard Plot 2" : row("RefNo") = "GL-01" ' the reference of Orchard Plot
+        boxes = Answering(Sub() Click(frm, "btnSave"))
+        Assert.Contains(boxes, Function(b) b.EndsWith("GL-01"))
+        Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM CW_Field WHERE FieldName = 'Orchard Plot 2'")))
     End Sub
+
+    ' A user without FDSDeletePermission may not delete saved rows, fields or growers (MSG_0016).
+    <Fact>
+    Public Sub SavedRecordsAreNotDeletedWithoutTheDeletePermission()
+        UserGlobals.gUserID = CInt(Scalar("SELECT UserID FROM PM_Users WHERE UserName = 'user'")) : UserGlobals.blnAdmin = False
+        FDSClient.AppGlobals.gFarmerID = 0 ' a first visit: the first grower's fields show
+        Dim farm = Show("frmFarmAdmin"), denied = "You may not delete saved records."
+        Assert.False(Find(Of Control)(farm, "btnDeleteFarm").Visible)
+        Dim growers = Find(Of C1FlexGrid)(farm, "flexGrowerList"), fields = Find(Of C1FlexGrid)(farm, "flexBlocks")
+        growers.Row = 1 : fields.Row = 1
+        Dim liveFields = CInt(Scalar("SELECT COUNT(*) FROM CW_Field WHERE RecordStatus < 201")), farms = CInt(Scalar("SELECT COUNT(*) FROM CW_FarmInfo"))
+        Assert.Equal({denied}, Answering(Sub() KeyUp(farm, "flexBlocks_KeyUp", fields, Keys.Delete)))
+        Assert.Equal({denied}, Answering(Sub() KeyUp(farm, "flexGrowerList_KeyUp", growers, Keys.Delete)))
+        Assert.Equal(liveFields, CInt(Scalar("SELECT COUNT(*) FROM CW_Field WHERE RecordStatus < 201")))
+        Assert.Equal(farms, CInt(Scalar("SELECT COUNT(*) FROM CW_FarmInfo")))
+        Dim dns = DnsNote("D1001"), flex = Find(Of C1FlexGrid)(dns, "flexDNS")
+        flex.Row = 1
+        Assert.Contains(denied, Answering(Sub() KeyUp(dns, "flexDNS_KeyUp", flex, Keys.Delete)))
+        Assert.True(flex.Rows(1).Visible)
+    End Sub
+
+    ' A date cell edited to empty is refused (MSG_0014) and stays in edit.
+    <Fact>
+    Public Sub AnEmptyDateIsRefused()
+        Dim frm = Show("frmFDS")
+        Answering(Sub() Choose(Find(Of ComboBox)(frm, "cboGrower"), "Brook Farm"))
+        Dim flex = Find(Of C1FlexGrid)(frm, "flexFDS1")
+        flex.Row = flex.Rows.Count - 1 : flex.Col = flex.Cols("ApDate").Index
+        Application.DoEvents()
+        flex.GetType().GetMethod("StartEdit", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(flex, {Nothing}) ' as a double-click
+        flex.Editor.Text = ""
+        Dim e As New ValidateEditEventArgs(flex.Row, flex.Col)
+        Assert.Equal({"A date is required."}, Answering(Sub() frm.GetType().GetMethod("grid_ValidateEdit", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {flex, e})))
+        Assert.True(e.Cancel)
+    End Sub
+
+    Private Shared Sub KeyUp(frm As Form, handler As String, flex As C1FlexGrid, key As Keys)
+        frm.GetType().GetMethod(handler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {flex, New KeyEventArgs(key)})
+    End Sub
+
+    ' frmDNS with the note looked up and its lines for Brook Farm loaded.
+    Private Function DnsNote(dns As String) As Form
+        Dim frm = Show("frmDNS")
+        Find(Of TextBox)(frm, "txtDispatchNo").Text = dns
+        Answering(Sub() Click(frm, "btnSelectDispatchNo"))
+        Answering(Sub() Choose(Find(Of ComboBox)(frm, "cboGrower"), "Brook Farm"))
+        Return frm
+    End Function
 
 End Class
