@@ -1,5 +1,7 @@
 -- FDSClient (004) screen metadata: captions, combos and grid formatting. SQL held here is sent by
--- the client as parameterised text, so it stays plain SQL. Multi-line values are CR/LF separated.
+-- the client as parameterised text, so it stays plain SQL. Multi-line values are CR/LF separated,
+-- written as \r\n escapes, so this script reads backslash escapes.
+SET SESSION sql_mode = REPLACE(@@sql_mode, 'NO_BACKSLASH_ESCAPES', '');
 
 -- Captions, visibility and hotkeys (key codes: F1 = 112 ... F12 = 123). frmFarmAdmin's controls sit
 -- in SplitContainer panels that a ";" path cannot reach, so it keeps its designer captions.

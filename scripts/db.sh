@@ -10,7 +10,7 @@ SOCK="$DATA/mysqld.sock"
 PORT="${DMS_DB_PORT:-3307}"
 TDSPORT="${DMS_TDS_PORT:-1433}"
 SRV="$ROOT/stubs/SqlServer/bin/Release/net10.0/SqlServer.dll"
-SQLMODE="MSSQL,STRICT_TRANS_TABLES,NO_ENGINE_SUBSTITUTION"
+SQLMODE="MSSQL,STRICT_TRANS_TABLES,NO_ENGINE_SUBSTITUTION,NO_BACKSLASH_ESCAPES"  # SQL Server takes a backslash in a string literally
 
 wait_port() { for i in $(seq 1 60); do (exec 3<>/dev/tcp/127.0.0.1/$1) 2>/dev/null && return 0; sleep 0.5; done; echo "port $1 not answering" >&2; return 1; }
 sql() { mariadb --socket="$SOCK" -uroot "$@"; }
