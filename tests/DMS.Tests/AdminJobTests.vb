@@ -28,35 +28,12 @@ Public Class AdminJobTests
         Return Application.OpenForms(name)
     End Function
 
-    Private Shared Function Find(Of T)(parent As Control, name As String) As T
-        Return CType(CObj(parent.Controls.Find(name, True)(0)), T)
-    End Function
-
     Private Shared Sub Pick(cbo As FlatComboBox, id As Integer)
         cbo.SelectedItem = cbo.Items.Cast(Of FlatComboBoxItem)().Single(Function(i) i.ID = id)
     End Sub
 
     Private Shared Function Click(frm As Form, button As String) As List(Of String)
         Return Answering(Sub() Find(Of Button)(frm, button).PerformClick())
-    End Function
-
-    ' Runs the action while a timer answers every modal box (Yes/OK); returns their texts.
-    Private Shared Function Answering(action As Action) As List(Of String)
-        Dim seen As New List(Of String), t As New Timer With {.Interval = 100}
-        AddHandler t.Tick, Sub()
-                               For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
-                                   Dim msg = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-                                   seen.Add(If(msg Is Nothing, f.Text, CStr(msg.GetValue(f))))
-                                   f.DialogResult = If(msg Is Nothing, DialogResult.OK, DialogResult.Yes)
-                               Next
-                           End Sub
-        t.Start()
-        Try
-            action()
-        Finally
-            t.Dispose()
-        End Try
-        Return seen
     End Function
 
     ' An edit of one cell: the value is stored, then the form's AfterEdit handler runs.

@@ -19,10 +19,6 @@ Public Class DatabaseTests
         SystemGlobals.Forms.CloseAll()
     End Sub
 
-    Private Shared Function Find(Of T)(parent As Control, name As String) As T
-        Return CType(CObj(parent.Controls.Find(name, True)(0)), T)
-    End Function
-
     ' Opens a DMS screen as frmMain.MenuAction does, for the farm chosen in the farm list.
     Private Shared Function Show(name As String, Optional farm As Long = 0) As Form
         If farm > 0 Then Globals.GetField("FarmerObj").GetValue(Nothing).ChangeFarmer(farm)

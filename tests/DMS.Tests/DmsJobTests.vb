@@ -25,32 +25,10 @@ Public Class DmsJobTests
         Main.Dispose()
     End Sub
 
-    Private Shared Function Find(Of T)(frm As Control, name As String) As T
-        Return CType(CObj(frm.Controls.Find(name, True)(0)), T)
-    End Function
-
     ' Under Xvfb with no window manager Mono raises no Activated, where these screens do their first fill.
     Private Shared Sub Activate(frm As Form)
         GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {EventArgs.Empty})
     End Sub
-
-    Private Shared Function Answering(action As Action) As List(Of String)
-        Dim seen As New List(Of String), t As New Timer With {.Interval = 100}
-        AddHandler t.Tick, Sub()
-                               For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
-                                   Dim msg = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-                                   seen.Add(If(msg Is Nothing, f.Text, CStr(msg.GetValue(f))))
-                                   f.DialogResult = If(msg Is Nothing, DialogResult.OK, DialogResult.Yes)
-                               Next
-                           End Sub
-        t.Start()
-        Try
-            action()
-        Finally
-            t.Dispose()
-        End Try
-        Return seen
-    End Function
 
     ''' <summary>Logs in through 003 frmLogin as a user does; returns the boxes it showed.</summary>
     Private Shared Function LogIn(user As String, password As String) As List(Of String)

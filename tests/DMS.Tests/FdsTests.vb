@@ -23,10 +23,6 @@ Public Class FdsTests
         Return Application.OpenForms(name)
     End Function
 
-    Private Shared Function Find(Of T)(frm As Form, name As String) As T
-        Return CType(CObj(frm.Controls.Find(name, True)(0)), T)
-    End Function
-
     ' A button's Click handler, as a click on it runs it.
     Private Shared Sub Click(frm As Form, button As String)
         frm.GetType().GetMethod(button & "_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {frm, EventArgs.Empty})
@@ -35,25 +31,6 @@ Public Class FdsTests
     Private Shared Sub Choose(cbo As ComboBox, text As String)
         cbo.SelectedIndex = cbo.Items.Cast(Of Object).ToList().FindIndex(Function(i) i.ToString() = text)
     End Sub
-
-    ' Runs the action while a timer answers every modal box (OK/Yes, Continue in the audit); returns their texts.
-    Private Shared Function Answering(action As Action) As List(Of String)
-        Dim seen As New List(Of String), t As New Timer With {.Interval = 100}
-        AddHandler t.Tick, Sub()
-                               For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
-                                   Dim msg = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-                                   seen.Add(If(msg Is Nothing, f.Text, CStr(msg.GetValue(f))))
-                                   f.DialogResult = If(msg Is Nothing, DialogResult.OK, DialogResult.Yes)
-                               Next
-                           End Sub
-        t.Start()
-        Try
-            action()
-        Finally
-            t.Dispose()
-        End Try
-        Return seen
-    End Function
 
     Private Shared Function NewRow(flex As C1FlexGrid, ParamArray values() As Object) As Row
         Dim r = flex.Rows.Add()

@@ -18,10 +18,6 @@ Public Class LibraryTests
         UserGlobals.gUserID = 1 : UserGlobals.gUserGroupID = 0 : UserGlobals.gUserLevel = 1 : UserGlobals.blnAdmin = True
     End Sub
 
-    Private Shared Function Find(Of T)(parent As Control, name As String) As T
-        Return CType(CObj(parent.Controls.Find(name, True)(0)), T)
-    End Function
-
     ' --- L1 login and sessions ---------------------------------------------------------------------------------------
 
     ' Runs a call while a timer deals with the modal windows it opens: the first time each is handed to handle, later

@@ -38,4 +38,28 @@ Public Module TestDatabase
     Public Function Scalar(sql As String) As Object
         Return New SqlClient.SqlCommand(sql, Open().cnn).ExecuteScalar()
     End Function
+
+    ''' <summary>The control of that name on the form (searched through its children).</summary>
+    Public Function Find(Of T)(parent As Control, name As String) As T
+        Return CType(CObj(parent.Controls.Find(name, True)(0)), T)
+    End Function
+
+    ''' <summary>Runs the action while a timer answers every modal box (OK/Yes); returns their texts.</summary>
+    Public Function Answering(action As Action) As List(Of String)
+        Dim seen As New List(Of String), t As New Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
+                                   Dim msg = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                                   seen.Add(If(msg Is Nothing, f.Text, CStr(msg.GetValue(f))))
+                                   f.DialogResult = If(msg Is Nothing, DialogResult.OK, DialogResult.Yes)
+                               Next
+                           End Sub
+        t.Start()
+        Try
+            action()
+        Finally
+            t.Dispose()
+        End Try
+        Return seen
+    End Function
 End Module
