@@ -29,11 +29,12 @@ start_db() {
     mariadb-install-db --no-defaults --datadir="$DATA/db" --user=root --auth-root-authentication-method=socket >/dev/null
   fi
   if ! mariadb-admin --socket="$SOCK" -uroot ping >/dev/null 2>&1; then
+    # optimizer-search-depth=0: the optimizer picks its own depth; the exhaustive default took seconds to plan the audit's joins of views.
     ("$MARIADBD" --no-defaults --datadir="$DATA/db" --socket="$SOCK" --port="$PORT" --bind-address=127.0.0.1 \
       --pid-file="$DATA/mariadb.pid" --log-error="$DATA/mariadb.err" --user=root \
       --lower-case-table-names=1 --sql-mode="$SQLMODE" \
       --character-set-server=utf8mb4 --collation-server=utf8mb4_unicode_ci \
-      --skip-log-bin --log-bin-trust-function-creators=1 </dev/null >/dev/null 2>&1 &)
+      --skip-log-bin --log-bin-trust-function-creators=1 --optimizer-search-depth=0 </dev/null >/dev/null 2>&1 &)
     wait_port "$PORT"
     for i in $(seq 1 40); do mariadb-admin --socket="$SOCK" -uroot ping >/dev/null 2>&1 && break; sleep 0.5; done
   fi
