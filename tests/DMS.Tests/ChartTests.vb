@@ -6,6 +6,7 @@ Public Class ChartTests
 
     <Fact>
     Public Sub RefreshChartChartsTheResultsGridInEachTypeAndASecondSeries()
+        TestDatabase.Open() ' the program's globals and settings file, without the new-install server dialog
         Using frm As New DataAnalyser.frmSearch
             Dim find = Function(n As String) frm.Controls.Find(n, True)(0)
             Dim flex = CType(find("flexResults"), C1.Win.C1FlexGrid.C1FlexGrid)

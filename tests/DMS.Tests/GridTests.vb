@@ -11,6 +11,7 @@ Public Class GridTests
 
     <Fact>
     Public Sub GroupingSearchResultsTotalsEachGroupCollapsesAndClears()
+        TestDatabase.Open() ' the program's globals and settings file, without the new-install server dialog
         Using frm As New DataAnalyser.frmSearch
             Dim flex = CType(Find(frm, "flexResults"), C1FlexGrid)
             flex.Cols.Count = 2 : flex.Rows.Count = 1 : flex.Rows.Fixed = 1
@@ -48,8 +49,7 @@ Public Class GridTests
 
     <Fact>
     Public Sub FilterGridCopiesTheShownCellsWithoutKeyColumnsAndHidesTotals()
-        If SystemGlobals.mySettings Is Nothing Then SystemGlobals.mySettings = New clsSettings
-        If SystemGlobals.ErrLog Is Nothing Then SystemGlobals.ErrLog = New clsErrorLog
+        TestDatabase.Open() ' the program's globals, without the new-install server dialog
         Using host As New Form, src As New C1FlexGrid
             host.Controls.Add(src)
             GridFunctions.FormatGrid(src, False)
