@@ -196,7 +196,9 @@ FROM (SELECT r.PMApplicationID, r.ApDate, COALESCE(r.ApEndDate, r.ApDate) AS ApE
 
 -- Protocol audit: under each protocol an application scores 1 when the protocol allows its product on the crop within
 -- the protocol's limit on applications, else 0.
-CREATE VIEW VW_ProtocolAudit AS
+-- Materialised (TEMPTABLE): merged into the MIN() of QRY_AuditProtocolSummary, its COUNT() subquery made MariaDB fail
+-- with "Invalid use of group function" when the procedure was run again on the same session.
+CREATE ALGORITHM=TEMPTABLE VIEW VW_ProtocolAudit AS
 SELECT a.PMFieldCroppingID, p.AuditID, a.PMApplicationID, a.ApDate, a.ProductName, a.RegNo, a.ApRate, a.RateUnit,
   CASE WHEN d.AuditID IS NULL THEN 'Product not allowed by the protocol'
        WHEN a.ApNo > d.MaxApplications THEN 'More applications than the protocol allows' ELSE 'OK' END AS Result,
