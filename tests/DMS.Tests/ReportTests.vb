@@ -38,27 +38,74 @@ Public Class ReportTests
         Assert.Matches("/Type/Page/", pdf)
     End Sub
 
-    <Fact>
-    Public Sub PreviewPagesTheRowsAndHandsTheDocumentToThePreview()
-        TestDatabase.Open()
+    ''' <summary>frmReports previewing rptFieldHistory over rows of sample history.</summary>
+    Private Shared Function Preview(rows As Integer) As frmReports
         Dim dt As New DataTable
         For Each c In {"FarmerName", "FieldName", "Crop", "Variety", "EventDate", "EventType", "Description", "Rate", "Unit", "Area", "OpName"}
             dt.Columns.Add(c)
         Next
-        For i = 1 To 150
+        For i = 1 To rows
             dt.Rows.Add("Farm", "Field " & (i \ 10), "Wheat", "Skyfall", "", "Agchem", "Product " & i, i, "l/ha", 4, "")
         Next
         Dim def As New Xml.XmlDocument
         def.Load(Reflection.Assembly.Load("DMSClient").GetManifestResourceStream("DMSClient.DMSReports.xml"))
-        Using frm As New frmReports
-            frm.ReportXml = def
-            frm.ViewReport("rptFieldHistory", dt, New clsCustomReportSize)
-            Dim bar = CType(frm.Controls.Find("toolStripReports", True)(0), ToolStrip)
+        Dim frm As New frmReports With {.ReportXml = def}
+        frm.ViewReport("rptFieldHistory", dt, New clsCustomReportSize)
+        Return frm
+    End Function
+
+    <Fact>
+    Public Sub PreviewPagesTheRowsAndHandsTheDocumentToThePreview()
+        TestDatabase.Open()
+        Using frm = Preview(150)
+            Dim bar = Find(Of ToolStrip)(frm, "toolStripReports")
             Dim pages = CInt(Mid(bar.Items("lblPageCount").Text, 4))
             Assert.True(pages > 1, bar.Items("lblPageCount").Text)
             Assert.Equal("Total pages: " & pages, bar.Items("txtPage").ToolTipText)
-            Assert.NotNull(CType(frm.Controls.Find("PrintPreview", True)(0), PrintPreviewControl).Document)
+            Assert.NotNull(Find(Of PrintPreviewControl)(frm, "PrintPreview").Document)
         End Using
+    End Sub
+
+    ' APP_Config option 21 (a data sync service sends the mail) decides between queueing and sending now.
+    <Theory>
+    <InlineData(True)>
+    <InlineData(False)>
+    Public Sub EmailSendsTheReportAsAPdfOrQueuesItForTheSyncService(queued As Boolean)
+        TestDatabase.Open()
+        gUserID = 1
+        Exec("DELETE FROM PM_Notification; UPDATE APP_Config SET OptionValue = '" & If(queued, 1, 0) & "' WHERE OptionID = 21")
+        Dim s = SystemGlobals.mySettings, saved = {s("SmtpServer"), s("SmtpDefaultCred"), s("SMTPAuth")}
+        Dim mail As New Text.StringBuilder
+        Dim sink = Process.Start(New ProcessStartInfo("/usr/bin/python3", "-u -m smtpd -n -c DebuggingServer 127.0.0.1:25") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        AddHandler sink.OutputDataReceived, Sub(o, e)
+                                                SyncLock mail : mail.AppendLine(e.Data) : End SyncLock
+                                            End Sub
+        sink.BeginOutputReadLine() ' the PDF is larger than the pipe holds
+        Try
+            s("SmtpServer") = "127.0.0.1" : s("SmtpDefaultCred") = False : s("SMTPAuth") = False
+            Threading.Thread.Sleep(1000) ' the sink starts listening
+            Using frm = Preview(20)
+                Dim shown = Answering(Sub() Find(Of ToolStrip)(frm, "toolStripReports").Items("btnReportEmail").PerformClick(), "grower@example.com")
+                Assert.Equal(myCaptions.ReadCaption("MSG_0091"), shown.Last())
+            End Using
+            sink.Kill()
+            sink.WaitForExit()
+            If queued Then
+                Assert.Equal("grower@example.com", Scalar("SELECT SendTo FROM PM_Notification"))
+                Assert.Equal("Field History.pdf", Scalar("SELECT AttachmentTitle FROM PM_Notification"))
+                Assert.StartsWith("%PDF", Text.Encoding.ASCII.GetString(CType(Scalar("SELECT Attachment FROM PM_Notification"), Byte())))
+                Assert.DoesNotContain("Subject:", mail.ToString())
+            Else
+                Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM PM_Notification")))
+                Assert.Contains("Subject: Report attached: Field History.pdf", mail.ToString())
+                Assert.Contains("To: grower@example.com", mail.ToString())
+            End If
+        Finally
+            If Not sink.HasExited Then sink.Kill()
+            sink.WaitForExit() ' the port is free again for the next test
+            s("SmtpServer") = saved(0) : s("SmtpDefaultCred") = saved(1) : s("SMTPAuth") = saved(2)
+            Exec("UPDATE APP_Config SET OptionValue = '0' WHERE OptionID = 21")
+        End Try
     End Sub
 
 End Class

@@ -44,13 +44,14 @@ Public Module TestDatabase
         Return CType(CObj(parent.Controls.Find(name, True)(0)), T)
     End Function
 
-    ''' <summary>Runs the action while a timer answers every modal box (OK/Yes); returns their texts.</summary>
-    Public Function Answering(action As Action) As List(Of String)
+    ''' <summary>Runs the action while a timer answers every modal box (OK/Yes, typing reply into an input box); returns their texts.</summary>
+    Public Function Answering(action As Action, Optional reply As String = Nothing) As List(Of String)
         Dim seen As New List(Of String), t As New Timer With {.Interval = 100}
         AddHandler t.Tick, Sub()
                                For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
                                    Dim msg = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                                    seen.Add(If(msg Is Nothing, f.Text, CStr(msg.GetValue(f))))
+                                   If reply IsNot Nothing Then f.Controls.OfType(Of TextBox)().ToList().ForEach(Sub(box) box.Text = reply)
                                    f.DialogResult = If(msg Is Nothing, DialogResult.OK, DialogResult.Yes)
                                Next
                            End Sub
