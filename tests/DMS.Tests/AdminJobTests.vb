@@ -272,16 +272,7 @@ Public Class AdminJobTests
 
     <Fact>
     Public Sub ApplicationSettingsAreStoredTheLogClearedAndATestMailSent()
-        Dim s = SystemGlobals.mySettings, saved = {s("ShowStatusBar"), s("ErrorLevel"), s("SmtpServer"), s("SmtpDefaultCred")}
-        Dim sink = Process.Start(New ProcessStartInfo("/usr/bin/python3", "-u -m smtpd -n -c DebuggingServer 127.0.0.1:25") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        For i = 1 To 50 ' until the sink listens
-            Try
-                Using c As New Net.Sockets.TcpClient("127.0.0.1", 25) : End Using
-                Exit For
-            Catch ex As Net.Sockets.SocketException
-                Threading.Thread.Sleep(100)
-            End Try
-        Next
+        Dim s = SystemGlobals.mySettings, saved = {s("ShowStatusBar"), s("ErrorLevel")}
         For Each k In {"ClearErrorLogOnStartup", "BackgroundImage"} : If s(k) = Nothing Then s(k) = True ' as Main and frmMain store them
         Next
         Try
@@ -297,15 +288,13 @@ Public Class AdminJobTests
             Assert.False(IO.File.Exists(SystemGlobals.ErrLog.sErrorLog))
 
             Find(Of TabControl)(frm, "tbcSettings").SelectedIndex = 1
-            Find(Of CheckBox)(frm, "chkSmtpDefaultCredentials").Checked = False
-            Find(Of TextBox)(frm, "txtSmtpServer").Text = "127.0.0.1"
-            Assert.Equal(1, Click(frm, "btnSmtpTest").Count) ' the sent message
-            sink.Kill()
-            Assert.Contains("Subject: Produce Manager test e-mail", sink.StandardOutput.ReadToEnd())
+            Assert.Contains("Subject: Produce Manager test e-mail", MailSent(Sub()
+                                                                                Find(Of CheckBox)(frm, "chkSmtpDefaultCredentials").Checked = False
+                                                                                Find(Of TextBox)(frm, "txtSmtpServer").Text = "127.0.0.1"
+                                                                                Assert.Equal(1, Click(frm, "btnSmtpTest").Count) ' the sent message
+                                                                            End Sub))
         Finally
-            If Not sink.HasExited Then sink.Kill()
-            sink.WaitForExit() ' the port is free again for the next test
-            s("ShowStatusBar") = saved(0) : s("ErrorLevel") = saved(1) : s("SmtpServer") = saved(2) : s("SmtpDefaultCred") = saved(3)
+            s("ShowStatusBar") = saved(0) : s("ErrorLevel") = saved(1)
             s.SaveNow()
         End Try
     End Sub

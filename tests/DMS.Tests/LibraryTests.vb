@@ -201,26 +201,19 @@ Public Class LibraryTests
 
     <Fact>
     Public Sub AMailGoesFromTheUsersNameAndAddressWithItsAttachment()
-        Dim s = SystemGlobals.mySettings, saved = {s("SmtpServer"), s("SmtpDefaultCred"), s("SMTPAuth")}
-        Dim sink = Process.Start(New ProcessStartInfo("/usr/bin/python3", "-u -m smtpd -n -c DebuggingServer 127.0.0.1:25") With {.UseShellExecute = False, .RedirectStandardOutput = True})
         Dim file = IO.Path.Combine(IO.Path.GetTempPath(), "LibraryTests.csv")
         IO.File.WriteAllText(file, "Field,Area")
-        Try
-            s("SmtpServer") = "127.0.0.1" : s("SmtpDefaultCred") = False : s("SMTPAuth") = False
-            Threading.Thread.Sleep(1000) ' the sink starts listening
-            Dim mail As New clsEmailMessage With {.SendTo = "user@example.com", .Subject = "Field list", .MessageText = "Attached"}
-            mail.LookupUserDetails()
-            Assert.Equal("Administrator <admin@example.com>", mail.From)
-            mail.Attachments.Add(file)
-            Assert.True(mail.SendEmail())
-            sink.Kill()
-            Dim text = sink.StandardOutput.ReadToEnd()
-            Assert.Contains("Subject: Field list", text)
-            Assert.Contains("LibraryTests.csv", text)
-        Finally
-            If Not sink.HasExited Then sink.Kill()
-            s("SmtpServer") = saved(0) : s("SmtpDefaultCred") = saved(1) : s("SMTPAuth") = saved(2)
-        End Try
+        Dim text = MailSent(Sub()
+                                Dim s = SystemGlobals.mySettings
+                                s("SmtpServer") = "127.0.0.1" : s("SmtpDefaultCred") = False : s("SMTPAuth") = False
+                                Dim mail As New clsEmailMessage With {.SendTo = "user@example.com", .Subject = "Field list", .MessageText = "Attached"}
+                                mail.LookupUserDetails()
+                                Assert.Equal("Administrator <admin@example.com>", mail.From)
+                                mail.Attachments.Add(file)
+                                Assert.True(mail.SendEmail())
+                            End Sub)
+        Assert.Contains("Subject: Field list", text)
+        Assert.Contains("LibraryTests.csv", text)
     End Sub
 
 End Class

@@ -74,36 +74,26 @@ Public Class ReportTests
         TestDatabase.Open()
         gUserID = 1
         Exec("DELETE FROM PM_Notification; UPDATE APP_Config SET OptionValue = '" & If(queued, 1, 0) & "' WHERE OptionID = 21")
-        Dim s = SystemGlobals.mySettings, saved = {s("SmtpServer"), s("SmtpDefaultCred"), s("SMTPAuth")}
-        Dim mail As New Text.StringBuilder
-        Dim sink = Process.Start(New ProcessStartInfo("/usr/bin/python3", "-u -m smtpd -n -c DebuggingServer 127.0.0.1:25") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        AddHandler sink.OutputDataReceived, Sub(o, e)
-                                                SyncLock mail : mail.AppendLine(e.Data) : End SyncLock
-                                            End Sub
-        sink.BeginOutputReadLine() ' the PDF is larger than the pipe holds
         Try
-            s("SmtpServer") = "127.0.0.1" : s("SmtpDefaultCred") = False : s("SMTPAuth") = False
-            Threading.Thread.Sleep(1000) ' the sink starts listening
-            Using frm = Preview(20)
-                Dim shown = Answering(Sub() Find(Of ToolStrip)(frm, "toolStripReports").Items("btnReportEmail").PerformClick(), "grower@example.com")
-                Assert.Equal(myCaptions.ReadCaption("MSG_0091"), shown.Last())
-            End Using
-            sink.Kill()
-            sink.WaitForExit()
+            Dim mail = MailSent(Sub()
+                                    Dim s = SystemGlobals.mySettings
+                                    s("SmtpServer") = "127.0.0.1" : s("SmtpDefaultCred") = False : s("SMTPAuth") = False
+                                    Using frm = Preview(20)
+                                        Dim shown = Answering(Sub() Find(Of ToolStrip)(frm, "toolStripReports").Items("btnReportEmail").PerformClick(), "grower@example.com")
+                                        Assert.Equal(myCaptions.ReadCaption("MSG_0091"), shown.Last())
+                                    End Using
+                                End Sub)
             If queued Then
                 Assert.Equal("grower@example.com", Scalar("SELECT SendTo FROM PM_Notification"))
                 Assert.Equal("Field History.pdf", Scalar("SELECT AttachmentTitle FROM PM_Notification"))
                 Assert.StartsWith("%PDF", Text.Encoding.ASCII.GetString(CType(Scalar("SELECT Attachment FROM PM_Notification"), Byte())))
-                Assert.DoesNotContain("Subject:", mail.ToString())
+                Assert.DoesNotContain("Subject:", mail)
             Else
                 Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM PM_Notification")))
-                Assert.Contains("Subject: Report attached: Field History.pdf", mail.ToString())
-                Assert.Contains("To: grower@example.com", mail.ToString())
+                Assert.Contains("Subject: Report attached: Field History.pdf", mail)
+                Assert.Contains("To: grower@example.com", mail)
             End If
         Finally
-            If Not sink.HasExited Then sink.Kill()
-            sink.WaitForExit() ' the port is free again for the next test
-            s("SmtpServer") = saved(0) : s("SmtpDefaultCred") = saved(1) : s("SMTPAuth") = saved(2)
             Exec("UPDATE APP_Config SET OptionValue = '0' WHERE OptionID = 21")
         End Try
     End Sub

@@ -63,4 +63,32 @@ Public Module TestDatabase
         End Try
         Return seen
     End Function
+
+    ''' <summary>Runs the action while an SMTP sink listens on 127.0.0.1:25 (README), then puts the mail settings back; returns what the sink printed.</summary>
+    Public Function MailSent(action As Action) As String
+        Dim s = SystemGlobals.mySettings, saved = {s("SmtpServer"), s("SmtpDefaultCred"), s("SMTPAuth")}
+        Dim received As New Text.StringBuilder
+        Using sink = Process.Start(New ProcessStartInfo("/usr/bin/python3", "-u -m smtpd -n -c DebuggingServer 127.0.0.1:25") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            AddHandler sink.OutputDataReceived, Sub(o, e)
+                                                    SyncLock received : received.AppendLine(e.Data) : End SyncLock
+                                                End Sub
+            sink.BeginOutputReadLine() ' read as it comes: a PDF attachment is larger than the pipe holds
+            Try
+                For i = 1 To 50 ' until the sink listens
+                    Try
+                        Using c As New Net.Sockets.TcpClient("127.0.0.1", 25) : End Using
+                        Exit For
+                    Catch ex As Net.Sockets.SocketException
+                        Threading.Thread.Sleep(100)
+                    End Try
+                Next
+                action()
+            Finally
+                sink.Kill()
+                sink.WaitForExit() ' the port is free again for the next test
+                s("SmtpServer") = saved(0) : s("SmtpDefaultCred") = saved(1) : s("SMTPAuth") = saved(2)
+            End Try
+        End Using
+        SyncLock received : Return received.ToString() : End SyncLock
+    End Function
 End Module
