@@ -230,7 +230,7 @@ BEGIN
 END//
 
 -- Summarise recorded data: the user's croppings are in TEMP_FieldCroppingExtra; each summary adds its figures and,
--- when Required = 1, drops the croppings that have none.
+-- when Required = 1, drops the croppings that have none, with the product rows that earlier summaries wrote for them.
 CREATE PROCEDURE SP_Format_APP_PreviousCrops(IN UserID INT)
 BEGIN
   UPDATE TEMP_FieldCroppingExtra x INNER JOIN CW_FieldCropping cur ON cur.PMFieldCroppingID = x.PMFieldCroppingID
@@ -275,7 +275,10 @@ BEGIN
       x.TotalP = (SELECT SUM(a.PPerHa) FROM QRY_FertAps_Detail a WHERE a.PMFieldCroppingID = x.PMFieldCroppingID),
       x.TotalK = (SELECT SUM(a.KPerHa) FROM QRY_FertAps_Detail a WHERE a.PMFieldCroppingID = x.PMFieldCroppingID)
   WHERE x.UserID = UserID;
-  IF Required = 1 THEN DELETE FROM TEMP_FieldCroppingExtra WHERE TEMP_FieldCroppingExtra.UserID = UserID AND FertApps = 0; END IF;
+  IF Required = 1 THEN DELETE FROM TEMP_FieldCroppingExtra WHERE TEMP_FieldCroppingExtra.UserID = UserID AND FertApps = 0;
+    DELETE FROM TEMP_FieldProductSummary WHERE TEMP_FieldProductSummary.UserID = UserID
+      AND PMFieldCroppingID NOT IN (SELECT x.PMFieldCroppingID FROM TEMP_FieldCroppingExtra x WHERE x.UserID = UserID);
+  END IF;
   INSERT INTO TEMP_FieldProductSummary (UserID, PMFieldCroppingID, ProductType, ProductName, Applications, TotalRate, RateUnit, TotalQuantity)
   SELECT UserID, a.PMFieldCroppingID, 'Fertiliser', a.Fertiliser, COUNT(*), SUM(a.ApRate), MAX(a.Unit), SUM(a.ApRate * a.ApArea)
   FROM QRY_FertAps_Detail a
@@ -289,7 +292,10 @@ BEGIN
   SET x.IrrigationApps = (SELECT COUNT(*) FROM QRY_IrrigationApps i WHERE i.PMFieldCroppingID = x.PMFieldCroppingID),
       x.IrrigationTotal = (SELECT SUM(i.Quantity) FROM QRY_IrrigationApps i WHERE i.PMFieldCroppingID = x.PMFieldCroppingID)
   WHERE x.UserID = UserID;
-  IF Required = 1 THEN DELETE FROM TEMP_FieldCroppingExtra WHERE TEMP_FieldCroppingExtra.UserID = UserID AND IrrigationApps = 0; END IF;
+  IF Required = 1 THEN DELETE FROM TEMP_FieldCroppingExtra WHERE TEMP_FieldCroppingExtra.UserID = UserID AND IrrigationApps = 0;
+    DELETE FROM TEMP_FieldProductSummary WHERE TEMP_FieldProductSummary.UserID = UserID
+      AND PMFieldCroppingID NOT IN (SELECT x.PMFieldCroppingID FROM TEMP_FieldCroppingExtra x WHERE x.UserID = UserID);
+  END IF;
 END//
 
 CREATE PROCEDURE SP_Summary_Harvest(IN UserID INT, IN Required INT)
@@ -300,7 +306,10 @@ BEGIN
                    WHERE h.UserID = fc.UserID AND h.FieldCroppingID = fc.FieldCroppingID),
       x.HarvestUnit = (SELECT MAX(h.HarvestUnit) FROM FNC_Harvests_All h WHERE h.UserID = fc.UserID AND h.FieldCroppingID = fc.FieldCroppingID)
   WHERE x.UserID = UserID;
-  IF Required = 1 THEN DELETE FROM TEMP_FieldCroppingExtra WHERE TEMP_FieldCroppingExtra.UserID = UserID AND HarvestTotal IS NULL; END IF;
+  IF Required = 1 THEN DELETE FROM TEMP_FieldCroppingExtra WHERE TEMP_FieldCroppingExtra.UserID = UserID AND HarvestTotal IS NULL;
+    DELETE FROM TEMP_FieldProductSummary WHERE TEMP_FieldProductSummary.UserID = UserID
+      AND PMFieldCroppingID NOT IN (SELECT x.PMFieldCroppingID FROM TEMP_FieldCroppingExtra x WHERE x.UserID = UserID);
+  END IF;
 END//
 
 -- DataAnalyser saved searches: all (administrators), or the user's own and the global ones.

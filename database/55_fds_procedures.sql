@@ -447,7 +447,7 @@ DELIMITER //
 
 CREATE PROCEDURE SP_FDS_FarmAdminTree()
 BEGIN
-  SELECT fi.PMFarmerID, fi.FarmerCode, fi.FarmerName, g.GroupName AS FarmGroup, a.Agronomist AS Advisor
+  SELECT fi.FarmerName, fi.FarmerCode, g.GroupName AS FarmGroup, a.Agronomist AS Advisor, fi.PMFarmerID
   FROM CW_FarmInfo fi LEFT JOIN CW_FarmGroups g ON g.GroupID = fi.FarmGroup LEFT JOIN CW_Advisors a ON a.AgronID = fi.Advisor
   WHERE fi.RecordStatus < 201 ORDER BY fi.FarmerName;
 END//

@@ -59,7 +59,9 @@ Partial Public Class frmSearch
                         ' Set data types
                         With .Cols(iCol)
                             ' GridDataTypes is a 1-based Collection, hence iCol + 1. Codes not
-                            ' listed here leave the column type as it was.
+                            ' listed here leave the column type as it was. The column may be kept
+                            ' from an earlier run, so its number format is cleared first.
+                            .Format = ""
                             Select Case Val(GridDataTypes(iCol + 1))
                                 Case 1 ' bit
                                     .DataType = GetType(Boolean)

@@ -87,7 +87,7 @@ Public Module GridFunctions
                 mnuContext.Items.Add(mnuOption)
                 AddHandler mnuOption.Click, AddressOf FilterGrid
 
-                ' The freeze submenu lists the visible columns; Frozen was tested here, so a grid could never be frozen.
+                ' The freeze submenu lists the visible columns.
                 If CurrentGrid.Cols.Count > 0 And CurrentGrid.Rows.Count > 0 Then
                     mnuOption = New ToolStripMenuItem(myCaptions.ReadCaption(195))
                     For intCol As Integer = 0 To CurrentGrid.Cols.Count - 1

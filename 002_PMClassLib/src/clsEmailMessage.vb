@@ -77,7 +77,7 @@ Public Class clsEmailMessage
         Catch ex As Exception
             ErrLog.WriteToErrLog(ex, "clsEmailMessage.SendEmail", eErrorLevel.High)
         Finally
-            ' Mended: the attachments are disposed first, as Mono's MailMessage.Dispose leaves their files open.
+            ' The attachments are disposed first, as Mono's MailMessage.Dispose leaves their files open.
             If Not m Is Nothing Then m.Attachments.Dispose() : m.Dispose()
             If Attachments.Count > 0 Then Attachments.Clear()
         End Try

@@ -45,8 +45,8 @@ Public Class clsReports
             If sModule.EndsWith(".exe") = False Then sModule = sModule & ".dll"
             sModulePath = AppPath & sModule
             If IO.File.Exists(sModulePath) Then
-                ' LoadFrom, as in MyFormCollection.Show: Mono's LoadFile made a second copy of the module, and the
-                ' forms opened after a report then read that copy's globals.
+                ' LoadFrom, as in MyFormCollection.Show: Mono's LoadFile makes a second copy of the module, and the
+                ' forms opened after a report would then read that copy's globals.
                 assem = System.Reflection.Assembly.LoadFrom(sModulePath)
             Else
                 MsgBox(myCaptions.ReadCaption("MSG_0010") & " " & sModule, MsgBoxStyle.Critical, MyApp)

@@ -18,7 +18,7 @@ Public Class clsTablePermission
             myAdap.Fill(mydt)
             If mydt.Rows.Count > 0 Then
                 Dim mydr As DataRow = mydt.Rows(0)
-                AllowAdd = True : AllowEdit = True ' mended: a listed table that may upload can be added to and edited
+                AllowAdd = True : AllowEdit = True ' a listed table that may upload can be added to and edited
                 If mydr("Upload") = False And mydr("Download") = True Then
                     ' Not allowed to upload = cannot edit or add
                     AllowAdd = False : AllowEdit = False

@@ -152,7 +152,7 @@ ExitColLoop:
         ' select one row
         '----------------------------------------------------------------
         With flex
-            If .Row >= .Rows.Fixed Then ' was > 1, which skipped the first data row
+            If .Row >= .Rows.Fixed Then ' any data row, the first included
                 ' Row indexes match the source grid because rows are copied one for one in the
                 ' same order, sorting is off, filtering only hides rows and at most the trailing
                 ' row is dropped.

@@ -13,7 +13,7 @@ Public Class frmServer
             ' Mono's Application.Exit raises FormClosing on this form again; unhooked first so it runs once.
             RemoveHandler Me.FormClosing, AddressOf frmServer_FormClosing
             Application.Exit()
-            ' Exit alone ends no program that is still starting (Main went on to the login), so Quit ends it here.
+            ' Exit alone does not end a program that is still starting (Main would go on to the login), so Quit ends it here.
             Environment.Exit(0)
         End If
     End Sub

@@ -61,8 +61,10 @@ Public Class frmMain
             If PMdb.cnn.State = ConnectionState.Open Then
                 PMdb.cnn.Close()
             End If
+            ' Mono's Application.Exit raises Closing on this form (the exit question); unhooked first.
+            RemoveHandler MyBase.Closing, AddressOf frmMain_Closing
             Application.Exit()
-            ' Load went on after Exit, and Mono's Application.Run then failed on the closed form: Cancel ends the program here.
+            ' Load would go on after Exit, and Mono's Application.Run would then fail on the closed form: Cancel ends the program here.
             End
         End If
 
@@ -290,11 +292,8 @@ Public Class frmMain
                                 Case 1
                                     Select Case .Cols(c).Name
                                         Case "FarmerCode", "FarmerName"
-                                            ' The test always reads column 2, whatever c is; the
-                                            ' column-name check only decides whether the test runs
-                                            ' for this c. Both sides are upper-cased, so the match
-                                            ' ignores case.
-                                            If InStr(UCase(.GetData(CurrRow, 2)), FindTxt) > 0 Then
+                                            ' Both sides are upper-cased, so the match ignores case.
+                                            If InStr(UCase(.GetData(CurrRow, c)), FindTxt) > 0 Then
                                                 .Row = CurrRow
                                                 GoTo RowFound    '## Jump out of both FOR loops
                                             End If

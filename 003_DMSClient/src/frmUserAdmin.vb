@@ -499,7 +499,7 @@ Public Class frmUserAdmin
             ' Finally update the changes and refresh combo and current recordset
             daUsers.Update(dsUsers, "PM_Users")
             dsUsers.Clear() : daUsers.Fill(dsUsers, "PM_Users") ' the recordset again, with the UserID the database gave a new user
-            MessageBox.Show(PMClassLib.SystemGlobals.myCaptions.ReadCaption("MSG_0019"), MyApp, MessageBoxButtons.OK, MessageBoxIcon.Information) ' the saved message, not caption 8 (user name missing)
+            MessageBox.Show(PMClassLib.SystemGlobals.myCaptions.ReadCaption("MSG_0019"), MyApp, MessageBoxButtons.OK, MessageBoxIcon.Information) ' the saved message
             ' Reloading the combo selects index 0 again, which clears the form for a new entry.
             FillUserCombo()
         Catch exSQL As SqlClient.SqlException

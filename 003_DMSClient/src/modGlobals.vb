@@ -26,6 +26,8 @@ Module modGlobals
         Try
             enc.HighEncryption = True
             enc.Algorithm = TMGDevelopment.Security.CryptoText.AlgorithmEnum.TripleDES
+            ' Captions come first: on the first start the server dialog opens from clsSettings and reads them.
+            myCaptions = New clsCaptions("DMSClient.Captions", System.Reflection.Assembly.GetExecutingAssembly())
             'Load the global settings file
             mySettings = New clsSettings
             MyApp = "CropWalker DMS Client"
@@ -55,7 +57,6 @@ Module modGlobals
 
             SetCurrentCulture("")
 
-            myCaptions = New clsCaptions("DMSClient.Captions", System.Reflection.Assembly.GetExecutingAssembly())
             ' The caption replaces the literal name once captions load.
             MyApp = myCaptions.ReadCaption("1")
             'Some default values that this app needs that aren't in Settings.xml
@@ -155,7 +156,7 @@ Module modGlobals
                 .Cols.Fixed = 1
 
                 Do While dr.Read
-                    ' The first data row's farm is taken (was "If Customer.FarmerID = 1"), so .Row = 1 below finds no change
+                    ' The first data row's farm is taken, so .Row = 1 below finds no change
                     ' to load while this reader is still open; ChangeFarmer runs after it is closed.
                     If .Rows.Count = 1 Then Customer.FarmerID = dr("PMFarmerID")
                     r = .Rows.Add

@@ -120,6 +120,20 @@ Public Class DataAnalyserTests
         End Using
     End Sub
 
+    ' A result column kept from an earlier run shows the values of its new type, not the earlier number format.
+    <Fact>
+    Public Sub ASecondRunsDateColumnShowsDates()
+        Using frm = OpenSearch()
+            Criteria(frm, "ApRate")
+            Run(frm, "RunFillGrid")
+            Ctl(Of ComboBox)(frm, "cboSource").SelectedIndex = 3
+            Criteria(frm, "HarvestEnd")
+            Run(frm, "RunFillGrid")
+            Dim res = Ctl(Of C1FlexGrid)(frm, "flexResults")
+            Assert.True(IsDate(res.GetDataDisplay(1, 0)), res.GetDataDisplay(1, 0))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub ClearSelectionEmptiesTheCriteriaAndDeleteRemovesAResultRow()
         Using frm = OpenSearch()

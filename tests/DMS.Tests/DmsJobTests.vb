@@ -98,6 +98,17 @@ Public Class DmsJobTests
         Assert.Equal(CLng(Scalar("SELECT FarmerID FROM CW_FarmInfo WHERE PMFarmerID = " & Farmer.FarmerID)), Farmer.CWFarmerID)
     End Sub
 
+    ' D4: Find goes to the next farm whose code or name holds the text.
+    <Fact>
+    Public Sub FarmListFindGoesToTheFarmOfTheCode()
+        Dim flex = Fill(), inst = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Main.GetType().GetField("gFarmer", inst).SetValue(Main, Farmer) ' as frmMain's Load does
+        Find(Of RadioButton)(Main, "radFind").Checked = True
+        Find(Of TextBox)(Main, "txtFind").Text = "vc01"
+        Main.GetType().GetMethod("btnGo_Click", inst).Invoke(Main, {Main, EventArgs.Empty})
+        Assert.Equal("Riverside Farm", flex(flex.Row, "FarmerName"))
+    End Sub
+
     ' D5
     <Fact>
     Public Sub FarmInformationShowsTheFarmAndItsFields()
@@ -179,15 +190,18 @@ Public Class DmsJobTests
         Assert.Contains("Manor Farm", farms)
     End Sub
 
-    ' D13: the ticked summaries run for the selected farms.
+    ' D13: the ticked summaries run for the selected farms; a cropping that a Required summary drops leaves the product summary too.
     <Fact>
     Public Sub SummariseRunsTheTickedSummaries()
         Dim frm = Show("frmFormatCWData")
         Dim flex = Find(Of C1FlexGrid)(frm, "flexSelect")
-        For r = 1 To flex.Rows.Count - 1 : flex(r, 3) = True : Next
+        For r = 1 To flex.Rows.Count - 1 : flex(r, 3) = True : flex(r, 4) = CStr(flex(r, 2)) = "SP_Summary_Harvest" : Next
         Exec("DELETE FROM TEMP_FieldCroppingExtra WHERE UserID = 1")
         Assert.Equal({myCaptions.ReadCaption(68)}, Answering(Sub() Find(Of Button)(frm, "btnSave").PerformClick()))
         Assert.True(CInt(Scalar("SELECT COUNT(*) FROM TEMP_FieldCroppingExtra WHERE UserID = 1")) > 0)
+        Assert.True(CInt(Scalar("SELECT COUNT(*) FROM TEMP_FieldProductSummary WHERE UserID = 1")) > 0)
+        Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM TEMP_FieldProductSummary s WHERE s.UserID = 1 AND s.PMFieldCroppingID NOT IN " &
+                                    "(SELECT x.PMFieldCroppingID FROM TEMP_FieldCroppingExtra x WHERE x.UserID = 1)")))
     End Sub
 
     ' D8: the ticked croppings' report is rendered into the preview.

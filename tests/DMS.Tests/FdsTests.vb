@@ -191,6 +191,18 @@ Public Class FdsTests
         Assert.True(flex.Rows(1).Visible)
     End Sub
 
+    ' The Delete key on a grower asks about it by name, then deletes it.
+    <Fact>
+    Public Sub DeleteKeyOnAGrowerNamesItAndDeletesIt()
+        Exec("INSERT INTO CW_FarmInfo (UserID, FarmerID, FarmerCode, FarmerName) VALUES (5, 99, 'DEL01', 'Scratch Farm')")
+        Dim id = CInt(Scalar("SELECT PMFarmerID FROM CW_FarmInfo WHERE FarmerCode = 'DEL01'"))
+        Dim frm = Show("frmFarmAdmin"), growers = Find(Of C1FlexGrid)(frm, "flexGrowerList")
+        growers.Row = Enumerable.Range(1, growers.Rows.Count - 1).Single(Function(i) Equals(growers.GetData(i, "PMFarmerID"), id))
+        Assert.EndsWith("Selected item: Scratch Farm", Answering(Sub() KeyUp(frm, "flexGrowerList_KeyUp", growers, Keys.Delete)).Single())
+        Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM CW_FarmInfo WHERE PMFarmerID = " & id)))
+        FDSClient.AppGlobals.gFarmerID = 0 ' the next screen opens on the first grower, not the deleted one
+    End Sub
+
     ' A date cell edited to empty is refused (MSG_0014) and stays in edit.
     <Fact>
     Public Sub AnEmptyDateIsRefused()
