@@ -787,9 +787,15 @@ Namespace C1.Win.C1FlexGrid
             e.Graphics.TranslateTransform(m.Left, m.Top) : e.Graphics.ScaleTransform(sc, sc)
             Do While prLine < prTable.Count AndAlso (y + h) * sc <= m.Height
                 Dim x As Integer = 0, line As String() = prTable(prLine)
+                Dim f As Font = If(prLine < Rows.Fixed, If(Styles.Fixed.Font, Font), Font)
                 For c As Integer = 0 To Math.Min(line.Length, prWidths.Count) - 1
                     e.Graphics.DrawRectangle(Pens.Gray, x, y, prWidths(c), h)
-                    e.Graphics.DrawString(line(c), If(prLine < Rows.Fixed, If(Styles.Fixed.Font, Font), Font), Brushes.Black, New RectangleF(x + 2, y + 2, prWidths(c) - 4, h - 2))
+                    ' drawn at a point, cut to the cell: Mono's printer pages draw no text into a layout rectangle
+                    Dim s As String = line(c)
+                    Do While s <> "" AndAlso e.Graphics.MeasureString(s, f).Width > prWidths(c) - 4
+                        s = s.Substring(0, s.Length - 1)
+                    Loop
+                    e.Graphics.DrawString(s, f, Brushes.Black, x + 2, y + 2)
                     x += prWidths(c)
                 Next
                 y += h : prLine += 1

@@ -83,7 +83,6 @@ Namespace C1.C1Report
         Private mFont As New Font("Arial", 8)
         Private mBold As New Font("Arial", 8, FontStyle.Bold)
         Private mTitleFont As New Font("Arial", 14, FontStyle.Bold)
-        Private mCell As New StringFormat(StringFormatFlags.NoWrap) With {.Trimming = StringTrimming.EllipsisCharacter}
 
         Public Property ReportName As String = ""
 
@@ -238,7 +237,7 @@ Namespace C1.C1Report
             Dim x As Single = b.Left
             For Each f As Field In cols
                 Dim w As Single = b.Width * f.Width / total
-                g.DrawString(If(f.Caption = "", f.Column, f.Caption), mBold, Brushes.Black, New RectangleF(x, y, w - 2, rowH), mCell)
+                g.DrawString(Fit(g, If(f.Caption = "", f.Column, f.Caption), mBold, w - 2), mBold, Brushes.Black, x, y)
                 x += w
             Next
             g.DrawLine(Pens.Black, b.Left, y + rowH, b.Right, y + rowH)
@@ -253,12 +252,21 @@ Namespace C1.C1Report
                 x = b.Left
                 For Each f As Field In cols
                     Dim w As Single = b.Width * f.Width / total
-                    If dt.Columns.Contains(f.Column) Then g.DrawString(Text(dt.Rows(r)(f.Column)), mFont, Brushes.Black, New RectangleF(x, y, w - 2, rowH), mCell)
+                    If dt.Columns.Contains(f.Column) Then g.DrawString(Fit(g, Text(dt.Rows(r)(f.Column)), mFont, w - 2), mFont, Brushes.Black, x, y)
                     x += w
                 Next
                 y += rowH
             Next
         End Sub
+
+        ''' <summary>The text, cut with an ellipsis to the width. Cells are drawn at a point: Mono's printer pages draw no text into a layout rectangle.</summary>
+        Private Shared Function Fit(ByVal g As Graphics, ByVal s As String, ByVal font As Font, ByVal width As Single) As String
+            Dim n As Integer = s.Length
+            Do While n > 0 AndAlso g.MeasureString(If(n < s.Length, s.Substring(0, n) & "…", s), font).Width > width
+                n -= 1
+            Loop
+            Return If(n < s.Length, s.Substring(0, n) & "…", s)
+        End Function
 
         Private Shared Function Text(ByVal v As Object) As String
             If TypeOf v Is Date Then Return CDate(v).ToString("d")

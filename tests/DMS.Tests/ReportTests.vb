@@ -66,6 +66,43 @@ Public Class ReportTests
         End Using
     End Sub
 
+    ''' <summary>Runs the action, answering its dialogs, and returns the text of the PDF that the default printer (README: CUPS-PDF, into ~/PDF) wrote.</summary>
+    Private Shared Function Printed(action As Action) As String
+        Dim dir = IO.Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF"), was = If(IO.Directory.Exists(dir), IO.Directory.GetFiles(dir), {})
+        IO.File.WriteAllLines("/tmp/dbg18.txt", Answering(action))
+        For i = 1 To 100
+            Threading.Thread.Sleep(200)
+            Dim pdf = If(IO.Directory.Exists(dir), IO.Directory.GetFiles(dir, "*.pdf").Except(was).FirstOrDefault(), Nothing)
+            Dim queue = Process.Start(New ProcessStartInfo("lpstat", "-o") With {.UseShellExecute = False, .RedirectStandardOutput = True}).StandardOutput.ReadToEnd()
+            If pdf IsNot Nothing AndAlso queue = "" Then
+                Process.Start("pdftotext", pdf & " " & pdf & ".txt").WaitForExit()
+                Return IO.File.ReadAllText(pdf & ".txt")
+            End If
+        Next
+        Return ""
+    End Function
+
+    <Fact>
+    Public Sub PrintedReportAndGridCarryTheirCellTexts()
+        TestDatabase.Open()
+        Using frm = Preview(3)
+            frm.Show() : Application.DoEvents() ' the preview is drawn before Print is clicked
+            Dim text = Printed(Sub() Find(Of ToolStrip)(frm, "toolStripReports").Items("btnReportPrint").PerformClick())
+            Assert.Contains("Product 2", text)
+            Assert.Contains("Skyfall", text)
+        End Using
+        Using host As New Form, flex As New C1.Win.C1FlexGrid.C1FlexGrid
+            host.Controls.Add(flex) : host.Show()
+            GridFunctions.FormatGrid(flex, False)
+            flex.Cols.Count = 2
+            flex(0, 0) = "Farm" : flex(0, 1) = "Area"
+            flex.AddItem("Brook Farm" & vbTab & "12") : flex.AddItem("Hill Top" & vbTab & "7")
+            GridFunctions.flex_MouseClick(flex, New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0))
+            Dim text = Printed(Sub() GridFunctions.PrintGrid(flex, EventArgs.Empty))
+            Assert.Contains("Hill Top", text)
+        End Using
+    End Sub
+
     ' APP_Config option 21 (a data sync service sends the mail) decides between queueing and sending now.
     <Theory>
     <InlineData(True)>
