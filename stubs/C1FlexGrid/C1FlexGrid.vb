@@ -163,7 +163,8 @@ Namespace C1.Win.C1FlexGrid
             Return v
         End Function
 
-        ''' <summary>Stores the value, converted to the column's (or row's) DataType when coerce is set; False when it could not be converted.</summary>
+        ''' <summary>Stores the value, converted to the column's (or row's) DataType when coerce is set; False when it could not be converted,
+        ''' and then the cell keeps its value, except in a fixed row (captions are text in a column of any type).</summary>
         Public Function SetData(row As Integer, col As Object, value As Object, Optional coerce As Boolean = True) As Boolean
             Dim r As Row = Rows(row), c As Column = Cols(col), ok As Boolean = True
             Dim t As Type = If(c.DataType, r.DataType)
@@ -174,6 +175,7 @@ Namespace C1.Win.C1FlexGrid
                     Try
                         value = Convert.ChangeType(value, If(Nullable.GetUnderlyingType(t), t))
                     Catch
+                        If row >= Rows.Fixed Then Return False
                         ok = False
                     End Try
                 End If

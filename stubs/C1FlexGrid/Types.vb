@@ -351,6 +351,7 @@ Namespace C1.Win.C1FlexGrid
                     L.Add(New Row(g))
                 Loop
                 Sync()
+                If value = 0 Then g.Row = -1 ' no row to hold the cursor: -1, with the cursor's events
             End Set
         End Property
         Public Property Fixed As Integer

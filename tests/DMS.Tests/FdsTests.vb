@@ -138,15 +138,7 @@ Public Class FdsTests
     <Fact>
     Public Sub FarmAdminSavesANewFarmWithItsFieldAndCropping()
         Dim frm = Show("frmFarmAdmin")
-        Dim growers = Find(Of C1FlexGrid)(frm, "flexGrowerList"), farm = Find(Of C1FlexGrid)(frm, "flexFarmDetails")
-        Click(frm, "btnAddFarm")
-        Dim code = "T" & Date.Now.Ticks Mod 100000
-        For i = 0 To farm.Rows.Count - 1
-            If CStr(farm.Rows(i).UserData) = "FarmerCode" Then farm.SetData(i, 1, code)
-            If CStr(farm.Rows(i).UserData) = "FarmerName" Then farm.SetData(i, 1, "Test Farm " & code)
-            If CStr(farm.Rows(i).UserData) = "FarmGroup" Or CStr(farm.Rows(i).UserData) = "Advisor" Then farm.SetData(i, 1, 1)
-        Next
-        Click(frm, "btnSave")
+        Dim growers = Find(Of C1FlexGrid)(frm, "flexGrowerList"), code = AddFarm(frm)
         Dim id = CInt(Scalar("SELECT PMFarmerID FROM CW_FarmInfo WHERE FarmerCode = '" & code & "'"))
         growers.Row = Enumerable.Range(1, growers.Rows.Count - 1).Single(Function(i) Equals(growers.GetData(i, "PMFarmerID"), id))
         Dim fields = Find(Of C1FlexGrid)(frm, "flexBlocks")
@@ -186,7 +178,7 @@ Public Class FdsTests
         Assert.Equal(liveFields, CInt(Scalar("SELECT COUNT(*) FROM CW_Field WHERE RecordStatus < 201")))
         Assert.Equal(farms, CInt(Scalar("SELECT COUNT(*) FROM CW_FarmInfo")))
         Dim dns = DnsNote("D1001"), flex = Find(Of C1FlexGrid)(dns, "flexDNS")
-        flex.Row = 1
+        flex.Focus() : flex.Row = 1 ' as a click on the row
         Assert.Contains(denied, Answering(Sub() KeyUp(dns, "flexDNS_KeyUp", flex, Keys.Delete)))
         Assert.True(flex.Rows(1).Visible)
     End Sub
@@ -205,6 +197,47 @@ Public Class FdsTests
         Assert.Equal({"A date is required."}, Answering(Sub() frm.GetType().GetMethod("grid_ValidateEdit", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {flex, e})))
         Assert.True(e.Cancel)
     End Sub
+
+    ' A product that the row's list labels "(not approved on this crop)" is kept as its product code (grid_ValidateEdit).
+    <Fact>
+    Public Sub AProductNotApprovedOnTheCropIsKeptAsItsCode()
+        Dim frm = Show("frmFDS")
+        Answering(Sub() Choose(Find(Of ComboBox)(frm, "cboGrower"), "Brook Farm"))
+        Dim flex = Find(Of C1FlexGrid)(frm, "flexFDS1"), grid = GetType(C1FlexGrid)
+        Dim row = NewRow(flex, "FieldName", CInt(Scalar("SELECT PMFieldCroppingID FROM FDS_Croppings WHERE FieldName = 'River Meadow'")))
+        flex.Row = row.Index : flex.Col = flex.Cols("Product").Index
+        Application.DoEvents()
+        grid.GetMethod("StartEdit", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(flex, {Nothing}) ' as a double-click
+        Dim list = CType(flex.Editor, ComboBox)
+        list.SelectedItem = list.Items.Cast(Of SystemClasses.ComboBoxItem).First(Function(i) i.Text.EndsWith(" (not approved on this crop)"))
+        grid.GetMethod("EndEdit", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(flex, {True}) ' as Enter
+        Assert.Equal(CType(list.SelectedItem, SystemClasses.ComboBoxItem).ID, row("Product"))
+    End Sub
+
+    ' After Delete Farm no grower is chosen, so Save leaves the other farms' records as they were.
+    <Fact>
+    Public Sub DeletingAFarmLeavesNoOtherFarmToSaveOver()
+        Dim frm = Show("frmFarmAdmin")
+        Dim growers = Find(Of C1FlexGrid)(frm, "flexGrowerList"), code = AddFarm(frm)
+        Dim names = Scalar("SELECT GROUP_CONCAT(FarmerName ORDER BY PMFarmerID) FROM CW_FarmInfo WHERE FarmerCode <> '" & code & "'")
+        Answering(Sub() Click(frm, "btnDeleteFarm"))
+        Assert.Equal(-1, growers.Row)
+        Answering(Sub() Click(frm, "btnSave"))
+        Assert.Equal(names, Scalar("SELECT GROUP_CONCAT(FarmerName ORDER BY PMFarmerID) FROM CW_FarmInfo WHERE FarmerCode <> '" & code & "'"))
+    End Sub
+
+    ' Adds a farm through Add Farm and Save; returns its code.
+    Private Shared Function AddFarm(frm As Form) As String
+        Dim farm = Find(Of C1FlexGrid)(frm, "flexFarmDetails"), code = "T" & Date.Now.Ticks Mod 100000
+        Click(frm, "btnAddFarm")
+        For i = 0 To farm.Rows.Count - 1
+            If CStr(farm.Rows(i).UserData) = "FarmerCode" Then farm.SetData(i, 1, code)
+            If CStr(farm.Rows(i).UserData) = "FarmerName" Then farm.SetData(i, 1, "Test Farm " & code)
+            If CStr(farm.Rows(i).UserData) = "FarmGroup" Or CStr(farm.Rows(i).UserData) = "Advisor" Then farm.SetData(i, 1, 1)
+        Next
+        Click(frm, "btnSave")
+        Return code
+    End Function
 
     Private Shared Sub KeyUp(frm As Form, handler As String, flex As C1FlexGrid, key As Keys)
         frm.GetType().GetMethod(handler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {flex, New KeyEventArgs(key)})
