@@ -46,6 +46,8 @@ Namespace C1.Win.C1FlexGrid
         Public Event AfterDragColumn As DragRowColEventHandler
 
         Private ReadOnly dgv As New DataGridView
+        ''' <summary>With frozen columns, scrolls the columns after them by hiding those scrolled past: Mono's DataGridView scrolls frozen columns away.</summary>
+        Private ReadOnly hbar As New HScrollBar With {.Dock = DockStyle.Bottom, .LargeChange = 1, .Visible = False}
         Private _allowAddNew, _posted, _dirty, _init, _syncing As Boolean
         Private _redraw As Boolean = True
         Private _row As Integer = -1, _col As Integer = -1, _defWidth As Integer = 90
@@ -69,6 +71,7 @@ Namespace C1.Win.C1FlexGrid
             End With
             AddHandler dgv.CellValueNeeded, AddressOf Dgv_CellValueNeeded
             AddHandler dgv.CellFormatting, AddressOf Dgv_CellFormatting
+            AddHandler dgv.CellPainting, Sub(s, e) If e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 AndAlso MergedUp(e.RowIndex + 1, e.ColumnIndex) Then e.AdvancedBorderStyle.Bottom = DataGridViewAdvancedCellBorderStyle.None
             AddHandler dgv.CurrentCellChanged, AddressOf Dgv_CurrentCellChanged
             AddHandler dgv.CellDoubleClick, Sub(s, e) If e.RowIndex >= 0 Then StartEdit(Nothing)
             AddHandler dgv.CellClick, AddressOf Dgv_CellClick
@@ -82,6 +85,8 @@ Namespace C1.Win.C1FlexGrid
             AddHandler dgv.DoubleClick, Sub(s, e) OnDoubleClick(e)
             AddHandler dgv.MouseClick, Sub(s, e) OnMouseClick(e)
             Controls.Add(dgv)
+            AddHandler hbar.ValueChanged, Sub(s, e) Changed()
+            Controls.Add(hbar)
             TabStop = False
             Cols.Count = 10 : Cols.Fixed = 1
             Rows.Count = 1 : Rows.Fixed = 1
@@ -437,6 +442,9 @@ Namespace C1.Win.C1FlexGrid
                     dgv.Columns.RemoveAt(dgv.ColumnCount - 1)
                 Loop
                 Dim frozen As Integer = Math.Max(Cols.Fixed, Cols.Frozen)
+                hbar.Visible = Cols.Frozen > 0 : hbar.Maximum = Math.Max(0, Cols.Count - frozen - 1)
+                If Not hbar.Visible Then hbar.Value = 0
+                dgv.ScrollBars = If(hbar.Visible, ScrollBars.Vertical, ScrollBars.Both)
                 For i As Integer = 0 To Cols.Count - 1
                     Dim c As Column = Cols(i), isBool As Boolean = c.DataType Is GetType(Boolean)
                     If i < dgv.ColumnCount AndAlso (TypeOf dgv.Columns(i) Is DataGridViewCheckBoxColumn) <> isBool Then dgv.Columns.RemoveAt(i)
@@ -447,7 +455,7 @@ Namespace C1.Win.C1FlexGrid
                     End If
                     With dgv.Columns(i)
                         .HeaderText = If(Rows.Fixed > 0 AndAlso Rows.Count > 0, GetDataDisplay(0, i), "")
-                        .Visible = c.Visible
+                        .Visible = c.Visible AndAlso (i < frozen OrElse i >= frozen + hbar.Value)
                         .Width = If(c.Width > 0, c.Width, _defWidth)
                         .Frozen = i < frozen
                         .DisplayIndex = i
@@ -504,6 +512,14 @@ Namespace C1.Win.C1FlexGrid
             Return If(dgvRow >= 0 AndAlso dgvRow < vis.Count AndAlso vis(dgvRow) < Rows.Count, vis(dgvRow), -1)
         End Function
 
+        ''' <summary>The cell (shown row, column) is drawn as one with the cell above it: merging on for the grid and the column,
+        ''' the same text, and the cell to its left merged with the one above it too (RestrictAll).</summary>
+        Private Function MergedUp(dgvRow As Integer, c As Integer) As Boolean
+            Dim r As Integer = ModelRow(dgvRow), p As Integer = ModelRow(dgvRow - 1)
+            If AllowMerging = AllowMergingEnum.None OrElse p < Rows.Fixed OrElse r < 0 OrElse Not Cols(c).AllowMerging Then Return False
+            Return GetDataDisplay(r, c) = GetDataDisplay(p, c) AndAlso (c = 0 OrElse MergedUp(dgvRow, c - 1))
+        End Function
+
         Private Sub Dgv_CellValueNeeded(sender As Object, e As DataGridViewCellValueEventArgs)
             Dim r As Integer = ModelRow(e.RowIndex)
             If r < 0 OrElse e.ColumnIndex >= Cols.Count Then Return
@@ -513,6 +529,7 @@ Namespace C1.Win.C1FlexGrid
             Else
                 Dim s As String = GetDataDisplay(r, e.ColumnIndex)
                 If Rows(r).isNodeRow AndAlso e.ColumnIndex = Tree.Column Then s = If(Rows(r).collapsed, "+ ", "- ") & s
+                If MergedUp(e.RowIndex, e.ColumnIndex) Then s = ""
                 e.Value = s
             End If
         End Sub

@@ -252,6 +252,24 @@ Public Class DataAnalyserTests
         End Using
     End Sub
 
+    ' Merge cells: equal neighbours of a column show as one cell, in a later column only where the columns to the left merge too.
+    <Fact>
+    Public Sub MergeCellsShowsEqualNeighboursAsOneCell()
+        Using frm = OpenSearch()
+            Dim res = Ctl(Of C1FlexGrid)(frm, "flexResults"), view = res.Controls.OfType(Of DataGridView).Single()
+            Criteria(frm, "FarmerName") : Criteria(frm, "Crop", "=", "Wheat") : Criteria(frm, "ApRate")
+            Run(frm, "RunFillGrid")
+            Ctl(Of CheckBox)(frm, "chkMerge").Checked = True
+            res.CreateControl() : Application.DoEvents() ' the grid shown
+            Dim shown = Function(r As Integer, c As Integer) CStr(view(c, r - 1).FormattedValue) ' row r shows under the header
+            Assert.Contains(2, Enumerable.Range(2, res.Rows.Count - 2).Select(Function(r) If(Equals(res(r, 0), res(r - 1, 0)), 2, 1)))
+            For r = 2 To res.Rows.Count - 1
+                Dim same = Equals(res(r, 0), res(r - 1, 0))
+                Assert.Equal({If(same, "", CStr(res(r, 0))), If(same, "", "Wheat")}, {shown(r, 0), shown(r, 1)})
+            Next
+        End Using
+    End Sub
+
     <Fact>
     Public Sub DictionaryEditorSavesShowPositionAndMajorOfEditedRows()
         Dim id = CInt(TestDatabase.Scalar("SELECT DictionaryItemID FROM APP_DictionaryItems WHERE SourceID = 1 AND FieldName = 'Variety'"))

@@ -75,4 +75,26 @@ Public Class GridTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub FrozenColumnsStayInPlaceWhenTheGridScrollsSideways()
+        TestDatabase.Open()
+        Using host As New Form With {.Width = 300}, flex As New C1FlexGrid With {.Name = "flexFrozen", .Dock = DockStyle.Fill}
+            host.Controls.Add(flex) : host.Show()
+            GridFunctions.FormatGrid(flex, False)
+            flex.Cols.Count = 6
+            For c = 0 To 5 : flex(0, c) = "Col" & c : Next
+            flex.AddItem("Brook Farm" & vbTab & "North" & vbTab & "12" & vbTab & "Wheat" & vbTab & "2024" & vbTab & "Yes")
+            GridFunctions.flex_MouseClick(flex, New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0))
+            GridFunctions.ChangeFrozenCols(New SystemClasses.ToolStripMenuItemID With {.ID = 1}, EventArgs.Empty) ' Freeze › Col1
+            Application.DoEvents()
+            Dim bar = flex.Controls.Cast(Of Control).SelectMany(Function(c) c.Controls.Cast(Of Control).Concat({c})).OfType(Of HScrollBar).First(Function(b) b.Visible) ' the grid's sideways scroll bar
+            bar.Value = 1 ' scrolled one column sideways
+            Application.DoEvents()
+            Dim view = flex.Controls.OfType(Of DataGridView).Single()
+            Dim at = Function(c As Integer) view.GetColumnDisplayRectangle(c, False), w = view.Columns(0).Width
+            ' the frozen columns where they were, the first column after them scrolled out of view, the next one beside them
+            Assert.Equal({1, 1 + w, 0, 1 + w + view.Columns(1).Width}, {at(0).X, at(1).X, at(2).Width, at(3).X})
+        End Using
+    End Sub
+
 End Class
