@@ -538,8 +538,10 @@ Namespace C1.Win.C1FlexGrid
             Dim r As Integer = ModelRow(e.RowIndex)
             If r < 0 OrElse e.ColumnIndex >= Cols.Count Then Return
             Dim rw As Row = Rows(r), st As CellStyle = Nothing
+            Dim top As Integer = e.RowIndex ' a merged cell takes the colours of its first row
+            Do While MergedUp(top, e.ColumnIndex) : top -= 1 : Loop
             Apply(e.CellStyle, Styles.Normal)
-            If e.RowIndex Mod 2 = 1 Then Apply(e.CellStyle, Styles.Alternate)
+            If top Mod 2 = 1 Then Apply(e.CellStyle, Styles.Alternate)
             If r < Rows.Fixed OrElse e.ColumnIndex < Cols.Fixed Then
                 Apply(e.CellStyle, Styles.Fixed)
                 If Styles.Fixed.BackColor.IsEmpty Then e.CellStyle.BackColor = SystemColors.Control
