@@ -809,14 +809,20 @@ Namespace C1.Win.C1FlexGrid
             Do While prLine < prTable.Count AndAlso (y + h) * sc <= m.Height
                 Dim x As Integer = 0, line As String() = prTable(prLine)
                 Dim f As Font = If(prLine < Rows.Fixed, If(Styles.Fixed.Font, Font), Font)
+                ' On Mono's printer pages (not previews) DrawString draws nothing into a layout rectangle and takes its point
+                ' and font size in points, not in the page's 1/100 inch: the text is cut to the cell and drawn at the origin
+                ' moved to the cell and, on those pages, scaled from 1/100 inch to points.
+                Dim ts As Single = If(CType(sender, PrintDocument).PrintController.IsPreview, 1, 0.72F)
                 For c As Integer = 0 To Math.Min(line.Length, prWidths.Count) - 1
                     e.Graphics.DrawRectangle(Pens.Gray, x, y, prWidths(c), h)
-                    ' drawn at a point, cut to the cell: Mono's printer pages draw no text into a layout rectangle
                     Dim s As String = line(c)
                     Do While s <> "" AndAlso e.Graphics.MeasureString(s, f).Width > prWidths(c) - 4
                         s = s.Substring(0, s.Length - 1)
                     Loop
-                    e.Graphics.DrawString(s, f, Brushes.Black, x + 2, y + 2)
+                    Dim state As Drawing2D.GraphicsState = e.Graphics.Save()
+                    e.Graphics.TranslateTransform(x + 2, y + 2) : e.Graphics.ScaleTransform(ts, ts)
+                    e.Graphics.DrawString(s, f, Brushes.Black, 0, 0)
+                    e.Graphics.Restore(state)
                     x += prWidths(c)
                 Next
                 y += h : prLine += 1

@@ -80,6 +80,7 @@ Namespace C1.C1Report
         Private mPages As New List(Of Integer) ' first row index of each page
         Private WithEvents mDoc As New PrintDocument
         Private mPrintPage As Integer
+        Private mTextScale As Single = 1
         Private mFont As New Font("Arial", 8)
         Private mBold As New Font("Arial", 8, FontStyle.Bold)
         Private mTitleFont As New Font("Arial", 14, FontStyle.Bold)
@@ -228,8 +229,8 @@ Namespace C1.C1Report
                 Dim h As Single = 60, w As Single = h * img.Width / Math.Max(1, img.Height)
                 g.DrawImage(img, b.Right - w, b.Top, w, h)
             End If
-            g.DrawString(ReportInfo.Title, mTitleFont, Brushes.Black, b.Left, b.Top)
-            g.DrawString(String.Format("{0:d}   Page {1} of {2}", Date.Today, p + 1, mPages.Count), mFont, Brushes.Gray, b.Left, b.Top + 35)
+            Put(g, ReportInfo.Title, mTitleFont, Brushes.Black, b.Left, b.Top)
+            Put(g, String.Format("{0:d}   Page {1} of {2}", Date.Today, p + 1, mPages.Count), mFont, Brushes.Gray, b.Left, b.Top + 35)
             Dim total As Single = 0
             For Each f As Field In cols : total += f.Width : Next
             Dim rowH As Single = mFont.GetHeight(100) + 2
@@ -237,7 +238,7 @@ Namespace C1.C1Report
             Dim x As Single = b.Left
             For Each f As Field In cols
                 Dim w As Single = b.Width * f.Width / total
-                g.DrawString(Fit(g, If(f.Caption = "", f.Column, f.Caption), mBold, w - 2), mBold, Brushes.Black, x, y)
+                Put(g, If(f.Caption = "", f.Column, f.Caption), mBold, Brushes.Black, x, y, w - 2)
                 x += w
             Next
             g.DrawLine(Pens.Black, b.Left, y + rowH, b.Right, y + rowH)
@@ -246,27 +247,33 @@ Namespace C1.C1Report
             Dim last As Integer = If(p + 1 < mPages.Count, mPages(p + 1), dt.Rows.Count) - 1
             For r As Integer = mPages(p) To last
                 If NewGroup(dt, r) Then
-                    g.DrawString(GroupText(dt, r), mBold, Brushes.Navy, b.Left, y)
+                    Put(g, GroupText(dt, r), mBold, Brushes.Navy, b.Left, y)
                     y += rowH
                 End If
                 x = b.Left
                 For Each f As Field In cols
                     Dim w As Single = b.Width * f.Width / total
-                    If dt.Columns.Contains(f.Column) Then g.DrawString(Fit(g, Text(dt.Rows(r)(f.Column)), mFont, w - 2), mFont, Brushes.Black, x, y)
+                    If dt.Columns.Contains(f.Column) Then Put(g, Text(dt.Rows(r)(f.Column)), mFont, Brushes.Black, x, y, w - 2)
                     x += w
                 Next
                 y += rowH
             Next
         End Sub
 
-        ''' <summary>The text, cut with an ellipsis to the width. Cells are drawn at a point: Mono's printer pages draw no text into a layout rectangle.</summary>
-        Private Shared Function Fit(ByVal g As Graphics, ByVal s As String, ByVal font As Font, ByVal width As Single) As String
+        ''' <summary>Draws the text at a point, cut with an ellipsis to the width when one is given. On Mono's printer pages
+        ''' DrawString draws nothing into a layout rectangle and takes its point and font size in points, not in the page's
+        ''' 1/100 inch: the origin is moved to the point and, on those pages, scaled by mTextScale.</summary>
+        Private Sub Put(ByVal g As Graphics, ByVal s As String, ByVal font As Font, ByVal brush As Brush, ByVal x As Single, ByVal y As Single, Optional ByVal width As Single = 0)
             Dim n As Integer = s.Length
-            Do While n > 0 AndAlso g.MeasureString(If(n < s.Length, s.Substring(0, n) & "…", s), font).Width > width
+            Do While width > 0 AndAlso n > 0 AndAlso g.MeasureString(If(n < s.Length, s.Substring(0, n) & "…", s), font).Width > width
                 n -= 1
             Loop
-            Return If(n < s.Length, s.Substring(0, n) & "…", s)
-        End Function
+            Dim state As Drawing2D.GraphicsState = g.Save()
+            g.TranslateTransform(x, y)
+            g.ScaleTransform(mTextScale, mTextScale)
+            g.DrawString(If(n < s.Length, s.Substring(0, n) & "…", s), font, brush, 0, 0)
+            g.Restore(state)
+        End Sub
 
         Private Shared Function Text(ByVal v As Object) As String
             If TypeOf v Is Date Then Return CDate(v).ToString("d")
@@ -281,7 +288,9 @@ Namespace C1.C1Report
 
         Private Sub mDoc_PrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs) Handles mDoc.PrintPage
             e.Graphics.PageUnit = GraphicsUnit.Display
+            mTextScale = If(mDoc.PrintController.IsPreview, 1, 0.72F) ' a printer page, not a preview: see Put
             DrawPage(e.Graphics, mPrintPage, e.MarginBounds)
+            mTextScale = 1
             mPrintPage += 1
             Dim lastPage As Integer = mPages.Count
             If mDoc.PrinterSettings.PrintRange = PrintRange.SomePages Then lastPage = Math.Min(lastPage, mDoc.PrinterSettings.ToPage)

@@ -89,17 +89,17 @@ Public Class ReportTests
             frm.Show() : Application.DoEvents() ' the preview is drawn before Print is clicked
             Dim text = Printed(Sub() Find(Of ToolStrip)(frm, "toolStripReports").Items("btnReportPrint").PerformClick())
             Assert.Contains("Product 2", text)
-            Assert.Contains("Skyfall", text)
+            Assert.Contains("Operator", text) ' the heading of the last column, at the right edge
         End Using
         Using host As New Form, flex As New C1.Win.C1FlexGrid.C1FlexGrid
             host.Controls.Add(flex) : host.Show()
             GridFunctions.FormatGrid(flex, False)
-            flex.Cols.Count = 2
-            flex(0, 0) = "Farm" : flex(0, 1) = "Area"
-            flex.AddItem("Brook Farm" & vbTab & "12") : flex.AddItem("Hill Top" & vbTab & "7")
+            flex.Cols.Count = 7 ' as wide as the page
+            flex.AddItem("Brook Farm" & vbTab & "12") : flex.AddItem("Hill Top" & vbTab & "7" & vbTab & "" & vbTab & "" & vbTab & "" & vbTab & "" & vbTab & "J. Smith")
             GridFunctions.flex_MouseClick(flex, New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0))
             Dim text = Printed(Sub() GridFunctions.PrintGrid(flex, EventArgs.Empty))
             Assert.Contains("Hill Top", text)
+            Assert.Contains("J. Smith", text)
         End Using
     End Sub
 
