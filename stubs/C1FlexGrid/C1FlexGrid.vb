@@ -46,6 +46,8 @@ Namespace C1.Win.C1FlexGrid
         Public Event AfterDragColumn As DragRowColEventHandler
 
         Private ReadOnly dgv As New DataGridView
+        ''' <summary>With frozen columns, scrolls the columns after them by hiding those scrolled past: Mono's DataGridView scrolls frozen columns away.</summary>
+        Private ReadOnly hbar As New HScrollBar With {.Dock = DockStyle.Bottom, .LargeChange = 1, .Visible = False}
         Private _allowAddNew, _posted, _dirty, _init, _syncing As Boolean
         Private _redraw As Boolean = True
         Private _row As Integer = -1, _col As Integer = -1, _defWidth As Integer = 90
@@ -69,6 +71,7 @@ Namespace C1.Win.C1FlexGrid
             End With
             AddHandler dgv.CellValueNeeded, AddressOf Dgv_CellValueNeeded
             AddHandler dgv.CellFormatting, AddressOf Dgv_CellFormatting
+            AddHandler dgv.CellPainting, Sub(s, e) If e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 AndAlso MergedUp(e.RowIndex + 1, e.ColumnIndex) Then e.AdvancedBorderStyle.Bottom = DataGridViewAdvancedCellBorderStyle.None
             AddHandler dgv.CurrentCellChanged, AddressOf Dgv_CurrentCellChanged
             AddHandler dgv.CellDoubleClick, Sub(s, e) If e.RowIndex >= 0 Then StartEdit(Nothing)
             AddHandler dgv.CellClick, AddressOf Dgv_CellClick
@@ -82,6 +85,8 @@ Namespace C1.Win.C1FlexGrid
             AddHandler dgv.DoubleClick, Sub(s, e) OnDoubleClick(e)
             AddHandler dgv.MouseClick, Sub(s, e) OnMouseClick(e)
             Controls.Add(dgv)
+            AddHandler hbar.ValueChanged, Sub(s, e) Changed()
+            Controls.Add(hbar)
             TabStop = False
             Cols.Count = 10 : Cols.Fixed = 1
             Rows.Count = 1 : Rows.Fixed = 1
@@ -163,7 +168,8 @@ Namespace C1.Win.C1FlexGrid
             Return v
         End Function
 
-        ''' <summary>Stores the value, converted to the column's (or row's) DataType when coerce is set; False when it could not be converted.</summary>
+        ''' <summary>Stores the value, converted to the column's (or row's) DataType when coerce is set; False when it could not be converted,
+        ''' and then the cell keeps its value, except in a fixed row (captions are text in a column of any type).</summary>
         Public Function SetData(row As Integer, col As Object, value As Object, Optional coerce As Boolean = True) As Boolean
             Dim r As Row = Rows(row), c As Column = Cols(col), ok As Boolean = True
             Dim t As Type = If(c.DataType, r.DataType)
@@ -174,6 +180,7 @@ Namespace C1.Win.C1FlexGrid
                     Try
                         value = Convert.ChangeType(value, If(Nullable.GetUnderlyingType(t), t))
                     Catch
+                        If row >= Rows.Fixed Then Return False
                         ok = False
                     End Try
                 End If
@@ -435,6 +442,9 @@ Namespace C1.Win.C1FlexGrid
                     dgv.Columns.RemoveAt(dgv.ColumnCount - 1)
                 Loop
                 Dim frozen As Integer = Math.Max(Cols.Fixed, Cols.Frozen)
+                hbar.Visible = Cols.Frozen > 0 : hbar.Maximum = Math.Max(0, Cols.Count - frozen - 1)
+                If Not hbar.Visible Then hbar.Value = 0
+                dgv.ScrollBars = If(hbar.Visible, ScrollBars.Vertical, ScrollBars.Both)
                 For i As Integer = 0 To Cols.Count - 1
                     Dim c As Column = Cols(i), isBool As Boolean = c.DataType Is GetType(Boolean)
                     If i < dgv.ColumnCount AndAlso (TypeOf dgv.Columns(i) Is DataGridViewCheckBoxColumn) <> isBool Then dgv.Columns.RemoveAt(i)
@@ -445,7 +455,7 @@ Namespace C1.Win.C1FlexGrid
                     End If
                     With dgv.Columns(i)
                         .HeaderText = If(Rows.Fixed > 0 AndAlso Rows.Count > 0, GetDataDisplay(0, i), "")
-                        .Visible = c.Visible
+                        .Visible = c.Visible AndAlso (i < frozen OrElse i >= frozen + hbar.Value)
                         .Width = If(c.Width > 0, c.Width, _defWidth)
                         .Frozen = i < frozen
                         .DisplayIndex = i
@@ -502,6 +512,14 @@ Namespace C1.Win.C1FlexGrid
             Return If(dgvRow >= 0 AndAlso dgvRow < vis.Count AndAlso vis(dgvRow) < Rows.Count, vis(dgvRow), -1)
         End Function
 
+        ''' <summary>The cell (shown row, column) is drawn as one with the cell above it: merging on for the grid and the column,
+        ''' the same text, and the cell to its left merged with the one above it too (RestrictAll).</summary>
+        Private Function MergedUp(dgvRow As Integer, c As Integer) As Boolean
+            Dim r As Integer = ModelRow(dgvRow), p As Integer = ModelRow(dgvRow - 1)
+            If AllowMerging = AllowMergingEnum.None OrElse p < Rows.Fixed OrElse r < 0 OrElse Not Cols(c).AllowMerging Then Return False
+            Return GetDataDisplay(r, c) = GetDataDisplay(p, c) AndAlso (c = 0 OrElse MergedUp(dgvRow, c - 1))
+        End Function
+
         Private Sub Dgv_CellValueNeeded(sender As Object, e As DataGridViewCellValueEventArgs)
             Dim r As Integer = ModelRow(e.RowIndex)
             If r < 0 OrElse e.ColumnIndex >= Cols.Count Then Return
@@ -511,6 +529,7 @@ Namespace C1.Win.C1FlexGrid
             Else
                 Dim s As String = GetDataDisplay(r, e.ColumnIndex)
                 If Rows(r).isNodeRow AndAlso e.ColumnIndex = Tree.Column Then s = If(Rows(r).collapsed, "+ ", "- ") & s
+                If MergedUp(e.RowIndex, e.ColumnIndex) Then s = ""
                 e.Value = s
             End If
         End Sub
@@ -519,8 +538,10 @@ Namespace C1.Win.C1FlexGrid
             Dim r As Integer = ModelRow(e.RowIndex)
             If r < 0 OrElse e.ColumnIndex >= Cols.Count Then Return
             Dim rw As Row = Rows(r), st As CellStyle = Nothing
+            Dim top As Integer = e.RowIndex ' a merged cell takes the colours of its first row
+            Do While MergedUp(top, e.ColumnIndex) : top -= 1 : Loop
             Apply(e.CellStyle, Styles.Normal)
-            If e.RowIndex Mod 2 = 1 Then Apply(e.CellStyle, Styles.Alternate)
+            If top Mod 2 = 1 Then Apply(e.CellStyle, Styles.Alternate)
             If r < Rows.Fixed OrElse e.ColumnIndex < Cols.Fixed Then
                 Apply(e.CellStyle, Styles.Fixed)
                 If Styles.Fixed.BackColor.IsEmpty Then e.CellStyle.BackColor = SystemColors.Control
@@ -787,9 +808,21 @@ Namespace C1.Win.C1FlexGrid
             e.Graphics.TranslateTransform(m.Left, m.Top) : e.Graphics.ScaleTransform(sc, sc)
             Do While prLine < prTable.Count AndAlso (y + h) * sc <= m.Height
                 Dim x As Integer = 0, line As String() = prTable(prLine)
+                Dim f As Font = If(prLine < Rows.Fixed, If(Styles.Fixed.Font, Font), Font)
+                ' On Mono's printer pages (not previews) DrawString draws nothing into a layout rectangle and takes its point
+                ' and font size in points, not in the page's 1/100 inch: the text is cut to the cell and drawn at the origin
+                ' moved to the cell and, on those pages, scaled from 1/100 inch to points.
+                Dim ts As Single = If(CType(sender, PrintDocument).PrintController.IsPreview, 1, 0.72F)
                 For c As Integer = 0 To Math.Min(line.Length, prWidths.Count) - 1
                     e.Graphics.DrawRectangle(Pens.Gray, x, y, prWidths(c), h)
-                    e.Graphics.DrawString(line(c), If(prLine < Rows.Fixed, If(Styles.Fixed.Font, Font), Font), Brushes.Black, New RectangleF(x + 2, y + 2, prWidths(c) - 4, h - 2))
+                    Dim s As String = line(c)
+                    Do While s <> "" AndAlso e.Graphics.MeasureString(s, f).Width > prWidths(c) - 4
+                        s = s.Substring(0, s.Length - 1)
+                    Loop
+                    Dim state As Drawing2D.GraphicsState = e.Graphics.Save()
+                    e.Graphics.TranslateTransform(x + 2, y + 2) : e.Graphics.ScaleTransform(ts, ts)
+                    e.Graphics.DrawString(s, f, Brushes.Black, 0, 0)
+                    e.Graphics.Restore(state)
                     x += prWidths(c)
                 Next
                 y += h : prLine += 1
