@@ -84,13 +84,16 @@ Public Class GridTests
             flex.Cols.Count = 6
             For c = 0 To 5 : flex(0, c) = "Col" & c : Next
             flex.AddItem("Brook Farm" & vbTab & "North" & vbTab & "12" & vbTab & "Wheat" & vbTab & "2024" & vbTab & "Yes")
+            Dim view = flex.Controls.OfType(Of DataGridView).Single()
+            Dim own = view.Controls.OfType(Of HScrollBar).Single() ' the grid scrolled sideways before the freeze, as a click on its arrow
+            Application.DoEvents() : own.Value = 100
+            GetType(ScrollBar).GetMethod("OnScroll", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(own, {New ScrollEventArgs(ScrollEventType.SmallIncrement, 0, 100)})
             GridFunctions.flex_MouseClick(flex, New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0))
             GridFunctions.ChangeFrozenCols(New SystemClasses.ToolStripMenuItemID With {.ID = 1}, EventArgs.Empty) ' Freeze › Col1
             Application.DoEvents()
             Dim bar = flex.Controls.Cast(Of Control).SelectMany(Function(c) c.Controls.Cast(Of Control).Concat({c})).OfType(Of HScrollBar).First(Function(b) b.Visible) ' the grid's sideways scroll bar
             bar.Value = 1 ' scrolled one column sideways
             Application.DoEvents()
-            Dim view = flex.Controls.OfType(Of DataGridView).Single()
             Dim at = Function(c As Integer) view.GetColumnDisplayRectangle(c, False), w = view.Columns(0).Width
             ' the frozen columns where they were, the first column after them scrolled out of view, the next one beside them
             Assert.Equal({1, 1 + w, 0, 1 + w + view.Columns(1).Width}, {at(0).X, at(1).X, at(2).Width, at(3).X})

@@ -69,7 +69,7 @@ Public Class ReportTests
     ''' <summary>Runs the action, answering its dialogs, and returns the text of the PDF that the default printer (README: CUPS-PDF, into ~/PDF) wrote.</summary>
     Private Shared Function Printed(action As Action) As String
         Dim dir = IO.Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF"), was = If(IO.Directory.Exists(dir), IO.Directory.GetFiles(dir), {})
-        IO.File.WriteAllLines("/tmp/dbg18.txt", Answering(action))
+        Answering(action)
         For i = 1 To 100
             Threading.Thread.Sleep(200)
             Dim pdf = If(IO.Directory.Exists(dir), IO.Directory.GetFiles(dir, "*.pdf").Except(was).FirstOrDefault(), Nothing)
