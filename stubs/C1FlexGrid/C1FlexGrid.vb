@@ -445,10 +445,12 @@ Namespace C1.Win.C1FlexGrid
                 hbar.Visible = Cols.Frozen > 0 : hbar.Maximum = Math.Max(0, Cols.Count - frozen - 1)
                 If Not hbar.Visible Then hbar.Value = 0
                 ' The grid's own sideways scroll, hidden with frozen columns, is first taken back to the first column, as its arrow would.
-                For Each own As HScrollBar In dgv.Controls.OfType(Of HScrollBar)().Where(Function(b) hbar.Visible AndAlso b.Value > 0)
-                    own.Value = 0
-                    GetType(ScrollBar).GetMethod("OnScroll", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(own, {New ScrollEventArgs(ScrollEventType.First, 0)})
-                Next
+                If hbar.Visible Then
+                    For Each own As HScrollBar In dgv.Controls.OfType(Of HScrollBar)().Where(Function(b) b.Value > 0)
+                        own.Value = 0
+                        GetType(ScrollBar).GetMethod("OnScroll", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(own, {New ScrollEventArgs(ScrollEventType.First, 0)})
+                    Next
+                End If
                 dgv.ScrollBars = If(hbar.Visible, ScrollBars.Vertical, ScrollBars.Both)
                 For i As Integer = 0 To Cols.Count - 1
                     Dim c As Column = Cols(i), isBool As Boolean = c.DataType Is GetType(Boolean)
