@@ -68,6 +68,8 @@ Namespace C1.Win.C1FlexGrid
                 .RowHeadersVisible = False
                 .EnableHeadersVisualStyles = False
                 .BackgroundColor = SystemColors.AppWorkspace
+                ' Its own, so that the form's, made when a first list editor is added, doesn't rebind it: Mono then makes the first cell current.
+                .BindingContext = New BindingContext
             End With
             AddHandler dgv.CellValueNeeded, AddressOf Dgv_CellValueNeeded
             AddHandler dgv.CellFormatting, AddressOf Dgv_CellFormatting
@@ -463,6 +465,8 @@ Namespace C1.Win.C1FlexGrid
                     With dgv.Columns(i)
                         .HeaderText = If(Rows.Fixed > 0 AndAlso Rows.Count > 0, GetDataDisplay(0, i), "")
                         .Visible = c.Visible AndAlso (i < frozen OrElse i >= frozen + hbar.Value)
+                        ' Mono fills the last column only when its mode turns to Fill, so the mode is cleared before the width is set.
+                        .AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
                         .Width = If(c.Width > 0, c.Width, _defWidth)
                         .Frozen = i < frozen
                         .DisplayIndex = i

@@ -162,6 +162,14 @@ Namespace RentaRio
                 FlatAppearance.BorderColor = value
             End Set
         End Property
+
+        ''' <summary>Mono draws a caption 4 pixels inside the button and none that is higher than what is left; a low flat button shows it centred on its whole face.</summary>
+        Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
+            MyBase.OnPaint(e)
+            If ClientSize.Height - Padding.Vertical - 8 < TextRenderer.MeasureText(Text, Font).Height Then
+                TextRenderer.DrawText(e.Graphics, Text, Font, ClientRectangle, If(Enabled, ForeColor, SystemColors.GrayText), TextFormatFlags.HorizontalCenter Or TextFormatFlags.VerticalCenter)
+            End If
+        End Sub
     End Class
 
 End Namespace

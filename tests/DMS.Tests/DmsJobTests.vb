@@ -109,6 +109,17 @@ Public Class DmsJobTests
         Assert.Equal("Riverside Farm", flex(flex.Row, "FarmerName"))
     End Sub
 
+    ' The farm list's GO button shows its caption in its own colour.
+    <Fact>
+    Public Sub FarmListGoButtonShowsItsCaption()
+        Dim go = Find(Of Button)(Main, "btnGo")
+        Using bmp As New Drawing.Bitmap(go.Width, go.Height)
+            go.DrawToBitmap(bmp, go.ClientRectangle)
+            Dim near = Function(c As Drawing.Color) Math.Abs(CInt(c.R) - go.ForeColor.R) + Math.Abs(CInt(c.G) - go.ForeColor.G) + Math.Abs(CInt(c.B) - go.ForeColor.B) < 90
+            Assert.True(Enumerable.Range(0, go.Width * go.Height).Count(Function(i) near(bmp.GetPixel(i Mod go.Width, i \ go.Width))) > 20)
+        End Using
+    End Sub
+
     ' D5
     <Fact>
     Public Sub FarmInformationShowsTheFarmAndItsFields()

@@ -238,6 +238,21 @@ Public Class FdsTests
         Assert.Equal(names, Scalar("SELECT GROUP_CONCAT(FarmerName ORDER BY PMFarmerID) FROM CW_FarmInfo WHERE FarmerCode <> '" & code & "'"))
     End Sub
 
+    ' Add Farm shows the empty farm details across the grid, and they stay the new farm's while its group is chosen from its list.
+    <Fact>
+    Public Sub NewFarmDetailsShowAcrossTheGridWhileTheGroupIsChosen()
+        Dim frm = Show("frmFarmAdmin")
+        Dim farm = Find(Of C1FlexGrid)(frm, "flexFarmDetails")
+        Application.DoEvents()
+        Click(frm, "btnAddFarm")
+        Application.DoEvents()
+        Assert.True(farm.Controls.OfType(Of DataGridView).Single().Columns(1).Width > farm.Width \ 2)
+        farm.Row = Enumerable.Range(0, farm.Rows.Count).First(Function(r) CStr(farm.Rows(r).UserData) = "FarmGroup") : farm.Col = 1
+        farm.GetType().GetMethod("StartEdit", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(farm, {Nothing}) ' as a double-click
+        Assert.IsType(Of ComboBox)(farm.Editor)
+        Assert.Equal(-1, Find(Of C1FlexGrid)(frm, "flexGrowerList").Row)
+    End Sub
+
     ' Adds a farm through Add Farm and Save; returns its code.
     Private Shared Function AddFarm(frm As Form) As String
         Dim farm = Find(Of C1FlexGrid)(frm, "flexFarmDetails"), code = "T" & Date.Now.Ticks Mod 100000
