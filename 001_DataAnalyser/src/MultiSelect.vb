@@ -10,6 +10,7 @@ Public Class MultiSelect
     Function ShowSelect() As String
         Dim frmMS As New frmMultiSelect
         frmMS.ShowDialog()
+        frmMS.Dispose()
         Return SelectList
     End Function
 
