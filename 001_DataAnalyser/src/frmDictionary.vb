@@ -161,7 +161,7 @@ Public Class frmDictionary
 
     Private Sub flexSelect_AfterEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs) Handles flexSelect.AfterEdit
         With flexSelect
-            .AutoSizeCols(e.Row, e.Col, 2)
+            .AutoSizeCols(e.Col, e.Col, 2)
             ' Marks the row so SaveData writes it; unedited rows are never saved.
             .SetData(e.Row, 5, 1) 'set editted flag
         End With
