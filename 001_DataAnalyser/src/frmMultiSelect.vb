@@ -112,7 +112,7 @@ Private Sub txtSearch_TextChanged(ByVal sender As Object, ByVal e As EventArgs) 
         If Not txtSearch.Text = "" Then
             ' The appended "*" and upper-casing make this a case-insensitive prefix match; only
             ' the first match is selected, not checked.
-            strSearch = UCase(txtSearch.Text) & "*"
+            strSearch = UCase(txtSearch.Text).Replace("[", "[[]").Replace("*", "[*]").Replace("?", "[?]").Replace("#", "[#]") & "*"
 
             If .Items.Count > 0 Then
                 For lngA = 0 To .Items.Count - 1
