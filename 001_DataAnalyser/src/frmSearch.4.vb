@@ -169,6 +169,7 @@ Partial Public Class frmSearch
 
         Catch myException As Exception
             WriteToErrLog(myException, "frmSearch FillGrid")
+            MsgBox(myException.Message, MsgBoxStyle.Critical, MyApp)
 
         Finally
             ' The reader is closed and CleanUpSearch runs on every path, including SQL errors and
@@ -211,7 +212,7 @@ Partial Public Class frmSearch
         ' A second chart type is only required once a second value column is chosen.
         If cboChartValues2.SelectedIndex <> -1 Then
             If cboChartType2.SelectedIndex = -1 Then
-                MsgBox(myCaptions.ReadCaption(41, False), MsgBoxStyle.Critical, MyApp)
+                MsgBox(myCaptions.ReadCaption(40, False), MsgBoxStyle.Critical, MyApp)
                 cboChartType2.Focus()
                 Exit Sub
             End If
@@ -297,9 +298,8 @@ Partial Public Class frmSearch
                             myMethodData = myLabel.AttachMethodData
                             myMethodData.GroupIndex = 0
                             myMethodData.PointIndex = 0
-                            ' Series are added in row order starting from row 1, so row 1 is
-                            ' series 0.
-                            myMethodData.SeriesIndex = iRow - 1
+                            ' The label attaches to the series just added for this row.
+                            myMethodData.SeriesIndex = myData.SeriesList.Count - 1
                             myLabel.Text = CStr(myDataSeries.Label & " (" & flexResults.GetData(iRow, iYColumn) & ")")
                             myLabel.Compass = C1.Win.C1Chart.LabelCompassEnum.Radial
                             myLabel.Connected = True
@@ -315,8 +315,10 @@ Partial Public Class frmSearch
                     myXLabels.ValueLabels.Clear()
                     ' Reapply
                     myXLabels.Text = cboChartCaptions.Text
+                    Dim iPoints As Integer = 0
                     For iRow = 1 To flexResults.Rows.Count - 1
                         If Not flexResults.Rows(iRow).IsNode Then
+                            iPoints = iPoints + 1
                             ' Labels are keyed by grid row number, matching the X values set in
                             ' xData below.
                             myXLabels.ValueLabels.Add(iRow, flexResults(iRow, iXColumn).ToString)
@@ -330,19 +332,20 @@ Partial Public Class frmSearch
                     Dim myDataSeries As New C1.Win.C1Chart.ChartDataSeries
                     myDataSeries.Label = cboChartValues.Text
                     .ChartArea.AxisY.Text = cboChartValues.Text
-                    ' After the loop above, iRow equals Rows.Count. For example, a header plus 10
-                    ' rows gives Rows.Count 11, so the arrays run 0 to 9. With only the header
-                    ' row, the arrays are empty.
-                    Dim xData(iRow - 2) As Long
-                    Dim yData(iRow - 2) As Single
+                    ' The loop above counted the data rows. For example, 10 data rows make the
+                    ' arrays run 0 to 9. With no data rows, the arrays are empty.
+                    Dim xData(iPoints - 1) As Long
+                    Dim yData(iPoints - 1) As Single
 
+                    iPoints = 0
                     For iRow = 1 To flexResults.Rows.Count - 1
                         ' Skip node rows
                         If Not flexResults.Rows(iRow).IsNode Then
                             ' X is the grid row number so each point lines up with its value
                             ' label.
-                            xData(iRow - 1) = iRow
-                            yData(iRow - 1) = CSng(flexResults(iRow, iYColumn))
+                            xData(iPoints) = iRow
+                            yData(iPoints) = CSng(flexResults(iRow, iYColumn))
+                            iPoints = iPoints + 1
                         End If
                     Next iRow
 
@@ -391,16 +394,21 @@ Partial Public Class frmSearch
                     myDataSeries2.Label = cboChartValues2.Text
                     .ChartArea.AxisY2.Text = cboChartValues2.Text
 
-                    ' These arrays are sized from Rows.Count directly, so they match the first
-                    ' series' length.
-                    Dim xData(flexResults.Rows.Count - 2) As Long
-                    Dim yData(flexResults.Rows.Count - 2) As Single
+                    ' As for the first series, only the data rows are counted and plotted.
+                    Dim iPoints As Integer = 0
+                    For iRow = 1 To flexResults.Rows.Count - 1
+                        If Not flexResults.Rows(iRow).IsNode Then iPoints = iPoints + 1
+                    Next iRow
+                    Dim xData(iPoints - 1) As Long
+                    Dim yData(iPoints - 1) As Single
 
+                    iPoints = 0
                     For iRow = 1 To flexResults.Rows.Count - 1
                         ' Skip node rows
                         If Not flexResults.Rows(iRow).IsNode Then
-                            xData(iRow - 1) = iRow
-                            yData(iRow - 1) = CSng(flexResults(iRow, iYColumn))
+                            xData(iPoints) = iRow
+                            yData(iPoints) = CSng(flexResults(iRow, iYColumn))
+                            iPoints = iPoints + 1
                         End If
                     Next iRow
 
