@@ -113,10 +113,10 @@ Partial Public Class frmSearch
 
                 'get search id if add
                 If SearchID = 0 Then
-                    'get new search id
+                    'get new search id, the newest of any searches with that name
                     SQL = "SELECT SearchID " & _
                         "FROM PM_SavedSearch " & _
-                        "WHERE (SearchName = @SearchName)"
+                        "WHERE (SearchName = @SearchName) ORDER BY SearchID DESC"
                     cmd = New SqlCommand(SQL, cnn)
                     cmd.Parameters.AddWithValue("@SearchName", txtSaveName.Text)
                     Dim rdr As SqlDataReader = cmd.ExecuteReader()
@@ -198,6 +198,8 @@ Partial Public Class frmSearch
             WriteToErrLog(sqlEx, "frmSearch SaveSearch SqlException")
         Catch ex As Exception
             WriteToErrLog(ex, "frmSearch SaveSearch")
+        Finally
+            Hourglass(False)
         End Try
 
     End Sub
