@@ -82,20 +82,20 @@ Partial Public Class frmSearch
                 xlGraph = xlWorkbook.Charts.Add(, xlSheet)
                 'Set the chart type
                 Select Case Me.cboChartType.SelectedIndex
-                    Case 0 'bar
+                    Case 0 'line
                         xlGraph.ChartType = 65
                         xlGraph.HasLegend = False
                     Case 1 'pie
                         xlGraph.ChartType = 5
                         xlGraph.HasLegend = True
                         xlGraph.Legend.Position = -4131
-                    Case 2 'line
+                    Case 2 'bar
                         xlGraph.ChartType = 51
                         xlGraph.HasLegend = False
-                    Case 3 'xy
+                    Case 3 'area
                         xlGraph.ChartType = 1
                         xlGraph.HasLegend = False
-                    Case 4 'area
+                    Case 4 'radar
                         xlGraph.ChartType = -4151
                         xlGraph.HasLegend = False
                 End Select
@@ -134,6 +134,12 @@ Partial Public Class frmSearch
 
         Catch ex As Exception
             WriteToErrLog(ex, "frmSearch CreateExcelWorkbook 2")
+            MsgBox("Unable to complete the Excel workbook.", MsgBoxStyle.Critical, MyApp)
+            Try
+                xlApp.DisplayAlerts = True
+                xlApp.Visible = True
+            Catch
+            End Try
         Finally
             Call Hourglass(False)
         End Try
