@@ -40,9 +40,9 @@ Partial Public Class frmSearch
                     ' cbi.ID is the SearchID used by both queries.
                     Dim cbi As ComboBoxItem = .SelectedItem
                     Dim item As Long
+                    Dim sqlSearch As String, cmdSearch As SqlCommand, rsSearch As SqlDataReader = Nothing
                     Try
                         'get search source
-                        Dim sqlSearch As String, cmdSearch As SqlCommand, rsSearch As SqlDataReader
                         sqlSearch = "SELECT * FROM PM_SavedSearch WHERE (SearchID = @SearchID)"
                         cmdSearch = New SqlCommand(sqlSearch, cnn)
                         cmdSearch.Parameters.AddWithValue("@SearchID", cbi.ID)
@@ -84,16 +84,17 @@ Partial Public Class frmSearch
                         'write the search name
                         txtSaveName.Text = SearchName
                     Catch ex As Exception
+                        If rsSearch IsNot Nothing AndAlso Not rsSearch.IsClosed Then rsSearch.Close()
                         WriteToErrLog(ex, "frmSearch LoadSearch 1")
                     End Try
 
                     'read the saved search items for the given ID
+                    Dim rsSearchItems As SqlDataReader = Nothing
                     Try
                         ' SQL is a shared module field, and the delete handler also uses it.
                         SQL = "SELECT * FROM PM_SavedSearchItems WHERE (SearchID = @SearchID)"
                         Dim cmdSearchItems As New SqlCommand(SQL, cnn)
                         cmdSearchItems.Parameters.AddWithValue("@SearchID", cbi.ID)
-                        Dim rsSearchItems As SqlDataReader
                         Dim i As Integer
 
                         rsSearchItems = cmdSearchItems.ExecuteReader
@@ -128,6 +129,7 @@ Partial Public Class frmSearch
                             RunFillGrid()
                         End If
                     Catch ex As Exception
+                        If rsSearchItems IsNot Nothing AndAlso Not rsSearchItems.IsClosed Then rsSearchItems.Close()
                         WriteToErrLog(ex, "frmSearch LoadSearch 2")
                     End Try
 
