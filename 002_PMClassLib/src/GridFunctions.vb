@@ -3,6 +3,7 @@ Imports Microsoft.VisualBasic
 Imports C1.Win.C1FlexGrid
 Imports System.Drawing
 Imports System.Data.SqlClient
+Imports System.Collections.Generic
 
 Public Module GridFunctions
     ''' <summary>
@@ -10,6 +11,16 @@ Public Module GridFunctions
     ''' every grid formatted here and set only in flex_MouseClick.
     ''' </summary>
     Dim CurrentGrid As C1FlexGrid
+
+    ' Context menu shown last; it is released before the next one is built.
+    Dim mnuLastContext As ContextMenuStrip
+
+    ' One settings object per grid, so its sort and drag handlers are attached only once.
+    Private GridSettingsCache As New Dictionary(Of C1FlexGrid, clsGridSettings)
+
+    Private Sub ForgetGridSettings(ByVal sender As Object, ByVal e As EventArgs)
+        GridSettingsCache.Remove(CType(sender, C1FlexGrid))
+    End Sub
 
     ''' <summary>
     ''' Formats a generic flex grid
@@ -68,7 +79,9 @@ Public Module GridFunctions
             ' row.
             If CurrentGrid.Rows.Count > 0 AndAlso e.Button = Windows.Forms.MouseButtons.Right Then
                 Dim clsImg As New clsImages
+                If mnuLastContext IsNot Nothing Then mnuLastContext.Dispose()
                 Dim mnuContext As New ContextMenuStrip
+                mnuLastContext = mnuContext
                 Dim mnuOption As ToolStripMenuItem
 
                 mnuOption = New ToolStripMenuItem(myCaptions.ReadCaption(135), clsImg.LoadResource("printer_16x16"))
@@ -97,9 +110,9 @@ Public Module GridFunctions
                             ' Item text comes from row 0, the header row.
                             mnuFrozenColOption.Text = CurrentGrid.Item(0, intCol)
                             mnuFrozenColOption.CheckOnClick = True
-                            ' Frozen is a count, not an index. With Frozen = 3, the item for
-                            ' column 2 is checked.
-                            If intCol + 1 = CurrentGrid.Cols.Frozen Then
+                            ' Frozen is a count after the fixed columns, not an index. With no
+                            ' fixed columns and Frozen = 3, the item for column 2 is checked.
+                            If intCol + 1 = CurrentGrid.Cols.Fixed + CurrentGrid.Cols.Frozen Then
                                 mnuFrozenColOption.Checked = True
                             End If
                             AddHandler mnuFrozenColOption.Click, AddressOf ChangeFrozenCols
@@ -161,13 +174,18 @@ Public Module GridFunctions
         Try
             If TypeOf sender Is SystemClasses.ToolStripMenuItemID Then
                 Dim menu As SystemClasses.ToolStripMenuItemID = CType(sender, SystemClasses.ToolStripMenuItemID)
-                ' Turns the chosen column index into a count. Picking column 2 freezes columns 0
-                ' to 2, giving Frozen = 3.
-                CurrentGrid.Cols.Frozen = menu.ID + 1
+                ' Turns the chosen column index into a count after the fixed columns. With no
+                ' fixed columns, picking column 2 freezes columns 0 to 2, giving Frozen = 3.
+                CurrentGrid.Cols.Frozen = Math.Max(0, menu.ID + 1 - CurrentGrid.Cols.Fixed)
 
-                ' The constructor also makes sure the settings tables exist and attaches sort and
-                ' drag handlers to the grid.
-                Dim clsGrid As New clsGridSettings(CurrentGrid)
+                ' One settings object is kept per grid. Its constructor also makes sure the settings
+                ' tables exist and attaches sort and drag handlers to the grid.
+                Dim clsGrid As clsGridSettings = Nothing
+                If Not GridSettingsCache.TryGetValue(CurrentGrid, clsGrid) Then
+                    clsGrid = New clsGridSettings(CurrentGrid)
+                    GridSettingsCache.Add(CurrentGrid, clsGrid)
+                    AddHandler CurrentGrid.Disposed, AddressOf ForgetGridSettings
+                End If
                 clsGrid.SaveGridFrozenCols(CurrentGrid.Cols.Frozen)
             End If
         Catch ex As Exception

@@ -443,7 +443,7 @@ Namespace C1.Win.C1FlexGrid
                 Do While dgv.ColumnCount > Cols.Count
                     dgv.Columns.RemoveAt(dgv.ColumnCount - 1)
                 Loop
-                Dim frozen As Integer = Math.Max(Cols.Fixed, Cols.Frozen)
+                Dim frozen As Integer = Cols.Fixed + Cols.Frozen
                 hbar.Visible = Cols.Frozen > 0 : hbar.Maximum = Math.Max(0, Cols.Count - frozen - 1)
                 If Not hbar.Visible Then hbar.Value = 0
                 ' The grid's own sideways scroll, hidden with frozen columns, is first taken back to the first column, as its arrow would.

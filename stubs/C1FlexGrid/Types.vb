@@ -434,7 +434,7 @@ Namespace C1.Win.C1FlexGrid
                 If L.Count < value Then Count = value Else Changed()
             End Set
         End Property
-        ''' <summary>Number of columns, from the left, that stay in view when scrolling.</summary>
+        ''' <summary>Number of columns after the fixed ones that stay in view when scrolling.</summary>
         Public Property Frozen As Integer
             Get
                 Return _frozen
