@@ -70,9 +70,9 @@ Public Module LocalizationFunctions
 
         Dim str As String = gCurrentCulture.DateTimeFormat.ShortTimePattern
 
-        ' Twelve-hour "h" is turned into "HH" first so both clock styles mask alike. For example,
+        ' Twelve-hour "h" is turned into "H" first so both clock styles mask alike. For example,
         ' "h:mm tt" gives "##:## ", with the space before the designator kept.
-        str = Replace(str, "h", "HH", 1, , CompareMethod.Binary)
+        str = Replace(str, "h", "H", 1, , CompareMethod.Binary)
         If CountInString(str, "H") = 1 Then
             str = Replace(str, "H", "##", 1, , CompareMethod.Binary)
         Else
@@ -111,7 +111,7 @@ Public Module LocalizationFunctions
 
         Dim str As String = gCurrentCulture.DateTimeFormat.ShortTimePattern
 
-        str = Replace(str, "h", "HH", 1, , CompareMethod.Binary)
+        str = Replace(str, "h", "H", 1, , CompareMethod.Binary)
         If CountInString(str, "H") = 1 Then
             str = Replace(str, "H", "HH", 1, , CompareMethod.Binary)
         End If
@@ -127,10 +127,10 @@ Public Module LocalizationFunctions
     ''' </summary>
     Public Function NumberFormat(Optional ByVal intDecimalPlaces As Integer = -1) As String
 
-        Dim str As String = "#" & gCurrentCulture.NumberFormat.NumberGroupSeparator & "##0"
+        Dim str As String = "#,##0"
         If intDecimalPlaces = -1 Then intDecimalPlaces = gCurrentCulture.NumberFormat.NumberDecimalDigits
         If intDecimalPlaces > 0 Then
-            str = str & gCurrentCulture.NumberFormat.NumberDecimalSeparator
+            str = str & "."
             For i As Integer = 1 To intDecimalPlaces
                 str = str & "0"
             Next
@@ -168,7 +168,7 @@ Public Module LocalizationFunctions
     Public Function DBNumber(ByVal pNumber As Single) As String
 
         'Strip out the locale specific formattings that will cause errors in SQL
-        Dim str As String = pNumber.ToString
+        Dim str As String = pNumber.ToString(gCurrentCulture)
         If gCurrentCulture.NumberFormat.NumberGroupSeparator = "," Then
             str = Replace(str, gCurrentCulture.NumberFormat.NumberGroupSeparator, "")
         End If
