@@ -225,6 +225,7 @@ Again:
 
                 Catch ex
                     ErrLog.WriteToErrLog(ex, "FormsCollection.Show SubClass", eErrorLevel.Low)
+                    Exit Sub
                 End Try
 
             Else
@@ -264,7 +265,6 @@ Again:
                         If MdiChild Then
 
                             frmNewForm.MdiParent = Forms.AppMDIForm
-                            frmNewForm.Show()
                             If frmNewForm.FormBorderStyle = FormBorderStyle.None Then
                                 frmNewForm.Dock = DockStyle.Fill
 
@@ -274,6 +274,7 @@ Again:
                             Else
                                 frmNewForm.StartPosition = FormStartPosition.CenterScreen
                             End If
+                            frmNewForm.Show()
 
                         Else
                             ' Non-MDI forms open modally, and this call blocks until the form
