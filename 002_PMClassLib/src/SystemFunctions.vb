@@ -231,11 +231,11 @@ Public Module SystemFunctions
             Dim intWeek As Integer = GetWeekNo(pDate)
             Dim intYear As Integer
 
-            ' ISO week 1 can start in late December and ISO week 53 can run into early January, so
+            ' ISO week 1 can start in late December and ISO week 52 or 53 can run into early January, so
             ' the ISO year is moved by one in those two cases before the start date is looked up.
             If intWeek = 1 And pDate.Month = 12 Then
                 intYear = pDate.Year + 1
-            ElseIf intWeek = 53 And pDate.Month = 1 Then
+            ElseIf intWeek >= 52 And pDate.Month = 1 Then
                 intYear = pDate.Year - 1
             Else
                 intYear = pDate.Year
@@ -797,18 +797,18 @@ Public Module SystemFunctions
 
             If sData <> "" Then
                 ' Same parsing rule as the Jadever reader: the number between the spaces around
-                ' the second decimal point is used, so "1.25 kg 2.50 kg " gives 2.50.
+                ' the second decimal point (or the only one) is used, so "1.25 kg 2.50 kg " gives 2.50.
                 If InStr(1, sData, ".") > 0 Then
                     'find the first decimal point in the string received from the scales
                     decimalPointInStringHere = InStr(1, sData, ".")
                     'find the next decimal point in the string
-                    decimalPointInStringHere = InStr(decimalPointInStringHere + 1, sData, ".")
+                    If InStr(decimalPointInStringHere + 1, sData, ".") > 0 Then decimalPointInStringHere = InStr(decimalPointInStringHere + 1, sData, ".")
                     'find the first space before that decimal
                     decimalPointInStringHere = InStrRev(sData, " ", decimalPointInStringHere)
                     'find the first space after it
                     decimalPointInStringAfter = InStr(decimalPointInStringHere + 1, sData, " ")
                     'set the sData variable to the value between those two spaces (which should be the value)
-                    sData = Trim(Mid(sData, decimalPointInStringHere, decimalPointInStringAfter - decimalPointInStringHere))
+                    sData = Trim(Mid(sData, decimalPointInStringHere + 1, decimalPointInStringAfter - decimalPointInStringHere - 1))
                     sData = Replace(sData, ".", decPointChar)
                 End If
 
@@ -887,7 +887,7 @@ Public Module SystemFunctions
                     i = decimalPointInStringHere - 1
                     Do
                         i = i - 1
-                        If i = 0 Then Exit Do
+                        If i < 0 Then Exit Do
                     Loop While IsNumeric(sData.Substring(i, 1)) = True
                     decimalPointInStringHere = i + 1
                     sData = sData.Substring(decimalPointInStringHere, decimalPointInStringAfter - decimalPointInStringHere)
@@ -971,7 +971,7 @@ Public Module SystemFunctions
     Public Function RoundEx(ByVal Value As Double) As Single
         ' This truncates down to 2 decimals rather than rounding. Example: 2.679 gives 2.67, and
         ' -2.671 gives -2.68.
-        Return System.Convert.ToSingle(System.Math.Floor(Value * 100) / 100)
+        Return System.Convert.ToSingle(System.Math.Floor(System.Convert.ToDecimal(Value) * 100) / 100)
     End Function
 
     Public Function CountInString(ByVal pString As String, ByVal pSearch As String) As Integer
