@@ -165,7 +165,7 @@ Public Module LocalizationFunctions
 
 #Region " SQL Functions "
 
-    Public Function DBNumber(ByVal pNumber As Single) As String
+    Public Function DBNumber(ByVal pNumber As Double) As String
 
         'Strip out the locale specific formattings that will cause errors in SQL
         Dim str As String = pNumber.ToString(gCurrentCulture)

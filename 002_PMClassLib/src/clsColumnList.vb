@@ -11,7 +11,7 @@ Public Class clsColumnList
         If IsNull(pValue) Then
             colValues.Add("NULL")
         ElseIf IsNumeric(pValue.ToString) And Not bForceAsText Then
-            colValues.Add(LocalizationFunctions.DBNumber(CSng(pValue)))
+            colValues.Add(LocalizationFunctions.DBNumber(CDbl(pValue)))
         ElseIf IsDate(pValue) And Not bForceAsText Then
             colValues.Add(SystemFunctions.SQLDate(CDate(pValue), True)) ' include time
         ElseIf pValue.ToString = "True" Then
