@@ -90,6 +90,8 @@ Public Class clsErrorLog
 
         Catch ex As Exception
 
+        Finally
+            If oLogFile IsNot Nothing Then oLogFile.Close()
         End Try
 
 
