@@ -105,6 +105,7 @@ Public Class clsInternetConnection
             If mlConnection Then
                 ret = InternetHangUp(mlConnection, 0)
                 If ret = ERROR_SUCCESS Then
+                    mlConnection = 0
                     Disconnect = True
                 Else
                     Disconnect = False
