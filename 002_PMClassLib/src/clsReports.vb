@@ -117,6 +117,7 @@ Public Class clsReports
             If pblnBarcodeLabel Then ReportSize.LoadDefaultBarcodeSize()
             LoadCustomReport(sReportName)
             dtReportData = OpenDataTable(cmd)
+            frmCalling = pfrmCalling
             ReportName = sReportName
             If Forms.IsLoaded("frmReports") Then
                 frmReports = Forms.GetLoadedForm("frmReports")
@@ -138,7 +139,7 @@ Public Class clsReports
 
     Public Sub SaveReportToPDF(ByVal cmd As SqlClient.SqlCommand, ByVal sReportName As String, ByVal pExportFileName As String, _
     Optional ByVal pSubReportName As String = Nothing, Optional ByVal cmdSubReport As SqlClient.SqlCommand = Nothing)
-        Dim rpt As C1.C1Report.C1Report
+        Dim rpt As C1.C1Report.C1Report = Nothing
 
         Try
             ' False suppresses the selection dialog, so the first matching custom layout is
@@ -161,12 +162,12 @@ Public Class clsReports
                 LoadReportLogo(rpt)
 
                 rpt.RenderToFile(pExportFileName, FileFormatEnum.PDF)
-                rpt.Dispose()
 
             End If
         Catch ex As System.Exception
             ErrLog.WriteToErrLog(ex, "clsReports.SaveReportToPDF", eErrorLevel.High, "", False)
         Finally
+            If rpt IsNot Nothing Then rpt.Dispose()
             Hourglass(False)
         End Try
 
@@ -198,6 +199,7 @@ Public Class clsReports
                         Exit Sub
                     End If
                 Next
+                img.Dispose()
             End If
 
         Catch ex As System.Exception
