@@ -6,6 +6,8 @@ Imports RentaRio
 
 Partial Public Class frmLogin
 
+    Private blnFocusSet As Boolean = False
+
     Public Sub New()
         InitializeComponent()
     End Sub
@@ -113,6 +115,7 @@ Partial Public Class frmLogin
                         If Not dtrPmUser.Read() Then
                             gUserGroupID = 0
                             blnUserFound = False
+                            blnAdmin = False : gUserLevel = 0
                         End If
 
                     End If
@@ -214,7 +217,8 @@ Partial Public Class frmLogin
 
 
     Private Sub frmLogin_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
-        If Not cboUser.SelectedItem Is Nothing Then
+        If Not blnFocusSet AndAlso Not cboUser.SelectedItem Is Nothing Then
+            blnFocusSet = True
             txtPassword.Focus()
         End If
     End Sub
