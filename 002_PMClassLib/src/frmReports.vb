@@ -121,7 +121,8 @@ Public Class frmReports
                 End If
             End If
 
-            ' If ReportData is Nothing, this line throws and the Catch below only logs the error.
+            ' If ReportData is Nothing, this line throws and the Catch below logs the error and
+            ' shows the calling form again.
             If ReportData.Rows.Count <= 0 Then
                 ' no records found
                 MsgBox(myCaptions.ReadCaption("MSG_0028"), MsgBoxStyle.Information, MyApp)
@@ -206,7 +207,7 @@ Public Class frmReports
                     ZoomLevel = eZoomLevel.zm100
                 Else
                     ' A stored value that is not a number throws here. The form is then never
-                    ' added, and the Catch below only logs.
+                    ' added, and the Catch below logs and shows the calling form again.
                     ZoomLevel = mySettings("PreviewZoom")
                 End If
 
@@ -225,6 +226,9 @@ Public Class frmReports
 
         Catch Ex As Exception
             ErrLog.WriteToErrLog(Ex, "frmReports ViewReport", eErrorLevel.High, "", False)
+            If Not frmHide Is Nothing Then
+                frmHide.Visible = True
+            End If
         End Try
 
     End Sub
