@@ -80,7 +80,11 @@ Public Class clsDatabase
                 With cnn
                     If .State = ConnectionState.Open Then .Close()
                     If AuthMode = eAuthenticationMode.SQLAuth Then
-                        .ConnectionString = "Password=" & Password & ";Persist Security Info=True;User ID=" & Username & _
+                        Dim csb As New SqlConnectionStringBuilder
+                        csb.Password = Password
+                        csb.PersistSecurityInfo = True
+                        csb.UserID = Username
+                        .ConnectionString = csb.ConnectionString & _
                                             ";Connection Timeout=" & CStr(Timeout) & ";Initial Catalog=" & Database & ";Data Source=" & Server & _
                                             ";Application Name=" & AppName
                     Else

@@ -81,9 +81,11 @@ Public Class frmServer
             Hourglass(True)
             With cnn
                 If radSQLAuth.Checked Then
-                    .ConnectionString = "Password=" & txtPassword.Text & _
-                    ";Persist Security Info=True;User ID=" & _
-                     txtUsername.Text & ";Connection Timeout=" & _
+                    Dim csb As New SqlConnectionStringBuilder
+                    csb.Password = txtPassword.Text
+                    csb.PersistSecurityInfo = True
+                    csb.UserID = txtUsername.Text
+                    .ConnectionString = csb.ConnectionString & ";Connection Timeout=" & _
                      txtTimeout.Text & ";Initial Catalog=" & txtDatabaseName.Text & _
                      ";Data Source=" & txtServerName.Text
                     iAuth = eAuthenticationMode.SQLAuth
