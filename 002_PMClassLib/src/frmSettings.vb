@@ -120,7 +120,7 @@ Public Class frmSettings
             End If
             mySettings.SaveNow()
         Catch ex As Exception
-            ErrLog.WriteToErrLog(ex, "frmSettings SaveSettings " & sender.name, eErrorLevel.Medium, "", False)
+            ErrLog.WriteToErrLog(ex, "frmSettings SaveSettings " & If(sender Is Nothing, "", CStr(sender.name)), eErrorLevel.Medium, "", False)
         End Try
     End Sub
 
@@ -137,7 +137,12 @@ Public Class frmSettings
         On Error Resume Next
         If IO.File.Exists(ErrLog.sErrorLog) Then
             ErrLog.Clear()
-            MsgBox(myCaptions.ReadCaption("MSG_0021"), MsgBoxStyle.Information, MyApp)
+            ' Clear ignores a locked file, so the file is looked for again.
+            If Not IO.File.Exists(ErrLog.sErrorLog) Then
+                MsgBox(myCaptions.ReadCaption("MSG_0021"), MsgBoxStyle.Information, MyApp)
+            Else
+                MsgBox("Unable to clear the error log.", MsgBoxStyle.Exclamation, MyApp)
+            End If
         Else
             MsgBox(myCaptions.ReadCaption("MSG_0020"), MsgBoxStyle.Exclamation, MyApp)
         End If
