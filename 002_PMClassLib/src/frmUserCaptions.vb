@@ -120,9 +120,9 @@ Public Class frmUserCaptions
 
     Private Sub btnDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelete.Click
         With flexCurrent
-            ' Row 0 is the fixed header row and the last row is normally the blank row kept for
-            ' new entries, so only rows between them can be deleted.
-            If .Row > 0 And .Row < .Rows.Count - 1 Then 'careful - header row is included
+            ' Row 0 is the fixed header row and a blank row kept for new entries has no id yet,
+            ' so only data rows with an id can be deleted.
+            If .Row > 0 AndAlso NullToZero(.Item(.Row, 0)) > 0 Then 'careful - header row is included
                 If MessageBox.Show(myCaptions.ReadCaption("MSG_0006"), MyApp, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = System.Windows.Forms.DialogResult.Yes Then
                     'user confirmed
                     Dim cls As New clsColumnList("PM_UserCaptions")
