@@ -79,7 +79,7 @@ Public Class frmCropSync
             Dim sHead As String
             Dim iCol As Integer
             Try
-                PMClassLib.SystemFunctions.Hourglass(False)
+                PMClassLib.SystemFunctions.Hourglass(True)
 
                 Dim cmd As New SqlCommand(SQL, PMClassLib.SystemGlobals.PMdb.cnn)
                 dr = cmd.ExecuteReader
@@ -120,7 +120,7 @@ Public Class frmCropSync
                 PMClassLib.SystemGlobals.ErrLog.WriteToErrLog(ex, "frmCropSync FillGrid", PMClassLib.eErrorLevel.Medium, "", False)
             Finally
                 If dr IsNot Nothing AndAlso dr.IsClosed = False Then dr.Close()
-                PMClassLib.SystemFunctions.Hourglass(True)
+                PMClassLib.SystemFunctions.Hourglass(False)
             End Try
         End With
     End Sub
@@ -215,7 +215,8 @@ Public Class frmCropSync
                 cmd.ExecuteNonQuery()
             End With
         Catch ex As Exception
-
+            PMClassLib.SystemGlobals.ErrLog.WriteToErrLog(ex, "frmCropSync SaveRow", PMClassLib.eErrorLevel.Medium, "", False)
+            MessageBox.Show(ex.Message, MyApp, MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             PMClassLib.SystemFunctions.Hourglass(False)
         End Try
@@ -268,7 +269,7 @@ Public Class frmCropSync
             Dim iCol As Integer
             Dim row As C1.Win.C1FlexGrid.Row
             Try
-                PMClassLib.SystemFunctions.Hourglass(False)
+                PMClassLib.SystemFunctions.Hourglass(True)
                 ' The NULL and 0 columns are placeholders that BindCropGroup fills. BindCropGroup
                 ' and Save address the columns by these aliased names.
                 Dim SQL As String = "SELECT " & _
@@ -309,7 +310,7 @@ Public Class frmCropSync
                 PMClassLib.SystemGlobals.ErrLog.WriteToErrLog(ex, "frmCropSync FillCropGroupGrid", PMClassLib.eErrorLevel.Medium, "", False)
             Finally
                 If dr IsNot Nothing AndAlso dr.IsClosed = False Then dr.Close()
-                PMClassLib.SystemFunctions.Hourglass(True)
+                PMClassLib.SystemFunctions.Hourglass(False)
             End Try
             .Redraw = True
         End With
@@ -358,7 +359,7 @@ Public Class frmCropSync
         Catch ex As Exception
             PMClassLib.SystemGlobals.ErrLog.WriteToErrLog(ex, "frmCropSync BindCropGroup", PMClassLib.eErrorLevel.Medium, "", False)
         Finally
-            PMClassLib.SystemFunctions.Hourglass(True)
+            PMClassLib.SystemFunctions.Hourglass(False)
         End Try
     End Sub
 
@@ -466,7 +467,7 @@ Public Class frmCropSync
             Dim iCol As Integer
             Dim row As C1.Win.C1FlexGrid.Row
             Try
-                PMClassLib.SystemFunctions.Hourglass(False)
+                PMClassLib.SystemFunctions.Hourglass(True)
                 Dim SQL As String = "SELECT " & _
                     "CropCode, " & _
                     "Crop, " & _
@@ -507,7 +508,7 @@ Public Class frmCropSync
                 PMClassLib.SystemGlobals.ErrLog.WriteToErrLog(ex, "frmCropSync FillCropAliasGrid", PMClassLib.eErrorLevel.Medium, "", False)
             Finally
                 If dr IsNot Nothing AndAlso dr.IsClosed = False Then dr.Close()
-                PMClassLib.SystemFunctions.Hourglass(True)
+                PMClassLib.SystemFunctions.Hourglass(False)
             End Try
             .Redraw = True
         End With
