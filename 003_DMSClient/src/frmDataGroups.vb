@@ -45,7 +45,7 @@ Public Class frmDataGroups
             SQL = "SELECT PM_Users.UserID, PM_Users.FullName, CW_FarmInfo.PMFarmerID, CW_FarmInfo.FarmerName " & _
                   "FROM PM_Users INNER JOIN CW_FarmInfo ON PM_Users.UserID = CW_FarmInfo.UserID " & _
                   "WHERE (PM_Users.LeftCompany = 0) AND (PM_Users.CWUser = 1) AND (CW_FarmInfo.RecordStatus < 180) " & _
-                  "ORDER BY PM_Users.FullName, CW_FarmInfo.FarmerName"
+                  "ORDER BY PM_Users.FullName, PM_Users.UserID, CW_FarmInfo.FarmerName"
 
             Dim myCommand As New SqlClient.SqlCommand(SQL, PMdb.cnn)
             Dim myReader As SqlClient.SqlDataReader = myCommand.ExecuteReader
@@ -146,7 +146,7 @@ Public Class frmDataGroups
             If GroupID = 0 Then
                 ' A new group's ID is looked up by the name just inserted, and it is then used for
                 ' every detail row below.
-                SQL = "SELECT DataGroupID FROM PM_DataGroup WHERE (DataGroupName = @GroupName)"
+                SQL = "SELECT DataGroupID FROM PM_DataGroup WHERE (DataGroupName = @GroupName) ORDER BY DataGroupID DESC"
                 myCommand = New SqlClient.SqlCommand(SQL, PMdb.cnn)
                 myCommand.Parameters.AddWithValue("@GroupName", txtGroupName.Text)
                 myReader = myCommand.ExecuteReader
