@@ -98,6 +98,7 @@ Public Class frmFarmOptions
                     rdr.Close()
                 End If
             End If
+            myGrid.Redraw = True
             Call SystemFunctions.Hourglass(False)
         End Try
 
@@ -133,7 +134,11 @@ Public Class frmFarmOptions
 
             End With
         Catch ex As Exception
-            'nothing
+            SystemGlobals.ErrLog.WriteToErrLog(ex, "frmFarmOptions SaveHiddenRow", eErrorLevel.Medium, "", False)
+            If iFarmerID <> 0 Then
+                flexHideFarms.SetData(iRow, 4, hide_it = 0)
+            End If
+            MessageBox.Show(ex.Message)
         Finally
             Call SystemFunctions.Hourglass(False)
         End Try
