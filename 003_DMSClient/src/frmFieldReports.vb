@@ -313,8 +313,12 @@ Public Class frmFieldReports
 
         Catch sqlEx As SqlClient.SqlException
             ErrLog.WriteToErrLog(sqlEx, "frmViewApps btnPrint_Click SelectData SqlException", eErrorLevel.Error, "", False)
+            Hourglass(False)
+            Exit Sub
         Catch ex As Exception
             ErrLog.WriteToErrLog(ex, "frmViewApps btnPrint_Click SelectData", eErrorLevel.Error, "", False)
+            Hourglass(False)
+            Exit Sub
         End Try
         'Execute the report
         Try
