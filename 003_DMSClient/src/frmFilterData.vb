@@ -64,7 +64,7 @@ Public Class frmFilterData
                     & "CW_FarmInfo ON PM_Users.UserID = CW_FarmInfo.UserID INNER JOIN " _
                     & "TEMP_Farms ON CW_FarmInfo.PMFarmerID = TEMP_Farms.PMFarmerID " _
                     & "WHERE (CW_FarmInfo.RecordStatus < 180) AND (TEMP_Farms.UserID = " & gUserID & ") " _
-                    & "ORDER BY PM_Users.FullName, CW_FarmInfo.FarmerName"
+                    & "ORDER BY PM_Users.FullName, PM_Users.UserID, CW_FarmInfo.FarmerName"
                 Dim objCommand As New SqlCommand(SQL, PMdb.cnn)
 
                 objDataReader = objCommand.ExecuteReader()
@@ -77,8 +77,8 @@ Public Class frmFilterData
                     While objDataReader.Read
 
                         ' A new parent starts whenever UserID differs from the previous row, so
-                        ' all rows for one user must arrive together. The ORDER BY on FullName is
-                        ' what keeps them together.
+                        ' all rows for one user must arrive together. The ORDER BY on FullName then
+                        ' UserID is what keeps them together.
                         If objDataReader("UserID") <> intUser Then         'add record for new user
                             rNodeParent = New TreeNode
                             rNodeParent.Text = ConvString(objDataReader("FullName"))
