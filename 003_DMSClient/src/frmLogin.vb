@@ -4,6 +4,7 @@ Imports PMClassLib
 Imports PMClassLib.LoginFunctions
 Imports PMClassLib.UserGlobals
 Public Class frmLogin
+   Private blnUserListErrorShown As Boolean
 
 
 #Region " Windows Form Designer generated code "
@@ -20,6 +21,10 @@ Public Class frmLogin
       ' The cursor moves to the password box only when the last user was found and preselected.
       If FillUserCombo() = True Then txtPassword.Focus()
       SystemFunctions.Hourglass(False)
+      If Err.Number <> 0 And Not blnUserListErrorShown Then
+         blnUserListErrorShown = True
+         MessageBox.Show(Err.Description, MyApp, MessageBoxButtons.OK, MessageBoxIcon.Stop)
+      End If
    End Sub
 
    Private Function FillUserCombo() As Boolean
@@ -76,6 +81,7 @@ Public Class frmLogin
       On Error Resume Next
 
       Dim blnPassword As Boolean
+      Dim strStoredPassword As String = Nothing
       Dim cmdOrd As SqlCommand
       Dim UserID As Long
       Dim drOrd As SqlDataReader
@@ -105,7 +111,8 @@ Public Class frmLogin
       drOrd = cmdOrd.ExecuteReader
       If drOrd.HasRows Then
          drOrd.Read()
-         If txtPassword.Text = enc.DecryptW(SystemGlobals.encPassword, drOrd.Item("Password")) Then
+         strStoredPassword = enc.DecryptW(SystemGlobals.encPassword, drOrd.Item("Password"))
+         If strStoredPassword IsNot Nothing AndAlso txtPassword.Text = strStoredPassword Then
             blnPassword = True
             UserGroupID = NullToZero(drOrd.Item("ParentUserID"))
             ' With a parent group, the group's row replaces the user's row, so Administrator, both
@@ -183,6 +190,7 @@ DoLogin:
          End If
 
          'Load initial data for this user
+         Err.Clear()
          SQL = "DELETE FROM TEMP_Farms WHERE (UserID = " & UserID & ")"
          ' The user's rows are deleted first so that logging in again rebuilds the list instead of
          ' adding to it.
@@ -201,11 +209,15 @@ DoLogin:
             SQL = "INSERT INTO TEMP_Farms (PMFarmerID, UserID, Selected) SELECT CW_FarmInfo.PMFarmerID, " & UserID & " AS UserID, 1 AS Selected FROM CW_FarmInfo INNER JOIN PM_DataGroupDetails ON CW_FarmInfo.PMFarmerID = PM_DataGroupDetails.PMFarmerID WHERE (CW_FarmInfo.RecordStatus < 180) AND (CW_FarmInfo.Hide = 0) AND (PM_DataGroupDetails.DataGroupID = " & DataGroupID & ")"
             cmdOrd = New SqlCommand(SQL, PMdb.cnn)
             cmdOrd.ExecuteNonQuery()
-            ' Adds farms owned by users in the same data group; a farm matching both inserts
-            ' appears twice.
-            SQL = "INSERT INTO TEMP_Farms (PMFarmerID, UserID, Selected) SELECT CW_FarmInfo.PMFarmerID, " & UserID & " AS UserID, 1 AS Selected FROM CW_FarmInfo INNER JOIN PM_DataGroupDetails ON CW_FarmInfo.UserID = PM_DataGroupDetails.UserID WHERE (CW_FarmInfo.RecordStatus < 180) AND (CW_FarmInfo.Hide = 0) AND (PM_DataGroupDetails.DataGroupID = " & DataGroupID & ")"
+            ' Adds farms owned by users in the same data group; a farm already added by the first
+            ' insert is skipped.
+            SQL = "INSERT INTO TEMP_Farms (PMFarmerID, UserID, Selected) SELECT CW_FarmInfo.PMFarmerID, " & UserID & " AS UserID, 1 AS Selected FROM CW_FarmInfo INNER JOIN PM_DataGroupDetails ON CW_FarmInfo.UserID = PM_DataGroupDetails.UserID WHERE (CW_FarmInfo.RecordStatus < 180) AND (CW_FarmInfo.Hide = 0) AND (PM_DataGroupDetails.DataGroupID = " & DataGroupID & ") AND (CW_FarmInfo.PMFarmerID NOT IN (SELECT PMFarmerID FROM TEMP_Farms WHERE UserID = " & UserID & "))"
             cmdOrd = New SqlCommand(SQL, PMdb.cnn)
             cmdOrd.ExecuteNonQuery()
+         End If
+         If Err.Number <> 0 Then
+            MessageBox.Show(Err.Description, MyApp, MessageBoxButtons.OK, MessageBoxIcon.Stop)
+            Exit Sub
          End If
          gDataGroupID = DataGroupID
 
