@@ -419,6 +419,8 @@ Public Class frmProCheckAudit
             ErrLog.WriteToErrLog(ex, "frmProCheckAudit btnAudit_Click SqlException", eErrorLevel.SysErr)
         Catch ex As Exception
             ErrLog.WriteToErrLog(ex, "frmProCheckAudit btnAudit_Click", eErrorLevel.SysErr)
+        Finally
+            Call PMClassLib.SystemFunctions.Hourglass(False)
         End Try
 
     End Sub
