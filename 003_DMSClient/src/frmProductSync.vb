@@ -202,10 +202,12 @@ Public Class frmProductSync
         ' Parameters:	None
         ' Returns:		None
 
+        Dim dtrProductData As SqlDataReader = Nothing
+
         Try
             Hourglass(True)
             Dim cmdProductData As New SqlCommand("QRY_PROCHECK_Products", PMDB.cnn)
-            Dim dtrProductData As SqlDataReader = cmdProductData.ExecuteReader
+            dtrProductData = cmdProductData.ExecuteReader
 
             ' Keys are ProdID. A repeated ProdID makes Add throw; that is logged and leaves the
             ' map with the entries read before it.
@@ -214,12 +216,18 @@ Public Class frmProductSync
                 cboProducts.Add(dtrProductData("ProdID"), dtrProductData("DisplayAs"))
             Loop
             dtrProductData.Close()
-            Hourglass(False)
 
         Catch sqlError As SqlException
             SystemGlobals.ErrLog.WriteToErrLog(sqlError, "frmProductSync FillProductCombo SqlException", eErrorLevel.Normal)
         Catch exError As Exception
             SystemGlobals.ErrLog.WriteToErrLog(exError, "frmProductSync FillProductCombo", eErrorLevel.Normal)
+        Finally
+            If Not dtrProductData Is Nothing Then
+                If Not dtrProductData.IsClosed Then
+                    dtrProductData.Close()
+                End If
+            End If
+            Hourglass(False)
         End Try
 
     End Sub
@@ -285,7 +293,8 @@ Public Class frmProductSync
                 ucmdUpdate.ExecuteNonQuery()
             End With
         Catch exUpdate As Exception
-            ' Ignore the error and continue
+            ' Report the error and continue
+            SystemGlobals.ErrLog.WriteToErrLog(exUpdate, "frmProductSync SaveRow", eErrorLevel.Warning)
         Finally
             Hourglass(False)
         End Try
@@ -437,7 +446,8 @@ Public Class frmProductSync
                 ucmdUpdate.ExecuteNonQuery()
             End With
         Catch exUpdate As Exception
-            ' Ignore the error and continue
+            ' Report the error and continue
+            SystemGlobals.ErrLog.WriteToErrLog(exUpdate, "frmProductSync SaveMissingUnitRow", eErrorLevel.Warning)
         Finally
             Hourglass(False)
         End Try
@@ -457,11 +467,13 @@ Public Class frmProductSync
         ' Returns:		None
         ' Date:         8/1/2003
 
+        Dim dtrUnitData As SqlDataReader = Nothing
+
         Try
             Hourglass(True)
             SQL = "SELECT * FROM APP_Units WHERE (UnitType=1)"
             Dim cmdUnitData As New SqlCommand(SQL, PMDB.cnn)
-            Dim dtrUnitData As SqlDataReader = cmdUnitData.ExecuteReader
+            dtrUnitData = cmdUnitData.ExecuteReader
 
             ' Keys are UnitID, under the same rule for repeats. The UnitType = 1 filter matches
             ' the unit list on the missing-units tab, so both tabs offer the same units.
@@ -470,12 +482,18 @@ Public Class frmProductSync
                 cboUnits.Add(dtrUnitData("UnitID"), dtrUnitData("UnitText"))
             Loop
             dtrUnitData.Close()
-            Hourglass(False)
 
         Catch sqlError As SqlException
             SystemGlobals.ErrLog.WriteToErrLog(sqlError, "frmProductSync FillUnitsCombo SqlException", eErrorLevel.Normal)
         Catch exError As Exception
             SystemGlobals.ErrLog.WriteToErrLog(exError, "frmProductSync FillUnitsCombo", eErrorLevel.Normal)
+        Finally
+            If Not dtrUnitData Is Nothing Then
+                If Not dtrUnitData.IsClosed Then
+                    dtrUnitData.Close()
+                End If
+            End If
+            Hourglass(False)
         End Try
 
     End Sub
@@ -625,7 +643,8 @@ Public Class frmProductSync
                 ucmdUpdate.ExecuteNonQuery()
             End With
         Catch exUpdate As Exception
-            ' Ignore the error and continue
+            ' Report the error and continue
+            SystemGlobals.ErrLog.WriteToErrLog(exUpdate, "frmProductSync SaveUnitRow", eErrorLevel.Warning)
         Finally
             Hourglass(False)
         End Try
@@ -820,7 +839,8 @@ Public Class frmProductSync
                 ucmdUpdate.ExecuteNonQuery()
             End With
         Catch exUpdate As Exception
-            ' Ignore the error and continue
+            ' Report the error and continue
+            SystemGlobals.ErrLog.WriteToErrLog(exUpdate, "frmProductSync SaveHiddenRow", eErrorLevel.Warning)
         Finally
             Hourglass(False)
         End Try
