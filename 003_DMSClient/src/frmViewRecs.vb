@@ -67,6 +67,8 @@ Public Class frmViewRecs
                 .Parameters.AddWithValue("@DateTo", EndOfDate(dtpTo.Value))
                 If mySettings.OptionValue("CommandTimeout") < 100 Then
                     .CommandTimeout = 100
+                Else
+                    .CommandTimeout = CInt(mySettings.OptionValue("CommandTimeout"))
                 End If
                 dr = .ExecuteReader
             End With
