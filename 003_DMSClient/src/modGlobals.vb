@@ -172,6 +172,7 @@ Module modGlobals
             End With
         Catch ex As Exception
             ErrLog.WriteToErrLog(ex, "clsForms FillLeftGrid", eErrorLevel.Error, "", False)
+            LeftGrid.Redraw = True
         End Try
         If dr IsNot Nothing AndAlso Not dr.IsClosed Then dr.Close()
         ' Row 0 is the header, so ChangeFarmer is called only when a data row is selected.
