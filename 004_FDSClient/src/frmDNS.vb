@@ -186,6 +186,8 @@ Public Class frmDNS
             If Not AppGlobals.dr.IsClosed Then AppGlobals.dr.Close()
         Catch ex As Exception
             SystemGlobals.ErrLog.WriteToErrLog(ex, "frmDNS FillGrowerCombo", eErrorLevel.Medium)
+        Finally
+            If AppGlobals.dr IsNot Nothing AndAlso Not AppGlobals.dr.IsClosed Then AppGlobals.dr.Close()
         End Try
     End Sub
 
@@ -398,6 +400,7 @@ Public Class frmDNS
                             For i = 0 To arrDateCols.Length - 1
                                 arrDateCols(i) = arrDateCols(i).Replace(ChrW(10), "")
                                 Dim arr() As String = arrDateCols(i).Split(";")
+                                If arr.Length < 2 Then Continue For
                                 If arr(1) = 1 Then
                                     'check box column
                                 ElseIf arr(1) = 2 Then
@@ -468,8 +471,8 @@ Public Class frmDNS
                                         dict2 = New System.Collections.Specialized.ListDictionary
                                         For Each rowCombo In dtCombo.Rows
                                             ' A repeated key makes Add throw. The catch then skips
-                                            ' the remaining combos, the hidden columns, Redraw =
-                                            ' True and enabling Save.
+                                            ' the remaining combos, the hidden columns and enabling
+                                            ' Save.
                                             dict2.Add(rowCombo.Item(drGrid("KeyCol")), rowCombo.Item(drGrid("DisplayCol")))
                                         Next
                                         .Cols(drGrid("ColName")).DataMap = dict2
@@ -478,7 +481,7 @@ Public Class frmDNS
                                         For Each rowCombo2 In dtCombo.Rows
                                             ' The list is built as "|a|b|c". The leading pipe lets
                                             ' the cell also accept typed values.
-                                            Filter += "|" + rowCombo2.Item(drGrid("DisplayCol"))
+                                            Filter &= "|" & SystemFunctions.ConvString(rowCombo2.Item(drGrid("DisplayCol")))
                                         Next
                                         .Cols(drGrid("ColName")).ComboList = Filter
                                 End Select
@@ -507,6 +510,9 @@ Public Class frmDNS
             Catch ex As Exception
                 SystemGlobals.ErrLog.WriteToErrLog(ex, "frmDNS FormatDNSGrid", eErrorLevel.Medium)
 
+            Finally
+                If AppGlobals.dr IsNot Nothing AndAlso Not AppGlobals.dr.IsClosed Then AppGlobals.dr.Close()
+                flexDNS.Redraw = True
             End Try
             SystemFunctions.Hourglass(False)
             blnLock = False
