@@ -51,7 +51,7 @@ Public Class frmDNSView
                     If CtrlNames.Length > 1 Then
                         Ctrl = Me.Controls(CtrlNames(0))
                         For i As Integer = 1 To CtrlNames.Length - 1
-                            Ctrl = Ctrl.Controls(CtrlNames(i))
+                            If Ctrl IsNot Nothing Then Ctrl = Ctrl.Controls(CtrlNames(i))
                         Next
                     Else
                         Ctrl = Me.Controls(CtrlNames(0))
@@ -165,6 +165,8 @@ Public Class frmDNSView
 
         Catch ex As Exception
             SystemGlobals.ErrLog.WriteToErrLog(ex, "frmDNSView FillSelectCombo", eErrorLevel.Medium, "", False)
+        Finally
+            If AppGlobals.dr IsNot Nothing AndAlso Not AppGlobals.dr.IsClosed Then AppGlobals.dr.Close()
         End Try  ' end of the try catch.
     End Sub
 
@@ -311,6 +313,8 @@ Public Class frmDNSView
             Catch ex As Exception
                 SystemGlobals.ErrLog.WriteToErrLog(ex, "frmDNSView FormatDNSGrid", eErrorLevel.Medium, "", False)
 
+            Finally
+                Me.flexViewDNS.Redraw = True
             End Try
             SystemFunctions.Hourglass(False)
             ' Reached even after a logged error, because the Try catches everything. The guard is
