@@ -148,7 +148,7 @@ Public Class frmFDS
                             ctrlName.Visible = blnVisible
                         End If
                         If ctrlName.Name = "frameCrop" Then
-                            If Not ctrlName.Visible Then
+                            If Not blnVisible Then
                                 ' The grower box widens by the crop box's width to fill the gap
                                 ' left beside it.
                                 frameGrower.Width = frameGrower.Width + frameCrop.Width
@@ -274,8 +274,11 @@ Public Class frmFDS
                                 Case 2
                                     objCBI.Col2 = CStr(dr.Item(2))
                                 Case 3
+                                    objCBI.Col2 = CStr(dr.Item(2))
                                     objCBI.Col3 = CStr(dr.Item(3))
                                 Case 4
+                                    objCBI.Col2 = CStr(dr.Item(2))
+                                    objCBI.Col3 = CStr(dr.Item(3))
                                     objCBI.Col4 = CStr(dr.Item(4))
                             End Select
                             objCombo.Items.Add(objCBI)
@@ -499,6 +502,7 @@ Public Class frmFDS
                     ' Set up any special formatting of columns
                     For i = 0 To strSelector.Length - 1
                         strSelector(i) = strSelector(i).Replace(Microsoft.VisualBasic.vbLf, "")
+                        If strSelector(i).Trim = "" Then Continue For
                         arControlName = strSelector(i).Split(";")
                         ' Type 1 needs no change. Type 2 turns the column into a day picker for
                         ' the week, and type 3 enters and shows times as hours and minutes.
@@ -597,6 +601,8 @@ Public Class frmFDS
             End If
         Catch ex As Exception
             ErrLog.WriteToErrLog(ex, "frmFDS Tabsheet_SelectedIndexChanged", eErrorLevel.Medium, "", False)
+            If dr IsNot Nothing AndAlso Not dr.IsClosed Then dr.Close()
+            If objGrid IsNot Nothing Then objGrid.Redraw = True
         End Try
         Hourglass(False)
         blnBusy = False
@@ -686,10 +692,12 @@ Public Class frmFDS
                         ' When the list depends on another column, editing is refused until that
                         ' column holds a value.
                         If strCaption <> "" Then
-                            If objGrid(e.Row, strCaption) = Nothing Then
-                                e.Cancel = True
-                                Exit Sub
-                            End If
+                            For Each strBound As String In strCaption.Split(";")
+                                If objGrid(e.Row, strBound) = Nothing Then
+                                    e.Cancel = True
+                                    Exit Sub
+                                End If
+                            Next
                         End If
                         If Not IsNull(gr.Item("IndividualRowSQL")) Then
                             SQL = gr.Item("IndividualRowSQL")
@@ -743,7 +751,9 @@ Public Class frmFDS
                             End Select
                             ' The new editor replaces any editor set on an earlier edit of this
                             ' column.
+                            Dim oldEditor As ComboBox = TryCast(objGrid.Cols(e.Col).Editor, ComboBox)
                             objGrid.Cols(e.Col).Editor = objCombo
+                            If oldEditor IsNot Nothing Then oldEditor.Dispose()
                         End If
                     End If
                 Next
@@ -997,6 +1007,7 @@ Public Class frmFDS
                                 ' Give user a chance to go back and change the application if necessary
                                 blnSave = False
                             End If
+                            frmAudit.Dispose()
                         Else
                             blnSave = True
                         End If
