@@ -110,7 +110,7 @@ Public Class frmFDSLists
                         ctl.Visible = visible
                     End If
                 End If
-                If SystemFunctions.IsNull(dr("Hotkey")) = False Then
+                If Not ctl Is Nothing AndAlso SystemFunctions.IsNull(dr("Hotkey")) = False Then
                     HotKeys.Add(ctl, dr("HotKey"))
                 End If
             End While
@@ -234,7 +234,7 @@ Public Class frmFDSLists
 
 
                     'Next the combos
-                    gridComboCols = New Collection        'Points to all Combo Columns (used as we update as we check for null links in the before_edit event)
+                    gridComboCols = New Collection        'Points to all Combo Columns of the last loaded grid
                     For Each thisrow As DataRow In dsGridFormatting.Tables(1).Rows
                         SQL = thisrow("SQL")
                         cmd = New SqlCommand(SQL, PMdb.cnn)
@@ -386,18 +386,20 @@ Public Class frmFDSLists
             Dim flexFDSList As C1.Win.C1FlexGrid.C1FlexGrid = CType(sender, C1.Win.C1FlexGrid.C1FlexGrid)
 
             'First check to see if row-sensitive dropdown or linked column
-            If gridComboCols.Contains(flexFDSList.Cols(e.Col).Name) Then
+            If dsGridFormatting.Tables(1).Rows.Count > 0 Then
                 For Each row As DataRow In dsGridFormatting.Tables(1).Rows
                     If row("ColName") = flexFDSList.Cols(e.Col).Name Then
                         'Check for indicator column (used in StockList)
                         Dim indcol As String = SystemFunctions.ConvString(row("IndRowBoundCol"))
                         If indcol <> "" Then
-                            ' The edit is cancelled when the indicator cell of this row is empty.
-                            If flexFDSList.Item(e.Row, indcol) = Nothing Then
-                                'No matching data in this column - so can't set a combo-type
-                                e.Cancel = True
-                                Exit Sub
-                            End If
+                            ' The edit is cancelled when any indicator cell of this row is empty.
+                            For Each indtoken As String In indcol.Split(";")
+                                If flexFDSList.Item(e.Row, indtoken) = Nothing Then
+                                    'No matching data in this column - so can't set a combo-type
+                                    e.Cancel = True
+                                    Exit Sub
+                                End If
+                            Next
                         End If
 
                         If SystemFunctions.IsNull(row("IndividualRowSQL")) = False Then
