@@ -102,9 +102,8 @@ Public Class clsCaptions
                                 intIndex += 1
                             End If
                         End If
-                        ' If a segment is not found, ctl becomes Nothing, and the next segment
-                        ' throws. The catch below then stops processing all remaining rows.
-                        ctl = ctl.Controls(strControls(intIndex))
+                        ' If a segment is not found, ctl becomes Nothing and the row is skipped.
+                        If ctl IsNot Nothing Then ctl = ctl.Controls(strControls(intIndex))
 
                     Next
                 Else

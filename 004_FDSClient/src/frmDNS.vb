@@ -69,13 +69,13 @@ Public Class frmDNS
                     obj = Nothing
                     strObjName = SystemFunctions.ConvString(DR("ControlName"))
                     ' ControlName is a semicolon path through nested containers, such as
-                    ' "frameGrower;cboGrower". If a container name is not found, the next lookup
-                    ' throws, and the rest of the setup, including the grower combo, is skipped.
+                    ' "frameGrower;cboGrower". If a container name is not found, the row is
+                    ' skipped.
                     arrObjName = strObjName.Split(";")
                     If arrObjName.Length > 1 Then
                         obj = Me.Controls(arrObjName(0))
                         For intObj = 1 To arrObjName.Length - 1
-                            obj = obj.Controls(arrObjName(intObj))
+                            If obj IsNot Nothing Then obj = obj.Controls(arrObjName(intObj))
                         Next intObj
                     Else
                         obj = Me.Controls(arrObjName(0))

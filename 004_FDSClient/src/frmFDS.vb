@@ -132,7 +132,7 @@ Public Class frmFDS
                     If arControlName.Length > 1 Then
                         ctrlName = Me.Controls.Item(arControlName(0))
                         For i = 1 To arControlName.Length - 1
-                            ctrlName = ctrlName.Controls.Item(arControlName(i))
+                            If ctrlName IsNot Nothing Then ctrlName = ctrlName.Controls.Item(arControlName(i))
                         Next
                     Else
                         ctrlName = Me.Controls.Item(arControlName(0))
@@ -155,7 +155,7 @@ Public Class frmFDS
                             End If
                         End If
                     End If
-                    If Not IsNull(dr.Item("Hotkey")) Then
+                    If Not ctrlName Is Nothing AndAlso Not IsNull(dr.Item("Hotkey")) Then
                         HotKeys.Add(ctrlName, dr.Item("HotKey"))
                     End If
                 End While

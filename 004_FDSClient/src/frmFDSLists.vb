@@ -85,12 +85,12 @@ Public Class frmFDSLists
                 controlname = SystemFunctions.ConvString(dr("ControlName"))
                 ' ControlName is a ";" path through nested Controls. "Tabsheet;TabPage3" finds
                 ' TabPage3 inside Tabsheet. A name missing part way leaves ctl as Nothing, and the
-                ' next lookup throws.
+                ' row is skipped.
                 Dim tokens() As String = controlname.Split(";")
                 If tokens.Length > 1 Then
                     ctl = Me.Controls(tokens(0))
                     For i As Integer = 1 To tokens.Length - 1
-                        ctl = ctl.Controls(tokens(i))
+                        If ctl IsNot Nothing Then ctl = ctl.Controls(tokens(i))
                     Next
                 Else
                     ctl = Me.Controls(tokens(0))

@@ -65,7 +65,7 @@ Public Class frmFarmAdmin
                 If (arrNameParts.Length > 1) Then   ' Subcontrol is indicated
                     Ctrl = Me.Controls(arrNameParts(0))
                     For i = 1 To arrNameParts.Length - 1 ' If further levels of sub-controls, loop through them
-                        Ctrl = Ctrl.Controls(arrNameParts(i))
+                        If Ctrl IsNot Nothing Then Ctrl = Ctrl.Controls(arrNameParts(i))
                     Next
                 Else
                     Ctrl = Me.Controls(arrNameParts(0))   ' Main control 
