@@ -685,7 +685,7 @@ Public Class frmFDS
         ' It takes the IndividualRowSQL for the column which has the Editor attached to it.
         Try
             objGrid = CType(sender, C1.Win.C1FlexGrid.C1FlexGrid)
-            If gridComboCols.Contains(objGrid.Cols(e.Col).Name) Then
+            If dsGridFormatting.Tables(1).Rows.Count > 0 Then
                 For Each gr In dsGridFormatting.Tables(1).Rows
                     If gr.Item("ColName") = objGrid.Cols(e.Col).Name Then
                         strCaption = ConvString(gr.Item("IndRowBoundCol"))

@@ -440,7 +440,9 @@ Public Class frmFDSLists
                                         wtf.Items.Add(s)
                                     Next
                             End Select
+                            Dim oldEditor As ComboBox = TryCast(flexFDSList.Cols(e.Col).Editor, ComboBox)
                             flexFDSList.Cols(e.Col).Editor = wtf
+                            If oldEditor IsNot Nothing Then oldEditor.Dispose()
                         End If
                     End If
                 Next
