@@ -706,20 +706,20 @@ Public Module SystemFunctions
 
             If sData <> "" Then
                 ' The scale sends readings in a stream, so the first reading may be cut off. The
-                ' value between the spaces around the second decimal point is used. Example: "1.25
+                ' value between the spaces around the second decimal point (or the only one) is used. Example: "1.25
                 ' kg 2.50 kg " gives "2.50". If there is no decimal point, the raw text goes to
                 ' NullToZero, and any text that is not a number becomes 0.
                 If InStr(1, sData, ".") > 0 Then
                     'find the first decimal point in the string received from the scales
                     decimalPointInStringHere = InStr(1, sData, ".")
                     'find the next decimal point in the string
-                    decimalPointInStringHere = InStr(decimalPointInStringHere + 1, sData, ".")
+                    If InStr(decimalPointInStringHere + 1, sData, ".") > 0 Then decimalPointInStringHere = InStr(decimalPointInStringHere + 1, sData, ".")
                     'find the first space before that decimal
                     decimalPointInStringHere = InStrRev(sData, " ", decimalPointInStringHere)
                     'find the first space after it
                     decimalPointInStringAfter = InStr(decimalPointInStringHere + 1, sData, " ")
                     'set the sData variable to the value between those two spaces (which should be the value)
-                    sData = Trim(Mid(sData, decimalPointInStringHere, decimalPointInStringAfter - decimalPointInStringHere))
+                    sData = Trim(Mid(sData, decimalPointInStringHere + 1, decimalPointInStringAfter - decimalPointInStringHere - 1))
                     ' The scale always sends "." as the decimal point. Swapping it for the culture
                     ' separator lets CSng parse the value in cultures that use a comma.
                     sData = Replace(sData, ".", decPointChar)
