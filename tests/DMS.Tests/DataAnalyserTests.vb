@@ -168,6 +168,15 @@ Public Class DataAnalyserTests
             id = CInt(cmd.ExecuteScalar())
         End Using
         Assert.Equal(2, CInt(TestDatabase.Scalar("SELECT COUNT(*) FROM PM_SavedSearchItems WHERE SearchID = " & id)))
+        Using frm = OpenSearch() ' saved as new again under the same name: the fields go to the new search
+            Criteria(frm, "Crop", "=", "Barley")
+            Ctl(Of TextBox)(frm, "txtSaveName").Text = name
+            Ctl(Of RadioButton)(frm, "radSaveNew").Checked = True
+            Answering(Sub() Run(frm, "btnSaveSearch_Click", Nothing, EventArgs.Empty))
+        End Using
+        Dim newer = CInt(TestDatabase.Scalar("SELECT MAX(SearchID) FROM PM_SavedSearch"))
+        Assert.Equal({2, 1}, {CInt(TestDatabase.Scalar("SELECT COUNT(*) FROM PM_SavedSearchItems WHERE SearchID = " & id)), CInt(TestDatabase.Scalar("SELECT COUNT(*) FROM PM_SavedSearchItems WHERE SearchID = " & newer))})
+        TestDatabase.Exec("DELETE FROM PM_SavedSearch WHERE SearchID = " & newer)
 
         DataAnalyser.SystemGlobals.gUserID = 3 : DataAnalyser.SystemGlobals.blnAdmin = False ' the ordinary user sees global and own only
         Using frm = OpenSearch(0)

@@ -108,6 +108,7 @@ Public Class DatabaseTests
         Assert.Equal(53, SystemFunctions.GetWeekNo(#12/31/2026#))
         Assert.Equal(2026, SystemFunctions.GetISOYear(#1/1/2027#))
         Assert.Equal(#1/4/2027#, SystemFunctions.GetWeekStart(1, 2027))
+        Assert.Equal(#12/27/2021#, SystemFunctions.GetWeekStartDate(#1/1/2022#)) ' a Saturday in week 52 of 2021
     End Sub
 
     <Fact>

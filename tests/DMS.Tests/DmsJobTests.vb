@@ -61,7 +61,12 @@ Public Class DmsJobTests
     ' D2 and its rule: a user in a group logs in with the group's rights and the group's farms.
     <Fact>
     Public Sub UserInAGroupLogsInWithTheGroupsRightsAndFarms()
-        Assert.Empty(LogIn("user", "user"))
+        TestDatabase.Exec("INSERT INTO PM_DataGroupDetails (DataGroupID, UserID, PMFarmerID) VALUES (1, NULL, 1)") ' Manor Farm also listed by itself
+        Try
+            Assert.Empty(LogIn("user", "user"))
+        Finally
+            TestDatabase.Exec("DELETE FROM PM_DataGroupDetails WHERE DataGroupID = 1 AND PMFarmerID = 1")
+        End Try
         Assert.Equal(3, UserGlobals.gUserID)
         Assert.False(UserGlobals.blnAdmin)
         Dim items = SystemGlobals.Forms.AppToolStrip.Items.OfType(Of ToolStripDropDownButton)().ToDictionary(Function(b) b.Text)
@@ -69,6 +74,7 @@ Public Class DmsJobTests
         Assert.False(items("Administration").Enabled)
         Assert.False(items("Data Analyser").DropDownItems.Cast(Of ToolStripItem).Single(Function(i) i.Text = "Edit Search Dictionary").Enabled)
         Assert.Equal("1,2", String.Join(",", Column(Fill(), "PMFarmerID").OrderBy(Function(s) s)))
+        Assert.Equal(2, CInt(Scalar("SELECT COUNT(*) FROM TEMP_Farms WHERE UserID = 3"))) ' each farm once
         Assert.Equal(3, CInt(Scalar("SELECT UserID FROM PM_UserLog WHERE Active = 1 AND UserLogID = " & SystemGlobals.SessionID)))
     End Sub
 

@@ -187,6 +187,21 @@ Public Class LibraryTests
     End Sub
 
     <Fact>
+    Public Sub GridFormatsKeepTwoHourDigitsAndTheFormatPlaceholdersAndSqlNumbersKeepTheirDigits()
+        Dim saved = SystemGlobals.gCurrentCulture
+        Try
+            SystemGlobals.gCurrentCulture = CType(Globalization.CultureInfo.GetCultureInfo("de-DE").Clone(), Globalization.CultureInfo)
+            SystemGlobals.gCurrentCulture.DateTimeFormat.ShortTimePattern = "hh:mm tt"
+            Assert.Equal({"##:## ", "HH:mm ", "#,##0.00"}, {LocalizationFunctions.TimeMask(), LocalizationFunctions.TimeFormat(), LocalizationFunctions.NumberFormat(2)})
+        Finally
+            SystemGlobals.gCurrentCulture = saved
+        End Try
+        Dim cols As New clsColumnList("PM_ErrorLog")
+        cols.AddFieldValue("LoggedUserID", 123456789)
+        Assert.Equal("INSERT INTO PM_ErrorLog (LoggedUserID) VALUES (123456789)", cols.BuildInsertCommand())
+    End Sub
+
+    <Fact>
     Public Sub RecentItemsKeepOneRowPerFormNewestFirstAndReopenIt()
         Dim items = SystemGlobals.Forms.RecentItems
         items.AddForm("frmFilterGrid", False, "Filter", "PMClassLib")
