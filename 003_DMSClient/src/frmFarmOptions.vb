@@ -43,7 +43,7 @@ Public Class frmFarmOptions
         End Select
 
         Dim myGrid As C1.Win.C1FlexGrid.C1FlexGrid = flexHideFarms
-        Dim sticky As String
+        Dim strRowText As String
         Dim rdr As SqlDataReader = Nothing
         Dim myCommand As SqlCommand
         Dim i As Int32
@@ -63,16 +63,16 @@ Public Class frmFarmOptions
             ' The header row is added as an ordinary item first and then frozen as the fixed row,
             ' so the grid must be cleared before this. Only four captions are given here; column
             ' 4's caption is set after the fill.
-            sticky = "ID" & vbTab & myCaptions.ReadDBCaption("FarmerCode") & vbTab & myCaptions.ReadDBCaption("FarmerName") & vbTab & myCaptions.ReadDBCaption("Advisor")
-            myGrid.AddItem(sticky)
+            strRowText = "ID" & vbTab & myCaptions.ReadDBCaption("FarmerCode") & vbTab & myCaptions.ReadDBCaption("FarmerName") & vbTab & myCaptions.ReadDBCaption("Advisor")
+            myGrid.AddItem(strRowText)
             myGrid.Rows.Fixed = 1
 
             While rdr.Read
-                sticky = rdr(0)
+                strRowText = rdr(0)
                 For i = 1 To rdr.FieldCount - 1
-                    sticky = sticky & vbTab & rdr(i)
+                    strRowText = strRowText & vbTab & rdr(i)
                 Next
-                myGrid.AddItem(sticky)
+                myGrid.AddItem(strRowText)
 
             End While
 

@@ -425,23 +425,23 @@ Public Class frmFDSLists
                             ' always follows the current row's values. List types 1 and 2 keep
                             ' both display text and key, while type 3 keeps only the text of the
                             ' first column.
-                            Dim wtf As New ComboBox
-                            wtf.DropDownStyle = ComboBoxStyle.DropDown
-                            wtf.Items.Clear()
+                            Dim rowCombo As New ComboBox
+                            rowCombo.DropDownStyle = ComboBoxStyle.DropDown
+                            rowCombo.Items.Clear()
                             Select Case row("ListType")
                                 Case 1, 2
                                     For Each thisrow As DataRow In dt.Rows
-                                        wtf.Items.Add(New SystemClasses.ComboBoxItem(thisrow.Item(row("DisplayCol")), _
+                                        rowCombo.Items.Add(New SystemClasses.ComboBoxItem(thisrow.Item(row("DisplayCol")), _
                                         thisrow.Item(row("KeyCol"))))
                                     Next
                                 Case 3
                                     For Each thisrow As DataRow In dt.Rows
                                         Dim s As String = thisrow.Item(0)
-                                        wtf.Items.Add(s)
+                                        rowCombo.Items.Add(s)
                                     Next
                             End Select
                             Dim oldEditor As ComboBox = TryCast(flexFDSList.Cols(e.Col).Editor, ComboBox)
-                            flexFDSList.Cols(e.Col).Editor = wtf
+                            flexFDSList.Cols(e.Col).Editor = rowCombo
                             If oldEditor IsNot Nothing Then oldEditor.Dispose()
                         End If
                     End If
