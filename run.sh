@@ -3,7 +3,7 @@
 # on $DISPLAY (an Xvfb display :99 with openbox is started when there is none). Arguments (/SETUP, /DEBUG) go to the program.
 set -euo pipefail
 cd "$(dirname "$0")"
-exe=003_DMSClient/src/bin/Debug/net48/DMSClient.exe
+exe=DMSClient/src/bin/Debug/net48/DMSClient.exe
 [ -f "$exe" ] || dotnet build DMS.slnx -nologo -v q
 bash scripts/printer.sh
 bash scripts/db.sh start
