@@ -125,16 +125,19 @@ Public Class frmDNSView
                         Dim lItem As RentaRio.FlatComboBoxItem
                         Do While AppGlobals.dr.Read
                             ' The command's result must return the integer ID in field 0 and the
-                            ' display text in field 1. Only the one extra column numbered NoOfCols
-                            ' is filled, so with NoOfCols = 3 only Col3 is set from field 3.
+                            ' display text in field 1. The extra columns up to NoOfCols are filled,
+                            ' so with NoOfCols = 3 Col2 and Col3 are set from fields 2 and 3.
                             lItem = New RentaRio.FlatComboBoxItem(CStr(AppGlobals.dr(1)), "", "", "", CInt(AppGlobals.dr(0)))
                             ' fill the columns given the columns.
                             Select Case NoOfCols
                                 Case 2 ' fill column 2. 
                                     lItem.Col2 = CStr(AppGlobals.dr(2))
-                                Case 3 ' fill column 3.
+                                Case 3 ' fill columns 2 and 3.
+                                    lItem.Col2 = CStr(AppGlobals.dr(2))
                                     lItem.Col3 = CStr(AppGlobals.dr(3))
-                                Case 4 ' fill column 4.
+                                Case 4 ' fill columns 2 to 4.
+                                    lItem.Col2 = CStr(AppGlobals.dr(2))
+                                    lItem.Col3 = CStr(AppGlobals.dr(3))
                                     lItem.Col4 = CStr(AppGlobals.dr(4))
                             End Select
                             Me.cboSelect.Items.Add(lItem)

@@ -186,8 +186,11 @@ Public Class frmFDS
                                 Case 2
                                     objCBI.Col2 = CStr(dr.Item(2))
                                 Case 3
+                                    objCBI.Col2 = CStr(dr.Item(2))
                                     objCBI.Col3 = CStr(dr.Item(3))
                                 Case 4
+                                    objCBI.Col2 = CStr(dr.Item(2))
+                                    objCBI.Col3 = CStr(dr.Item(3))
                                     objCBI.Col4 = CStr(dr.Item(4))
                             End Select
                             cboFilter.Items.Add(objCBI)
