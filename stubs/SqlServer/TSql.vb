@@ -2,6 +2,7 @@
 ' (sql_mode=MSSQL already takes [bracketed] names, N'...' literals and "quoted" names):
 '   CONVERT(type, x[, style]) -> CAST(x AS type); ISNULL(a, b) -> IFNULL(a, b); GETDATE() -> NOW();
 '   DATEADD(unit, n, d) -> TIMESTAMPADD(unit, n, d); IDENT_CURRENT('t') -> the table's last AUTO_INCREMENT value;
+'   SCOPE_IDENTITY() -> the last AUTO_INCREMENT value made in this batch (LAST_INSERT_ID, set to 0 as the batch starts), else NULL;
 '   CAST(x AS bit) -> (x <> 0), its alias sent back as a bit column; '+' beside a string literal -> '||' (concatenation);
 '   the dbo. prefix is dropped; SELECT TOP n ... -> SELECT ... LIMIT n; a bare select-list alias and the name Show are quoted.
 ' CONVENTION for table-valued functions (the database scripts follow it): MariaDB has none, so a table-valued function X(args)
@@ -20,12 +21,14 @@ Public Class TSql
     Private ReadOnly concat As Boolean
     Private ReadOnly bits As HashSet(Of String)
 
+    Private Const ScopeIdentity As String = "NULLIF(LAST_INSERT_ID(), 0)"
+
     ''' <summary>Rewrites one batch; names of columns that must go back as bit are added to bitCols.</summary>
     Public Shared Function Rewrite(sql As String, bitCols As HashSet(Of String)) As String
         sql = DropRx.Replace(sql, "DROP TABLE IF EXISTS $1;")
         sql = TypeRx.Replace(sql, Function(m) If(m.Value.ToLowerInvariant().Contains("money"), "DECIMAL(19,4)", If(m.Value.ToLowerInvariant() = "uniqueidentifier", "CHAR(36)", If(m.Value.ToLowerInvariant() = "image", "LONGBLOB", "TEXT"))))
-        Dim rw As New TSql(sql, bitCols)
-        Return rw.R(0, rw.t.Count)
+        Dim rw As New TSql(sql, bitCols), s = rw.R(0, rw.t.Count)
+        Return If(s.Contains(ScopeIdentity), "DO LAST_INSERT_ID(0); " & s, s)
     End Function
 
     Private Sub New(sql As String, bitCols As HashSet(Of String))
@@ -152,6 +155,7 @@ Public Class TSql
                 Dim c = Close(j, b), x = Args(j + 1, c), rep As String = Nothing
                 Select Case u
                     Case "GETDATE" : If x.Count = 0 Then rep = "NOW()"
+                    Case "SCOPE_IDENTITY" : If x.Count = 0 Then rep = ScopeIdentity
                     Case "ISNULL" : If x.Count = 2 Then rep = "IFNULL(" & RA(x(0)) & ", " & RA(x(1)) & ")"
                     Case "DATEADD" : If x.Count = 3 Then rep = "TIMESTAMPADD(" & Unit(Text(x(0))) & ", " & RA(x(1)) & ", " & RA(x(2)) & ")"
                     Case "CONVERT"

@@ -1,5 +1,6 @@
 ' Part of the SQL Server stand-in: one client connection. Speaks MS-TDS 7.4 as System.Data.SqlClient uses it
-' (PRELOGIN without encryption, LOGIN7 with an SQL login, SQL batches, RPC by procedure name and sp_executesql, attention)
+' (PRELOGIN without encryption, LOGIN7 with an SQL login, SQL batches, RPC by procedure name and sp_executesql, attention,
+' begin, commit and rollback of a transaction)
 ' and runs every request on its own MariaDB connection, signed in with the login's user, password and database.
 Public Class TdsSession
     Private Class RpcParam
@@ -45,6 +46,7 @@ Public Class TdsSession
                     Case 16 : ok = Login(data)
                     Case 1 : Batch(data)
                     Case 3 : Rpc(data)
+                    Case 14 : Transaction(data)
                     Case 6 : w.Write(CByte(&HFD)) : w.Write(CUShort(&H20)) : w.Write(0US) : w.Write(0L) ' attention acknowledged
                     Case Else : Done(&HFD, False, 0)
                 End Select
@@ -215,6 +217,24 @@ Public Class TdsSession
         Dim s = SkipHeaders(d)
         RunText(Encoding.Unicode.GetString(d, s, d.Length - s), Nothing, False)
         Done(&HFD, False, 0, rowCount)
+    End Sub
+
+    ' A transaction manager request: begin (5), commit (7) or rollback (8) on the MariaDB connection; the ENVCHANGE
+    ' (8 begun, 9 committed, 10 rolled back) carries the transaction's 8-byte descriptor.
+    Private Sub Transaction(d As Byte())
+        Dim kind = BitConverter.ToUInt16(d, SkipHeaders(d))
+        Try
+            Using c As New MySqlCommand(If(kind = 5, "START TRANSACTION", If(kind = 7, "COMMIT", "ROLLBACK")), db) : c.ExecuteNonQuery() : End Using
+            Token(&HE3, Sub(b)
+                            b.Write(CByte(If(kind = 5, 8, If(kind = 7, 9, 10))))
+                            If kind = 5 Then b.Write(CByte(8)) : b.Write(1L)
+                            b.Write(CByte(0))
+                            If kind <> 5 Then b.Write(CByte(8)) : b.Write(1L)
+                        End Sub)
+        Catch ex As MySqlException
+            SqlError(ex.Number, ex.Message)
+        End Try
+        Done(&HFD, False, 0)
     End Sub
 
     Private Sub Rpc(d As Byte())
