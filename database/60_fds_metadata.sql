@@ -57,41 +57,42 @@ INSERT INTO FDS_Combos (ID, FormName, ControlName, ShowAll, Command, CommandType
  'SELECT FDS_DNS.RecordID, FDS_DNS.DNSNo, FDS_DNS.DispatchDate FROM FDS_DNS ORDER BY FDS_DNS.DispatchDate DESC, FDS_DNS.DNSNo', 0, 2, '120;120', 1);
 
 -- Grids: load procedure, day/time columns ("Col;2" day of the week, "Col;3" time), hidden grid
--- columns (0 = record selector), required columns, save procedure and its parameter mapping.
+-- columns (0 = record selector), required columns, save procedure and its parameter mapping (one "@Param;Column" line
+-- each, each line ending in CR LF).
 INSERT INTO FDS_Grids (GridName, SPName, DateSelector, HiddenCols, RequiredCols, SaveSQL, QueryType, ParameterMapping) VALUES
 ('flexFDS1', 'SP_FDS_LoadChemicalApplications', 'ApDate;2', '1', 'FieldName;ApDate;Product;ApRate', 'SP_FDS_SaveChemicalApplications', 1,
- '@PMApplicationID;PMApplicationID\r\n@FieldName;FieldName\r\n@ApDate;ApDate\r\n@ApArea;ApArea\r\n@Product;Product\r\n@ApRate;ApRate\r\n@RateUnit;RateUnit\r\n@WaterVolume;WaterVolume\r\n@Operator;Operator\r\n@Notes;Notes'),
+ '@PMApplicationID;PMApplicationID\r\n@FieldName;FieldName\r\n@ApDate;ApDate\r\n@ApArea;ApArea\r\n@Product;Product\r\n@ApRate;ApRate\r\n@RateUnit;RateUnit\r\n@WaterVolume;WaterVolume\r\n@Operator;Operator\r\n@Notes;Notes\r\n'),
 ('flexFDS2', 'SP_FDS_LoadFertiliserApplications', 'ApDate;2', '1', 'FieldName;ApDate;Fertiliser;ApRate', 'SP_FDS_SaveFertiliserApplications', 1,
- '@PMFertApID;PMFertApID\r\n@FieldName;FieldName\r\n@ApDate;ApDate\r\n@ApArea;ApArea\r\n@Fertiliser;Fertiliser\r\n@ApRate;ApRate\r\n@Unit;Unit\r\n@Operator;Operator'),
+ '@PMFertApID;PMFertApID\r\n@FieldName;FieldName\r\n@ApDate;ApDate\r\n@ApArea;ApArea\r\n@Fertiliser;Fertiliser\r\n@ApRate;ApRate\r\n@Unit;Unit\r\n@Operator;Operator\r\n'),
 ('flexFDS3', 'SP_FDS_LoadFieldWork', 'ApDate;2', '1', 'FieldName;ApDate;WorkType', 'SP_FDS_SaveFieldWork', 1,
- '@PMFieldWorkID;PMFieldWorkID\r\n@FieldName;FieldName\r\n@ApDate;ApDate\r\n@ApArea;ApArea\r\n@WorkType;WorkType\r\n@MakeModel;MakeModel\r\n@Operator;Operator\r\n@Comments;Comments'),
+ '@PMFieldWorkID;PMFieldWorkID\r\n@FieldName;FieldName\r\n@ApDate;ApDate\r\n@ApArea;ApArea\r\n@WorkType;WorkType\r\n@MakeModel;MakeModel\r\n@Operator;Operator\r\n@Comments;Comments\r\n'),
 ('flexFDS4', 'SP_FDS_LoadIrrigation', 'ApDate;2\r\nStartTime;3\r\nEndTime;3', '1', 'FieldName;ApDate;Quantity', 'SP_FDS_SaveIrrigation', 1,
- '@PMIrrigationID;PMIrrigationID\r\n@FieldName;FieldName\r\n@ApDate;ApDate\r\n@StartTime;StartTime\r\n@EndTime;EndTime\r\n@ApArea;ApArea\r\n@WaterSource;WaterSource\r\n@Method;Method\r\n@Quantity;Quantity\r\n@Notes;Notes'),
+ '@PMIrrigationID;PMIrrigationID\r\n@FieldName;FieldName\r\n@ApDate;ApDate\r\n@StartTime;StartTime\r\n@EndTime;EndTime\r\n@ApArea;ApArea\r\n@WaterSource;WaterSource\r\n@Method;Method\r\n@Quantity;Quantity\r\n@Notes;Notes\r\n'),
 ('flexFDS5', 'SP_FDS_LoadHarvest', 'ApDate;2', '1', 'FieldName;ApDate;Quantity;HarvestUnit', 'SP_FDS_SaveHarvest', 1,
- '@PMHarvestID;PMHarvestID\r\n@FieldName;FieldName\r\n@ApDate;ApDate\r\n@ApArea;ApArea\r\n@Quantity;Quantity\r\n@HarvestUnit;HarvestUnit\r\n@Grade;Grade'),
+ '@PMHarvestID;PMHarvestID\r\n@FieldName;FieldName\r\n@ApDate;ApDate\r\n@ApArea;ApArea\r\n@Quantity;Quantity\r\n@HarvestUnit;HarvestUnit\r\n@Grade;Grade\r\n'),
 ('flexFDS6', 'SP_FDS_LoadObservations', 'ApDate;2', '1', 'FieldName;ApDate;PestProblem', 'SP_FDS_SaveObservations', 1,
- '@PMObservationID;PMObservationID\r\n@FieldName;FieldName\r\n@ApDate;ApDate\r\n@PestProblem;PestProblem\r\n@Score;Score\r\n@Notes;Notes'),
-('flexFDSList1', 'SP_FDS_ListOperators', NULL, '1', 'Operator', 'SP_FDS_ListSaveOperator', 1, '@ItemID;ItemID\r\n@ItemName;Operator\r\n@ItemCode;Code'),
-('flexFDSList2', 'SP_FDS_ListMachinery', NULL, '1', 'MakeModel', 'SP_FDS_ListSaveMachinery', 1, '@ItemID;ItemID\r\n@ItemName;MakeModel\r\n@ItemCode;Code'),
-('flexFDSList3', 'SP_FDS_ListWorkTypes', NULL, '1', 'WorkType', 'SP_FDS_ListSaveWorkType', 1, '@ItemID;ItemID\r\n@ItemName;WorkType\r\n@Value1;CostPerHa'),
+ '@PMObservationID;PMObservationID\r\n@FieldName;FieldName\r\n@ApDate;ApDate\r\n@PestProblem;PestProblem\r\n@Score;Score\r\n@Notes;Notes\r\n'),
+('flexFDSList1', 'SP_FDS_ListOperators', NULL, '1', 'Operator', 'SP_FDS_ListSaveOperator', 1, '@ItemID;ItemID\r\n@ItemName;Operator\r\n@ItemCode;Code\r\n'),
+('flexFDSList2', 'SP_FDS_ListMachinery', NULL, '1', 'MakeModel', 'SP_FDS_ListSaveMachinery', 1, '@ItemID;ItemID\r\n@ItemName;MakeModel\r\n@ItemCode;Code\r\n'),
+('flexFDSList3', 'SP_FDS_ListWorkTypes', NULL, '1', 'WorkType', 'SP_FDS_ListSaveWorkType', 1, '@ItemID;ItemID\r\n@ItemName;WorkType\r\n@Value1;CostPerHa\r\n'),
 ('flexFDSList4', 'SP_FDS_ListFertilisers', NULL, '1', 'Fertiliser', 'SP_FDS_ListSaveFertiliser', 1,
- '@ItemID;ItemID\r\n@ItemName;Fertiliser\r\n@Value1;NPercent\r\n@Value2;PPercent\r\n@Value3;KPercent'),
-('flexFDSList5', 'SP_FDS_ListWaterSources', NULL, '1', 'WaterSource', 'SP_FDS_ListSaveWaterSource', 1, '@ItemID;ItemID\r\n@ItemName;WaterSource'),
-('flexFDSList6', 'SP_FDS_ListIrrigationMethods', NULL, '1', 'Method', 'SP_FDS_ListSaveIrrigationMethod', 1, '@ItemID;ItemID\r\n@ItemName;Method'),
-('flexFDSList7', 'SP_FDS_ListPests', NULL, '1', 'PestProblem', 'SP_FDS_ListSavePest', 1, '@ItemID;ItemID\r\n@ItemName;PestProblem\r\n@ItemCode;Code'),
-('flexFDSList8', 'SP_FDS_ListHarvestUnits', NULL, '1', 'HarvestUnit', 'SP_FDS_ListSaveHarvestUnit', 1, '@ItemID;ItemID\r\n@ItemName;HarvestUnit\r\n@Value1;KgPerUnit'),
-('flexFDSList9', 'SP_FDS_ListGrades', NULL, '1', 'Grade', 'SP_FDS_ListSaveGrade', 1, '@ItemID;ItemID\r\n@ItemName;Grade\r\n@ItemCode;Code'),
-('flexFDSList10', 'SP_FDS_ListDestinations', NULL, '1', 'Destination', 'SP_FDS_ListSaveDestination', 1, '@ItemID;ItemID\r\n@ItemName;Destination\r\n@ItemCode;Code'),
-('flexFDSList11', 'SP_FDS_ListRateUnits', NULL, '1', 'RateUnit', 'SP_FDS_ListSaveRateUnit', 1, '@ItemID;ItemID\r\n@ItemName;RateUnit'),
-('flexFDSList12', 'SP_FDS_ListFarmGroups', NULL, '1', 'GroupName', 'SP_FDS_ListSaveFarmGroup', 1, '@GroupID;GroupID\r\n@GroupName;GroupName'),
-('flexFDSList13', 'SP_FDS_ListAdvisors', NULL, '1', 'Agronomist', 'SP_FDS_ListSaveAdvisor', 1, '@AgronID;AgronID\r\n@Agronomist;Agronomist'),
+ '@ItemID;ItemID\r\n@ItemName;Fertiliser\r\n@Value1;NPercent\r\n@Value2;PPercent\r\n@Value3;KPercent\r\n'),
+('flexFDSList5', 'SP_FDS_ListWaterSources', NULL, '1', 'WaterSource', 'SP_FDS_ListSaveWaterSource', 1, '@ItemID;ItemID\r\n@ItemName;WaterSource\r\n'),
+('flexFDSList6', 'SP_FDS_ListIrrigationMethods', NULL, '1', 'Method', 'SP_FDS_ListSaveIrrigationMethod', 1, '@ItemID;ItemID\r\n@ItemName;Method\r\n'),
+('flexFDSList7', 'SP_FDS_ListPests', NULL, '1', 'PestProblem', 'SP_FDS_ListSavePest', 1, '@ItemID;ItemID\r\n@ItemName;PestProblem\r\n@ItemCode;Code\r\n'),
+('flexFDSList8', 'SP_FDS_ListHarvestUnits', NULL, '1', 'HarvestUnit', 'SP_FDS_ListSaveHarvestUnit', 1, '@ItemID;ItemID\r\n@ItemName;HarvestUnit\r\n@Value1;KgPerUnit\r\n'),
+('flexFDSList9', 'SP_FDS_ListGrades', NULL, '1', 'Grade', 'SP_FDS_ListSaveGrade', 1, '@ItemID;ItemID\r\n@ItemName;Grade\r\n@ItemCode;Code\r\n'),
+('flexFDSList10', 'SP_FDS_ListDestinations', NULL, '1', 'Destination', 'SP_FDS_ListSaveDestination', 1, '@ItemID;ItemID\r\n@ItemName;Destination\r\n@ItemCode;Code\r\n'),
+('flexFDSList11', 'SP_FDS_ListRateUnits', NULL, '1', 'RateUnit', 'SP_FDS_ListSaveRateUnit', 1, '@ItemID;ItemID\r\n@ItemName;RateUnit\r\n'),
+('flexFDSList12', 'SP_FDS_ListFarmGroups', NULL, '1', 'GroupName', 'SP_FDS_ListSaveFarmGroup', 1, '@GroupID;GroupID\r\n@GroupName;GroupName\r\n'),
+('flexFDSList13', 'SP_FDS_ListAdvisors', NULL, '1', 'Agronomist', 'SP_FDS_ListSaveAdvisor', 1, '@AgronID;AgronID\r\n@Agronomist;Agronomist\r\n'),
 ('flexDNS', 'SP_DNS_PopulateGrid', 'LoadTime;3', '1', 'FieldName;Quantity', 'SP_DNS_SaveDeliveryLine', 1,
- '@LineID;LineID\r\n@FieldName;FieldName\r\n@Grade;Grade\r\n@Destination;Destination\r\n@Quantity;Quantity\r\n@Pallets;Pallets\r\n@LoadTime;LoadTime\r\n@Notes;Notes'),
+ '@LineID;LineID\r\n@FieldName;FieldName\r\n@Grade;Grade\r\n@Destination;Destination\r\n@Quantity;Quantity\r\n@Pallets;Pallets\r\n@LoadTime;LoadTime\r\n@Notes;Notes\r\n'),
 ('flexViewDNS', 'SP_DNS_ViewDNSLines', NULL, '1', NULL, NULL, 1, NULL),
 ('flexFarmDetails', NULL, NULL, '', 'FarmerCode;FarmerName', 'SP_FDS_ADMIN_SaveFarm', 1,
- '@FarmerCode;FarmerCode\r\n@FarmerName;FarmerName\r\n@FarmGroup;FarmGroup\r\n@Advisor;Advisor\r\n@Hide;Hide'),
+ '@FarmerCode;FarmerCode\r\n@FarmerName;FarmerName\r\n@FarmGroup;FarmGroup\r\n@Advisor;Advisor\r\n@Hide;Hide\r\n'),
 ('flexBlocks', NULL, NULL, '', 'FieldName;Area', 'SP_FDS_ADMIN_SaveField', 1,
- '@FieldName;FieldName\r\n@RefNo;RefNo\r\n@FieldBlock;FieldBlock\r\n@Area;Area\r\n@Crop;Crop');
+ '@FieldName;FieldName\r\n@RefNo;RefNo\r\n@FieldBlock;FieldBlock\r\n@Area;Area\r\n@Crop;Crop\r\n');
 
 -- Lookup columns. ListType 1: multi-column list keyed by KeyCol; 2: KeyCol -> DisplayCol;
 -- 3: editable list of DisplayCol. IndividualRowSQL rebuilds the list per row from the

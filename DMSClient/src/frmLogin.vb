@@ -167,9 +167,9 @@ DoLogin:
                ' empty permission string leaves every button disabled.
                Ts.Enabled = False
                If sSection <> "" Then
-                  ' InStr matches substrings, so "Farm" is enabled whenever sSection holds
-                  ' "Farms".
-                  If InStr(1, sSection, Ts.Text) Then
+                  ' A button is enabled only when its text is a whole entry of the ';'-terminated
+                  ' list, so "Farm" is not enabled by "Farms;".
+                  If InStr(1, ";" & sSection, ";" & Ts.Text & ";") Then
                      Ts.Enabled = True
                   End If
                End If
@@ -179,7 +179,7 @@ DoLogin:
                         fSubItem = CType(Ts.DropDownItems(index), ToolStripMenuItem)
                         fSubItem.Enabled = False
                         If sField <> "" Then
-                           If InStr(1, sField, fSubItem.Text) Then
+                           If InStr(1, ";" & sField, ";" & fSubItem.Text & ";") Then
                               fSubItem.Enabled = True
                            End If
                         End If

@@ -677,7 +677,7 @@ Public Class frmProCheckAudit
                                 rw(i) = myCaptions.ReadCaption(99) ' Pass
                             Else
                                 .SetCellStyle(rw.Index, i, .Styles(PMClassLib.SystemFunctions.QAScoreText(PMClassLib.SystemFunctions.eQAScore.Red)))
-                                rw(i) = myCaptions.ReadCaption(98) ' Unknown
+                                rw(i) = PMClassLib.SystemFunctions.QAScoreText(PMClassLib.SystemFunctions.eQAScore.Red) ' Fail
                             End If
                         Else
                             rw(i) = dr(i)

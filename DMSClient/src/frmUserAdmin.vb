@@ -276,12 +276,15 @@ Public Class frmUserAdmin
                 ClearCombo(temp)
             End If
         Next
-        ' Only top-level nodes are unchecked here. Menu nodes are set below only when the user's
-        ' stored lists are not null.
+        ' Every node is unchecked here, so a new user or a null stored list leaves no ticks from
+        ' the previous user.
         tvPermissions.CollapseAll()
         Dim nodNode As TreeNode
         For Each nodNode In tvPermissions.Nodes
             nodNode.Checked = False
+            For Each nodChild As TreeNode In nodNode.Nodes
+                nodChild.Checked = False
+            Next nodChild
         Next nodNode
 
         ' Get user ID - if its 0 then its a new user
@@ -328,9 +331,9 @@ Public Class frmUserAdmin
                     For intCount = 0 To .Nodes.Count - 1
                         If .Nodes(intCount).Tag = "Button" Then
                             If Not PMClassLib.SystemFunctions.IsNull(dRow.Item("ButtonPermissions")) Then
-                                ' This is a plain substring search of the node text within the
-                                ' stored ';'-joined list written by SaveUser.
-                                If InStr(1, dRow.Item("ButtonPermissions"), .Nodes(intCount).Text) <> 0 Then
+                                ' The node text is looked for as a whole entry of the stored
+                                ' ';'-terminated list written by SaveUser.
+                                If InStr(1, ";" & dRow.Item("ButtonPermissions"), ";" & .Nodes(intCount).Text & ";") <> 0 Then
                                     .Nodes(intCount).Checked = True
                                 Else
                                     .Nodes(intCount).Checked = False
@@ -339,7 +342,7 @@ Public Class frmUserAdmin
                             If .Nodes(intCount).Nodes.Count > 0 Then
                                 For Each nodNode In .Nodes(intCount).Nodes
                                     If Not PMClassLib.SystemFunctions.IsNull(dRow.Item("ButtonMenuPermissions")) Then
-                                        If InStr(1, dRow.Item("ButtonMenuPermissions"), nodNode.Text) <> 0 Then
+                                        If InStr(1, ";" & dRow.Item("ButtonMenuPermissions"), ";" & nodNode.Text & ";") <> 0 Then
                                             nodNode.Checked = True
                                         Else
                                             nodNode.Checked = False

@@ -432,12 +432,15 @@ Partial Public Class frmSearch
                 .Repaint = True
             End With
 
-            ' This is only reached after the chart is fully built. On an exception, the error is
-            ' logged and no message is shown.
+            ' This is only reached after the chart is fully built. On an exception, such as a
+            ' value column whose cells are not numbers, the error is logged and shown, and the
+            ' chart is painted again.
             bIsChart = True
 
         Catch myException As Exception
             WriteToErrLog(myException, "frmSearch RefreshChart")
+            chartResults.Repaint = True
+            MsgBox(myException.Message, MsgBoxStyle.Critical, MyApp)
         End Try
 
     End Sub

@@ -48,12 +48,16 @@ Partial Public Class frmSearch
 
         Hourglass(True)
         Dim blnWriteToDB As Boolean
+        ' The search, the removal of its old fields and the new fields are written together or
+        ' not at all.
+        Dim trn As SqlTransaction = Nothing
         Try
             'added to save search
             BuildSQL()
             ' If BuildSQL leaves GridSQL empty, nothing is written and message 44 is shown
             ' instead.
             If GridSQL <> "" Then
+                trn = cnn.BeginTransaction
                 Dim intGlobal As Byte = 0
                 If chkGlobalSearch.Checked Then
                     intGlobal = 1
@@ -101,7 +105,7 @@ Partial Public Class frmSearch
                     End If
                 End If
 
-                Dim cmd As New SqlCommand(SQL, cnn)
+                Dim cmd As New SqlCommand(SQL, cnn, trn)
                 cmd.Parameters.AddWithValue("@SearchName", txtSaveName.Text)
                 ' The chart parameters are added only when the SQL text names them. Adding them to
                 ' the plain statements would be unused.
@@ -117,7 +121,7 @@ Partial Public Class frmSearch
                     SQL = "SELECT SearchID " & _
                         "FROM PM_SavedSearch " & _
                         "WHERE (SearchName = @SearchName) ORDER BY SearchID DESC"
-                    cmd = New SqlCommand(SQL, cnn)
+                    cmd = New SqlCommand(SQL, cnn, trn)
                     cmd.Parameters.AddWithValue("@SearchName", txtSaveName.Text)
                     Dim rdr As SqlDataReader = cmd.ExecuteReader()
                     If rdr.Read Then
@@ -128,7 +132,7 @@ Partial Public Class frmSearch
                     'delete existing search items
                     SQL = "DELETE FROM PM_SavedSearchItems " & _
                         "WHERE (SearchID = " & SearchID & ")"
-                    cmd = New SqlCommand(SQL, cnn)
+                    cmd = New SqlCommand(SQL, cnn, trn)
                     cmd.ExecuteNonQuery()
                 End If
 
@@ -177,7 +181,7 @@ Partial Public Class frmSearch
                                 "@Criteria AS Criteria, " & _
                                 "@Equals AS Equals, " & _
                                 "@Summary AS Summary"
-                            cmd = New SqlCommand(SQL, cnn)
+                            cmd = New SqlCommand(SQL, cnn, trn)
                             ' Appending "" turns an empty field cell into an empty string rather
                             ' than Nothing.
                             cmd.Parameters.AddWithValue("@DataField", .GetData(iRow, 2) & "")
@@ -189,6 +193,7 @@ Partial Public Class frmSearch
                         End If
                     Next
                 End With
+                trn.Commit()
                 MsgBox(myCaptions.ReadCaption(47), MsgBoxStyle.Information, MyApp)
                 FillLoadSearchCombo()
             Else
@@ -196,8 +201,12 @@ Partial Public Class frmSearch
             End If
         Catch sqlEx As SqlException
             WriteToErrLog(sqlEx, "frmSearch SaveSearch SqlException")
+            If trn IsNot Nothing AndAlso trn.Connection IsNot Nothing Then trn.Rollback()
+            MsgBox(sqlEx.Message, MsgBoxStyle.Critical, MyApp)
         Catch ex As Exception
             WriteToErrLog(ex, "frmSearch SaveSearch")
+            If trn IsNot Nothing AndAlso trn.Connection IsNot Nothing Then trn.Rollback()
+            MsgBox(ex.Message, MsgBoxStyle.Critical, MyApp)
         Finally
             Hourglass(False)
         End Try

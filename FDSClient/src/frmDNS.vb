@@ -626,6 +626,7 @@ Public Class frmDNS
 #End Region
 
     Private Sub btnSave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSave.Click
+        Dim trn As SqlTransaction = Nothing
         Try
             SystemFunctions.Hourglass(True)
 
@@ -685,10 +686,14 @@ Public Class frmDNS
                     End If
                 End If
 
+                ' The header, the rows and the totals are saved in one transaction, all or none.
+                trn = SystemGlobals.PMdb.cnn.BeginTransaction
+
                 ' SP_DNS_SaveRecordSheet
                 cmd = New SqlCommand
                 With cmd
                     .Connection = SystemGlobals.PMdb.cnn
+                    .Transaction = trn
                     .CommandType = CommandType.StoredProcedure
                     .CommandText = "SP_DNS_SaveRecordSheet"
                     .CommandTimeout = SystemGlobals.mySettings.OptionValue("ConnectionTimeout")
@@ -703,7 +708,7 @@ Public Class frmDNS
                     ' SQL to Save Grid Data...
                     AppGlobals.SQL = drGrid("SQL")
                     ' Parameter Mapping 
-                    arrParaMap = SystemFunctions.ConvString(drGrid("ParameterMapping")).Split(Chr(13))
+                    arrParaMap = SystemFunctions.ConvString(drGrid("ParameterMapping")).Split(vbCrLf.ToCharArray, StringSplitOptions.RemoveEmptyEntries)
 
                 End With
 
@@ -711,6 +716,7 @@ Public Class frmDNS
                 cmd = New SqlCommand
                 With cmd
                     .Connection = SystemGlobals.PMdb.cnn
+                    .Transaction = trn
                     ' QueryType 1 means a stored procedure; any other value means SQL text.
                     If drGrid("QueryType") = 1 Then .CommandType = CommandType.StoredProcedure Else .CommandType = CommandType.Text
                     .CommandText = AppGlobals.SQL
@@ -720,9 +726,9 @@ Public Class frmDNS
                     Dim i, r As Integer
                     Dim arrPara() As String
 
-                    ' Rows are saved one command at a time. If an error happens partway, the
-                    ' header and the earlier rows are already written, and the catch only logs the
-                    ' error.
+                    ' Rows are saved one command at a time, in the transaction begun before the header. If
+                    ' an error happens partway, the catch rolls back the header and the earlier rows and
+                    ' reports the error.
                     For Each row As C1.Win.C1FlexGrid.Row In flexDNS.Rows
                         If Not row.IsNew And row.Index > (flexDNS.Rows.Fixed - 1) Then
                             ' Each row gets a fresh parameter set, so the previous row's @Delete
@@ -752,6 +758,7 @@ Public Class frmDNS
                 cmd = New SqlCommand
                 With cmd
                     .Connection = SystemGlobals.PMdb.cnn
+                    .Transaction = trn
                     .CommandType = CommandType.StoredProcedure
                     .CommandText = "SP_DNS_Notifications"
                     ' This keeps the timeout at 60 seconds or more.
@@ -760,6 +767,8 @@ Public Class frmDNS
                     strResults = SystemFunctions.ConvString(.ExecuteScalar)
                 End With
 
+
+                trn.Commit()
 
                 ' Reload Grid
                 flexDNS.Rows.Count = 0
@@ -771,6 +780,7 @@ Public Class frmDNS
 
             End If
         Catch ex As Exception
+            If trn IsNot Nothing AndAlso trn.Connection IsNot Nothing Then trn.Rollback()
             SystemGlobals.ErrLog.WriteToErrLog(ex, "frmDNS btnSave_Click", eErrorLevel.High)
         End Try
 EndSub:

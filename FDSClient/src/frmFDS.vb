@@ -902,7 +902,7 @@ Public Class frmFDS
                     SQL = gr.Item("SQL")
                     ' ParameterMapping holds one "@Param;ColumnName" line per parameter. For
                     ' example, "@Rate;Rate" sends the Rate cell as @Rate.
-                    strParams = ConvString(gr.Item("ParameterMapping")).Split(vbCr)
+                    strParams = ConvString(gr.Item("ParameterMapping")).Split(vbCrLf.ToCharArray, StringSplitOptions.RemoveEmptyEntries)
                     blnNewApp = False
                     ' Delete the original selection
                     Select Case SQL

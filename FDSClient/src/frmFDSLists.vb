@@ -538,11 +538,9 @@ Public Class frmFDSLists
             End If
 
             SQL = dr("SQL")
-            ' Split receives only the first character of vbCrLf, so each line after the first
-            ' starts with a line feed, which is stripped below. Each line is "@Param;ColumnName",
-            ' for example "@Name;Description". A trailing line break leaves an entry with no
-            ' column part, which throws and stops the save.
-            Dim tokens2() As String = SystemFunctions.ConvString(dr("ParameterMapping")).Split(vbCrLf)
+            ' The mapping is split at CR and LF, leaving out the empty entries that line breaks
+            ' leave. Each line is "@Param;ColumnName", for example "@Name;Description".
+            Dim tokens2() As String = SystemFunctions.ConvString(dr("ParameterMapping")).Split(vbCrLf.ToCharArray, StringSplitOptions.RemoveEmptyEntries)
             cmd = New SqlCommand
             With cmd
                 .Connection = PMdb.cnn

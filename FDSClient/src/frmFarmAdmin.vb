@@ -167,7 +167,7 @@ Public Class frmFarmAdmin
         Finally
             ' The flag is cleared before the selection below is set, so that selection fires
             ' AfterRowColChange and loads the detail grids. While the flag is set, that handler
-            ' returns at once.
+            ' returns at once, so a grower reselected above has its detail grids loaded here.
             blnFillingGrowers = False
             With flexGrowerList
                 .Redraw = True
@@ -176,6 +176,7 @@ Public Class frmFarmAdmin
                         .Row = 1
                     Else
                         .TopRow = .Row
+                        flexGrowerList_AfterRowColChange(flexGrowerList, Nothing)
                     End If
                 Else
                     .Row = 0
@@ -299,10 +300,10 @@ Public Class frmFarmAdmin
                     drGridFormat = dsGridFormatFarm.Tables(3).Rows(0)
                     SQL = CStr(drGridFormat("SQL"))
                     ' ParameterMapping has one line per parameter and lines end in CR LF.
-                    ' Splitting on CR and then removing LF below leaves "@Param;Source". For
-                    ' example, "@Name;FarmerName" fills @Name from the farm row whose UserData is
-                    ' FarmerName, matched without regard to case.
-                    SQLParams = ConvString(drGridFormat("ParameterMapping")).Split(Chr(13))
+                    ' Splitting on both, without the empty entries that line breaks leave, gives
+                    ' "@Param;Source". For example, "@Name;FarmerName" fills @Name from the farm
+                    ' row whose UserData is FarmerName, matched without regard to case.
+                    SQLParams = ConvString(drGridFormat("ParameterMapping")).Split(vbCrLf.ToCharArray, StringSplitOptions.RemoveEmptyEntries)
                     cmdFarm = New SqlCommand
                     With cmdFarm
                         .Connection = PMdb.cnn
@@ -356,7 +357,7 @@ Public Class frmFarmAdmin
                     If dsGridFormatting.Tables(3).Rows.Count > 0 Then
                         drGridFormat = dsGridFormatting.Tables(3).Rows(0)
                         SQL = CStr(drGridFormat("SQL"))
-                        SQLParams = ConvString(drGridFormat("ParameterMapping")).Split(Chr(13))
+                        SQLParams = ConvString(drGridFormat("ParameterMapping")).Split(vbCrLf.ToCharArray, StringSplitOptions.RemoveEmptyEntries)
                         cmdBlock = New SqlCommand
                         With cmdBlock
                             .Connection = PMdb.cnn

@@ -69,17 +69,15 @@ Public Class clsColumnList
     End Function
 
     Public Function ExecuteAppend(ByVal myConn As SqlConnection, ByVal IDField As String) As Integer
-        ' This function inserts the record into the database, and returns the auto_int
-        ' of the inserted record (assumes auto_int is incremental, AUTO_INCREMENT attribute not used!)
+        ' This function inserts the record into the database, and returns the identity that this
+        ' insert made, or, for a table without an identity column, the highest IDField
         Dim strSQL As String
         Try
             strSQL = BuildInsertCommand()
+            ' Get the ID of this newly created record in the same batch, so another user's insert
+            ' cannot come between
+            strSQL = strSQL & "; SELECT ISNULL(SCOPE_IDENTITY(), MAX(" & IDField & ")) AS LastID FROM " & TableName
             Dim cmd As New SqlCommand(strSQL, myConn)
-            ' Update record
-            cmd.ExecuteNonQuery()
-            ' Get the auto_int ID of this newly created record
-            strSQL = "SELECT MAX(" & IDField & ") AS LastID FROM " & TableName
-            cmd = New SqlCommand(strSQL, myConn)
             Dim rdr As SqlDataReader = cmd.ExecuteReader()
             If rdr.Read Then
                 ExecuteAppend = CInt(rdr.Item("LastID"))

@@ -133,6 +133,32 @@ Public Class AdminJobTests
             End Sub)
     End Sub
 
+    ' Rights are whole names: "FDS Farm Administration" grants no "Farm Administration", in the tree or at log-in,
+    ' and the new-user entry shows no tick left from the user bound before it.
+    <Fact>
+    Public Sub RightsMatchWholeNamesAndANewUserStartsWithNoneTicked()
+        Keeping({"PM_Users", "PM_UserLog"},
+            Sub()
+                Dim name = "r" & (Now.Ticks Mod 10000000)
+                AddUser(Show("frmUserAdmin"), name, "pw", "Help")
+                Exec("UPDATE PM_Users SET ButtonPermissions = 'Field Data Sheet;Administration;', ButtonMenuPermissions = 'FDS Farm Administration;' WHERE UserName = '" & name & "'")
+                SystemGlobals.Forms.CloseAll()
+                Dim frm = Show("frmUserAdmin"), tree = Find(Of TreeView)(frm, "tvPermissions")
+                Dim ticked = Function() tree.Nodes.Cast(Of TreeNode)().SelectMany(Function(n) n.Nodes.Cast(Of TreeNode)().Prepend(n)).Where(Function(n) n.Checked).Select(Function(n) n.Text).ToList()
+                Pick(Find(Of FlatComboBox)(frm, "cboUser"), CInt(Scalar("SELECT UserID FROM PM_Users WHERE UserName = '" & name & "'")))
+                Assert.Equal({"Field Data Sheet", "FDS Farm Administration", "Administration"}, ticked())
+                Find(Of FlatComboBox)(frm, "cboUser").SelectedIndex = 0
+                Assert.Empty(ticked())
+                SystemGlobals.Forms.CloseAll()
+
+                Assert.True(LogIn(name, "pw"))
+                Dim menus = Function(button As String) CType(SystemGlobals.Forms.AppToolStrip.Items(button), ToolStripDropDownButton).DropDownItems.Cast(Of ToolStripItem)()
+                Assert.True(menus("tsbFDS").Single(Function(i) i.Text = "FDS Farm Administration").Enabled)
+                Assert.False(menus("tsbOptions").Single(Function(i) i.Text = "Farm Administration").Enabled)
+                For Each b As ToolStripItem In SystemGlobals.Forms.AppToolStrip.Items : b.Enabled = True : Next
+            End Sub)
+    End Sub
+
     <Fact>
     Public Sub CropWalkerUserDetailsListsTheRecordingUsers()
         Dim flex = Find(Of C1FlexGrid)(Show("frmCropWalkerUsers"), "flexUsers")

@@ -52,6 +52,10 @@ Public Class ChartTests
             Assert.Equal(9.0F, CSng(chart.ChartGroups.Group1.ChartData.SeriesList.Single().Y(1)))
             Assert.Equal("Yield", chart.ChartArea.AxisY2.Text)
             Assert.True(chart.Legend.Visible)
+
+            CType(find("cboChartValues"), ComboBox).SelectedIndex = 0 ' text as the values: the error is shown, the chart painted
+            Assert.Single(Answering(refresh))
+            Assert.True(chart.Repaint)
         End Using
     End Sub
 

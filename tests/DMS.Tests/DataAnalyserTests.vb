@@ -168,6 +168,13 @@ Public Class DataAnalyserTests
             id = CInt(cmd.ExecuteScalar())
         End Using
         Assert.Equal(2, CInt(TestDatabase.Scalar("SELECT COUNT(*) FROM PM_SavedSearchItems WHERE SearchID = " & id)))
+        Using frm = OpenSearch() ' an update whose value is too long for its field: the error is shown, the fields stay
+            Criteria(frm, "Crop", "=", New String("x"c, 1001))
+            Ctl(Of TextBox)(frm, "txtSaveName").Text = name
+            Ctl(Of RadioButton)(frm, "radSaveUpdate").Checked = True
+            Assert.Single(Answering(Sub() Run(frm, "btnSaveSearch_Click", Nothing, EventArgs.Empty)))
+        End Using
+        Assert.Equal(2, CInt(TestDatabase.Scalar("SELECT COUNT(*) FROM PM_SavedSearchItems WHERE SearchID = " & id)))
         Using frm = OpenSearch() ' saved as new again under the same name: the fields go to the new search
             Criteria(frm, "Crop", "=", "Barley")
             Ctl(Of TextBox)(frm, "txtSaveName").Text = name

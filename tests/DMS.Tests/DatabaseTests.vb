@@ -69,7 +69,7 @@ Public Class DatabaseTests
         list.SetItemChecked(list.Items.Cast(Of Object)().ToList().FindIndex(Function(i) i.ToString() = "Retailer A cereals protocol"), True)
         Find(Of Button)(frm, "btnProtocolAudit").PerformClick()
         Dim crops = Find(Of C1FlexGrid)(frm, "flexProtocolCrops")
-        Assert.Equal({"Long Meadow: " & SystemGlobals.myCaptions.ReadCaption(99), "Top Field: " & SystemGlobals.myCaptions.ReadCaption(98)}, Cells(crops, 3, 8))
+        Assert.Equal({"Long Meadow: " & SystemGlobals.myCaptions.ReadCaption(99), "Top Field: " & SystemFunctions.QAScoreText(SystemFunctions.eQAScore.Red)}, Cells(crops, 3, 8)) ' fail
         crops.Row = 2
         frm.GetType().GetMethod("FillProtocolDetail", Hidden).Invoke(frm, Nothing)
         Assert.Equal({"Atlantis WG: Product not allowed by the protocol"}, Cells(Find(Of C1FlexGrid)(frm, "flexProtocolWarnings"), 1, 5))

@@ -169,9 +169,9 @@ Public Class DmsJobTests
         Assert.Equal(1, Find(Of C1FlexGrid)(frm, "flexPrevious").Rows.Count - 1)
     End Sub
 
-    ' D11: each audited cropping and protocol gets its level: pass (green) or warned, in the level's colour.
+    ' D11: each audited cropping and protocol gets its level: pass (green) or fail (red), in the level's colour.
     <Fact>
-    Public Sub ProtocolAuditColoursPassAndWarnLevels()
+    Public Sub ProtocolAuditColoursPassAndFailLevels()
         Dim frm = Show("frmProCheckAudit")
         Tick(Find(Of C1FlexGrid)(frm, "flexCrops"), 1, 1, 3)
         Dim tabs = Find(Of TabControl)(frm, "tbcAudit")
@@ -182,7 +182,7 @@ Public Class DmsJobTests
         Dim flex = Find(Of C1FlexGrid)(frm, "flexProtocolCrops")
         Dim levels = Column(flex, "MinLevel")
         Assert.Contains(myCaptions.ReadCaption(99), levels) ' pass
-        Assert.Contains(myCaptions.ReadCaption(98), levels) ' warned
+        Assert.Contains(QAScoreText(eQAScore.Red), levels) ' failed
         For Each score In {eQAScore.Green, eQAScore.Amber, eQAScore.Red}
             Assert.Equal(QAScoreColour(score), flex.Styles(QAScoreText(score)).BackColor)
         Next

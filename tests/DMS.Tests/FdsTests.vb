@@ -119,6 +119,10 @@ Public Class FdsTests
         NewRow(flex, "FieldName", CInt(Scalar("SELECT PMFieldCroppingID FROM FDS_Croppings WHERE FieldName = 'River Meadow'")), "Grade", Scalar("SELECT MIN(ItemID) FROM FDS_ListItems WHERE ListID = 9"),
                "Destination", Scalar("SELECT MIN(ItemID) FROM FDS_ListItems WHERE ListID = 10"), "Quantity", 120,
                "Pallets", 2, "LoadTime", Date.Today.AddHours(7), "Notes", "Test")
+        Dim bad = NewRow(flex, "FieldName", flex(flex.Rows.Fixed, "FieldName"), "Quantity", 5, "Notes", New String("n"c, 300)) ' longer than a note holds
+        Answering(Sub() Click(frm, "btnSave")) ' an error: neither the note nor its first line is kept
+        Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM FDS_DNS WHERE DNSNo = '" & dns & "'")))
+        flex.Rows.Remove(bad.Index)
         Dim boxes = Answering(Sub() Click(frm, "btnSave"))
         Assert.Contains(boxes, Function(b) b.StartsWith("DNS " & dns & " Saved!") AndAlso b.Contains("1 line(s), 120 unit(s) on 2 pallet(s) from 1 grower(s)."))
         Assert.Equal(120, CInt(Scalar("SELECT SUM(l.Quantity) FROM FDS_DNSLines l INNER JOIN FDS_DNS d ON d.RecordID = l.RecordID WHERE d.DNSNo = '" & dns & "'")))
@@ -149,11 +153,10 @@ Public Class FdsTests
 
     <Fact>
     Public Sub FarmAdminRefusesTwoFieldsOfTheSameNameOrReference()
-        Dim frm = Show("frmFarmAdmin")
-        Dim growers = Find(Of C1FlexGrid)(frm, "flexGrowerList")
-        Dim id = CInt(Scalar("SELECT PMFarmerID FROM CW_FarmInfo WHERE FarmerCode = 'FDS03'"))
-        growers.Row = Enumerable.Range(1, growers.Rows.Count - 1).Single(Function(i) Equals(growers.GetData(i, "PMFarmerID"), id))
-        Dim row = NewRow(Find(Of C1FlexGrid)(frm, "flexBlocks"), "FieldName", "Orchard Plot", "Area", 1)
+        FDSClient.AppGlobals.gFarmerID = CInt(Scalar("SELECT PMFarmerID FROM CW_FarmInfo WHERE FarmerCode = 'FDS03'"))
+        Dim frm = Show("frmFarmAdmin"), fields = Find(Of C1FlexGrid)(frm, "flexBlocks") ' opened on the grower chosen last: its fields show
+        Assert.Contains("Orchard Plot", Enumerable.Range(1, fields.Rows.Count - 1).Select(Function(r) CStr(fields(r, "FieldName"))))
+        Dim row = NewRow(fields, "FieldName", "Orchard Plot", "Area", 1)
         Dim boxes = Answering(Sub() Click(frm, "btnSave"))
         Assert.Contains(boxes, Function(b) b.EndsWith("Orchard Plot"))
         Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM CW_Field WHERE FieldName = 'Orchard Plot' AND RecordStatus < 201")))
