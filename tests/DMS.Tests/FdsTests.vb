@@ -121,7 +121,7 @@ Public Class FdsTests
                "Pallets", 2, "LoadTime", Date.Today.AddHours(7), "Notes", "Test")
         Dim bad = NewRow(flex, "FieldName", flex(flex.Rows.Fixed, "FieldName"), "Quantity", 5, "Notes", New String("n"c, 300)) ' longer than a note holds
         Answering(Sub() Click(frm, "btnSave")) ' an error: neither the note nor its first line is kept
-        Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM FDS_DNS WHERE DNSNo = '" & dns & "'")))
+        Assert.Equal(0, CInt(Scalar("SELECT (SELECT COUNT(*) FROM FDS_DNS WHERE DNSNo = '" & dns & "') + (SELECT COUNT(*) FROM FDS_DNSLines WHERE DNSNo = '" & dns & "')")))
         flex.Rows.Remove(bad.Index)
         Dim boxes = Answering(Sub() Click(frm, "btnSave"))
         Assert.Contains(boxes, Function(b) b.StartsWith("DNS " & dns & " Saved!") AndAlso b.Contains("1 line(s), 120 unit(s) on 2 pallet(s) from 1 grower(s)."))
