@@ -4,7 +4,7 @@ Public Class StartTests
     Implements IDisposable
 
     Private ReadOnly Folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "dms-start-" & Guid.NewGuid().ToString("N"))
-    Private Program As Process, Before As Long ' X window ids above Before are the program's, not the test host's
+    Private Program As Process, Before As HashSet(Of Long) ' windows shown before the start are the test host's, not the program's (X may give either the higher ids)
 
     Public Sub New()
         TestDatabase.Open()
@@ -21,7 +21,7 @@ Public Class StartTests
     Private Sub Start()
         Dim psi As New ProcessStartInfo("mono", """" & IO.Path.Combine(Folder, "DMSClient.exe") & """") With {.UseShellExecute = False, .WorkingDirectory = Folder}
         psi.EnvironmentVariables("MONO_IOMAP") = "all"
-        Before = Ids(".").DefaultIfEmpty(0).Max()
+        Before = New HashSet(Of Long)(Ids("."))
         Program = Process.Start(psi)
     End Sub
 
@@ -33,14 +33,23 @@ Public Class StartTests
         End Using
     End Function
 
-    ''' <summary>A shown window of the program with that name, waiting up to the seconds given; 0 when none came.</summary>
+    ''' <summary>A shown window of the program with that name, waiting up to the seconds given; when none came, the test
+    ''' fails with what the program showed instead and its error log.</summary>
     Private Function Window(name As String, Optional seconds As Integer = 30) As Long
         For i = 1 To seconds * 4
-            Dim found = Ids("^" & name & "$").Where(Function(id) id > Before).ToList()
+            Dim found = Ids("^" & name & "$").Where(Function(id) Not Before.Contains(id)).ToList()
             If found.Count > 0 Then Return found(0)
             Threading.Thread.Sleep(250)
         Next
-        Return 0
+        Dim shown As New List(Of String)
+        For Each id In Ids(".").Where(Function(x) Not Before.Contains(x))
+            Using p = Process.Start(New ProcessStartInfo("xdotool", "getwindowname " & id) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                shown.Add(p.StandardOutput.ReadToEnd().Trim())
+            End Using
+        Next
+        Dim log = IO.Path.Combine(Folder, "ErrorLog.log")
+        Throw New Xunit.Sdk.XunitException("No window """ & name & """ in " & seconds & " s. Program ended: " & Program.HasExited & ". Shown: " &
+            String.Join(" | ", shown) & ". Error log: " & If(IO.File.Exists(log), IO.File.ReadAllText(log), "none"))
     End Function
 
     Private Sub Click(name As String)
