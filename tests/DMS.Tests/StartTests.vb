@@ -25,12 +25,17 @@ Public Class StartTests
         Program = Process.Start(psi)
     End Sub
 
-    Private Shared Function Ids(pattern As String) As IEnumerable(Of Long)
-        Using p = Process.Start(New ProcessStartInfo("xdotool", "search --onlyvisible --name """ & pattern & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+    ''' <summary>The lines that xdotool prints for the arguments given.</summary>
+    Private Shared Function Xdotool(args As String) As String()
+        Using p = Process.Start(New ProcessStartInfo("xdotool", args) With {.UseShellExecute = False, .RedirectStandardOutput = True})
             Dim out = p.StandardOutput.ReadToEnd()
             p.WaitForExit()
-            Return out.Split({ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries).Select(Function(x) CLng(x)).ToList()
+            Return out.Split({ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries)
         End Using
+    End Function
+
+    Private Shared Function Ids(pattern As String) As IEnumerable(Of Long)
+        Return Xdotool("search --onlyvisible --name """ & pattern & """").Select(Function(x) CLng(x)).ToList()
     End Function
 
     ''' <summary>A shown window of the program with that name, waiting up to the seconds given; when none came, the test
@@ -41,12 +46,7 @@ Public Class StartTests
             If found.Count > 0 Then Return found(0)
             Threading.Thread.Sleep(250)
         Next
-        Dim shown As New List(Of String)
-        For Each id In Ids(".").Where(Function(x) Not Before.Contains(x))
-            Using p = Process.Start(New ProcessStartInfo("xdotool", "getwindowname " & id) With {.UseShellExecute = False, .RedirectStandardOutput = True})
-                shown.Add(p.StandardOutput.ReadToEnd().Trim())
-            End Using
-        Next
+        Dim shown = Ids(".").Where(Function(id) Not Before.Contains(id)).SelectMany(Function(id) Xdotool("getwindowname " & id))
         Dim log = IO.Path.Combine(Folder, "ErrorLog.log")
         Throw New Xunit.Sdk.XunitException("No window """ & name & """ in " & seconds & " s. Program ended: " & Program.HasExited & ". Shown: " &
             String.Join(" | ", shown) & ". Error log: " & If(IO.File.Exists(log), IO.File.ReadAllText(log), "none"))
